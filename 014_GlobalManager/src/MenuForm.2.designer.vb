@@ -1,0 +1,54 @@
+Partial Class MenuForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents GlobalMenu As System.Windows.Forms.ToolStrip
+    Friend WithEvents m_ClientOrders As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents m_StudentManager As System.Windows.Forms.ToolStripButton
+    Friend WithEvents OrderCredit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OrderStudentPacket As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents m_ProductCodeManagement As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_ProductSetupParams As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_ProductsStatistics As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_ServerMonitor As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_dbMaintainance_Button As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_EduPlansCalc As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_UsersManager As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_CenterControlPanel As System.Windows.Forms.ToolStripButton
+    Friend WithEvents m_SalesPromotionManager As System.Windows.Forms.ToolStripButton
+    Friend WithEvents NotPaidOrdersList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents NotPaidOrdersPanel As System.Windows.Forms.Panel
+    Friend WithEvents RefreshNotPaidOrdersButton As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents PayOrdersButton As System.Windows.Forms.Button
+    Friend WithEvents FuturePaymentsPanel As System.Windows.Forms.Panel
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents Button2 As System.Windows.Forms.Button
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents CheckedListBox1 As System.Windows.Forms.CheckedListBox
+    Friend WithEvents SubscriptionCodesPanel As System.Windows.Forms.Panel
+    Friend WithEvents RenewSubscriptionCodesButton As System.Windows.Forms.Button
+    Friend WithEvents SubscriptionCodesRefreshButton As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents SubscriptionCodesList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents m_SalesDepartment As System.Windows.Forms.ToolStripButton
+    Friend WithEvents StudentsPanel As System.Windows.Forms.Panel
+    Friend WithEvents RenewStudentsButton As System.Windows.Forms.Button
+    Friend WithEvents StudentsRefreshButton As System.Windows.Forms.Button
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents StudentsList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents PendingPaymentConfirmationOrdersListPanel As System.Windows.Forms.Panel
+    Friend WithEvents Button6 As System.Windows.Forms.Button
+    Friend WithEvents RefreshPendingPaymentConfirmationOrdersListButton As System.Windows.Forms.Button
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents PendingPaymentConfirmationOrdersList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents ConfirmedOrdersListPanel As System.Windows.Forms.Panel
+    Friend WithEvents Button8 As System.Windows.Forms.Button
+    Friend WithEvents RefreshConfirmedOrdersListButton As System.Windows.Forms.Button
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents ConfirmedOrdersList As System.Windows.Forms.CheckedListBox
+    Friend WithEvents ΥπηρεσίεςToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SchoolStudentsService As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BanksURL As System.Windows.Forms.LinkLabel
+    Friend WithEvents customGUIService As ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As ToolStripMenuItem
+End Class
