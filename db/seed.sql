@@ -1,0 +1,1 @@
+-- Seed rows that the programs need to start and that each job needs (none yet). Use database-qualified table names.
