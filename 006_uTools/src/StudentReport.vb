@@ -6,6 +6,9 @@ Public Class StudentReport
     Public Enum ReportModes
         ViewedBySM = 1
         ViewedByStudent = 2
+        ' Staff views of one student that open on the newest visit, as ViewedBySM does.
+        SingleStudent = ViewedBySM
+        ShowLast = ViewedBySM
     End Enum
 
     Dim myResizer As FormResizer

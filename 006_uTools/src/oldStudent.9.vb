@@ -3,16 +3,11 @@ Imports sTools
 
 Partial Public Class oldStudent
 
-    Private Const GartaNixMainKey As String = _
-        "Software\GartaNix"
-
     ' Variables with session scope
 
     ' We use this variable to track the number of seconds
     ' that will be used to decide when the eduobjects for
     ' this user need to be updated.
-
-    Public Property ErrorMessage As String
 
     Private Function SessionRecordEduObjectUpdate(ByRef EduObjectEndDT As Date) As Boolean
         ' THIS IS A SESSION RECORD FUNCTION

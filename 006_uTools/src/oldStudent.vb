@@ -36,7 +36,6 @@ Partial Public Class oldStudent
     Private SecurityTools As sTools.Security
     Private ProduceDebugInfo As Boolean
     Private oWord As Object
-    Private UsagePassword As String
     Private ErrorMsg As String
     Private StudentLessonsDT As DataTable
     Private StudentLessonsDownloadError As Boolean
