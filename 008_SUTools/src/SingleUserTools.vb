@@ -446,7 +446,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_HelpVideos` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -556,7 +556,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -642,7 +642,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -677,7 +677,7 @@ Public Class SingleUserTools
                     'FastTrack Options
                     sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_FastTrack` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-                    Dim dt2 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+                    Dim dt2 As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
                     If dt2 Is Nothing = False Then
 
                         res = 0
@@ -710,7 +710,7 @@ Public Class SingleUserTools
                             'CrossEnotites Options
                             sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_General` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-                            Dim dt3 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+                            Dim dt3 As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
                             If dt3 Is Nothing = False Then
 
                                 res = 0
@@ -849,7 +849,7 @@ Public Class SingleUserTools
                         'Περαιτέρω επέκταση των νέων cboProductCodesGlobalID στη βάση
                         sql = "SELECT `ID` FROM `mylesson_athina`.`tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
 
-                        Dim dt As DataTable = b.GetDataTable(sql, b.GetParamArrayList("@productcode", CurUserProductCode), rm, , , myConn, myTrans)
+                        Dim dt As DataTable = b.GetDataTable(sql, b.GetParamArrayList("@productcode", CurUserProductCode), rm, , , , myConn, myTrans)
                         If dt Is Nothing = False Then
 
                             If dt.Rows.Count = 1 Then
@@ -1261,19 +1261,19 @@ Public Class SingleUserTools
 
                     SQL = "DELETE FROM `mylesson_applications`.`tblGMUser_SingleStudentsSelect` WHERE `cboStudentRealID` = " & cboStudentRealID
 
-                    myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
+                    myS.ExecuteSqlCommand(SQL, Nothing, rm, , ConnToUse, TransactionToUse)
 
                     If rm = "" Then
                         'delete from tblUsersAthinaOptions
                         SQL = "DELETE FROM `mylesson_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = " & cboStudentRealID
 
-                        myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
+                        myS.ExecuteSqlCommand(SQL, Nothing, rm, , ConnToUse, TransactionToUse)
 
                         If rm = "" Then
                             'delete from tblUserEduPlanOptions
                             SQL = "DELETE FROM `mylesson_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = " & cboStudentRealID
 
-                            myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
+                            myS.ExecuteSqlCommand(SQL, Nothing, rm, , ConnToUse, TransactionToUse)
 
                             If rm = "" Then
 
@@ -1285,7 +1285,7 @@ Public Class SingleUserTools
 
                                     SQL = "DELETE FROM `mylesson_athina`.`" & AthinaDS.Tables(iii).TableName & "` WHERE `cboUserRealID` = " & cboStudentRealID
 
-                                    myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
+                                    myS.ExecuteSqlCommand(SQL, Nothing, rm, , ConnToUse, TransactionToUse)
 
                                     If rm <> "" Then
                                         ErrorMessage = "Σφάλμα στην διαγραφή των σχετικών εγγραφών του μαθητή από τον πίνακα " & AthinaDS.Tables(iii).TableName & " : " & rm
@@ -1304,7 +1304,7 @@ Public Class SingleUserTools
 
                                             'επιχειρείται να διαγραφεί και ο κωδικός του προϊόντος που ήταν συνδεδεμένο
                                             SQL = "SELECT * FROM `tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
-                                            Dim d As DataTable = myS.GetDataTable(SQL, myS.GetParamArrayList("@productcode", ProductCodeConnected), rm, , , ConnToUse, TransactionToUse)
+                                            Dim d As DataTable = myS.GetDataTable(SQL, myS.GetParamArrayList("@productcode", ProductCodeConnected), rm, , , , ConnToUse, TransactionToUse)
                                             If d IsNot Nothing Then
                                                 If d.Rows.Count = 1 Then
 
