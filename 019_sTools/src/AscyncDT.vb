@@ -19,6 +19,11 @@ Public Class AscyncDT
         Executing = 4
         InInsertState = 5
         WaitingInQueue = 6
+        ' The names its callers wait on: a load or command done, or failed.
+        Complete = DataReady
+        Idle = DataReady
+        ErrorInLoad = LoadFailed
+        ErrorWhileFetchData = LoadFailed
     End Enum
 
     Public Enum InsertStates As Integer
@@ -60,7 +65,7 @@ Public Class AscyncDT
         Me.mySQLServerHost = mySQLServerHost
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
-        myServ = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "ENCRYPTION_KEY_PLACEHOLDER", mySQLServerConn, False)
+        myServ = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServerConn, False)
         ' ExternalmySQLConnectionString is only used when mySQLServerConn is external; for any
         ' other server it is ignored.
         If mySQLServerConn = mySQLServer.mySQLServers.external Then

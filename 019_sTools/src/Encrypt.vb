@@ -23,6 +23,13 @@ Public Class Encrypt
   Return False
  End Function
 
+ ''' <summary>
+ ''' The usage password that this class and the other library classes check.
+ ''' </summary>
+ Public Shared Function GetMyEncrDecrPass() As String
+  Return "00105105400100104<5<:04Z4<51049"
+ End Function
+
 #End Region
 
  Public Function EncryptStringInRandomString(ByVal inS As String, Optional ByRef WasEncryptOk As Boolean = False) As String
@@ -223,7 +230,7 @@ Public Class Encrypt
      TmpArray(i, l1) = Mid$(inS, k, 1)
      k = k + 1
     Else
-     TmpArray(i, l1) = Chr$(0)
+     TmpArray(i, l1) = Chr(0)
     End If
    Next l1
    m = j
@@ -446,7 +453,7 @@ ErrHandler:
      TmpArray(i, l1) = Mid$(inS, k, 1)
      k = k + 1
     Else
-     TmpArray(i, l1) = Chr$(0)
+     TmpArray(i, l1) = Chr(0)
     End If
    Next l1
    m = j

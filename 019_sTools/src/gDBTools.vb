@@ -234,4 +234,18 @@ Public Module gDBTools
   Public Function GetDBValue(ByVal Value As DBNull) As String
     Return ""
   End Function
+
+  ''' <summary>
+  ''' Each field whose name is also a value under HKCU\RegPathKey takes that value, so a setting
+  ''' of this machine overrides the downloaded one. The other fields keep theirs.
+  ''' </summary>
+  Public Sub ReplaceRowFieldValuesFromRegistry(ByVal myRow As DataRow, ByVal RegPathKey As String)
+    Using RegKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(RegPathKey)
+      If RegKey Is Nothing Then Exit Sub
+      For Each myCol As DataColumn In myRow.Table.Columns
+        Dim RegValue As Object = RegKey.GetValue(myCol.ColumnName)
+        If RegValue IsNot Nothing Then myRow.Item(myCol) = RegValue
+      Next
+    End Using
+  End Sub
 End Module

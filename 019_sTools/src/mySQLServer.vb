@@ -24,6 +24,69 @@ Public Class mySQLServer
         mylessons_sales = 6
         mylessons_ldb = 7
         mylessons_ldb_backstage = 8
+        ' The names the callers use, each the value whose database their unqualified SQL needs.
+        ' These callers call SetExternalmySQLServer for their member, as for external.
+        Custom = external
+        DTWEBTOOLSExternal = external
+        mySQLExternal = external
+        ' garnero_athina: students, codes, products, visits, and OrdersTools.ExecuteOrder, which
+        ' the order forms call with their own server.
+        garnero_athina = mylessons
+        AGEIOY = mylessons
+        athina = mylessons
+        AthinaServer = mylessons
+        belneriaMgrServer = mylessons
+        Codes = mylessons
+        cSch = mylessons
+        customServer = mylessons
+        defaultServer = mylessons
+        DevServer = mylessons
+        EvaGenSQL = mylessons
+        GartaNixSales = mylessons
+        GlobalSrv = mylessons
+        GMDB = mylessons
+        GMServer = mylessons
+        Local = mylessons
+        LocalServer = mylessons
+        MainServer = mylessons
+        myGartaNix_utf8 = mylessons
+        mySQL_Online = mylessons
+        mySQL5 = mylessons
+        MySQL_Local = mylessons
+        mySQLData = mylessons
+        mySQLServer1 = mylessons
+        MySQLServer_96 = mylessons
+        mySQLServerMySQLC = mylessons
+        nortevelGr = mylessons
+        OnlineServer = mylessons
+        Remote = mylessons
+        Sales = mylessons
+        SALES_DEPARTMENT_DATABASE = mylessons
+        SchoolBranch = mylessons
+        Server1 = mylessons
+        ServerPlatform = mylessons
+        sql02 = mylessons
+        sToolsMySql = mylessons
+        Users = mylessons
+        ' garnero_applications: the applications and the Global Manager users and their links.
+        garnero_applications = mylessons_applications
+        Applications = mylessons_applications
+        gm = mylessons_applications
+        [Global] = mylessons_applications
+        LSMYLESSONAPPS_DB = mylessons_applications
+        LSUSERS_DB = mylessons_applications
+        mySQLApplication = mylessons_applications
+        SMS = mylessons_applications
+        ' garnero_sales: the orders.
+        garnero_sales = mylessons_sales
+        gm_online = mylessons_sales
+        mySQLSales = mylessons_sales
+        OnlineSales = mylessons_sales
+        ' mylesson_schemas: tbl_Schema and tbl_Relations.
+        MySchema = mylessons_schemas
+        Schema = mylessons_schemas
+        ' The lesson database, which EduPlansCalc names itself.
+        FREEWARE = mylessons_ldb
     End Enum
     ''' <summary>
     ''' Round robin: with 3 accounts the index goes 0, 1, 2, 0.
@@ -63,6 +126,14 @@ Public Class mySQLServer
     Private dbPasswords() As String = {""}
     Private curUserToUse As Integer
     Private mySQLServerHost As String = ""
+
+    ' MariaDB sends information_schema and system-variable text as utf8mb3, a name MySql.Data 6.9 lacks: it gets the utf8 entry.
+    Shared Sub New()
+        Dim CharSetMapType As Type = GetType(MySqlConnection).Assembly.GetType("MySql.Data.MySqlClient.CharSetMap")
+        System.Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(CharSetMapType.TypeHandle)
+        Dim CharSets As IDictionary = CharSetMapType.GetField("mapping", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        CharSets("utf8mb3") = CharSets("utf8")
+    End Sub
 
     ''' <summary>
     ''' Υλοποιούμε την επαφή με τον sql server
@@ -328,8 +399,8 @@ Public Class mySQLServer
         Dim ParamName As String
         Dim ParamValue As String
     End Structure
-    'Βάζουμε μέχρι 52 παραμέτρους
-    Public Function GetParamArrayList(ByVal ParamName1 As String, ByVal ParamValue1 As String, Optional ByVal ParamName2 As String = "", Optional ByVal ParamValue2 As String = "", Optional ByVal ParamName3 As String = "", Optional ByVal ParamValue3 As String = "", Optional ByVal ParamName4 As String = "", Optional ByVal ParamValue4 As String = "", Optional ByVal ParamName5 As String = "", Optional ByVal ParamValue5 As String = "", Optional ByVal ParamName6 As String = "", Optional ByVal ParamValue6 As String = "", Optional ByVal ParamName7 As String = "", Optional ByVal ParamValue7 As String = "", Optional ByVal ParamName8 As String = "", Optional ByVal ParamValue8 As String = "", Optional ByVal ParamName9 As String = "", Optional ByVal ParamValue9 As String = "", Optional ByVal ParamName10 As String = "", Optional ByVal ParamValue10 As String = "", Optional ByVal ParamName11 As String = "", Optional ByVal ParamValue11 As String = "", Optional ByVal ParamName12 As String = "", Optional ByVal ParamValue12 As String = "", Optional ByVal ParamName13 As String = "", Optional ByVal ParamValue13 As String = "", Optional ByVal ParamName14 As String = "", Optional ByVal ParamValue14 As String = "", Optional ByVal ParamName15 As String = "", Optional ByVal ParamValue15 As String = "", Optional ByVal ParamName16 As String = "", Optional ByVal ParamValue16 As String = "", Optional ByVal ParamName17 As String = "", Optional ByVal ParamValue17 As String = "", Optional ByVal ParamName18 As String = "", Optional ByVal ParamValue18 As String = "", Optional ByVal ParamName19 As String = "", Optional ByVal ParamValue19 As String = "", Optional ByVal ParamName20 As String = "", Optional ByVal ParamValue20 As String = "", Optional ByVal ParamName21 As String = "", Optional ByVal ParamValue21 As String = "", Optional ByVal ParamName22 As String = "", Optional ByVal ParamValue22 As String = "", Optional ByVal ParamName23 As String = "", Optional ByVal ParamValue23 As String = "", Optional ByVal ParamName24 As String = "", Optional ByVal ParamValue24 As String = "", Optional ByVal ParamName25 As String = "", Optional ByVal ParamValue25 As String = "", Optional ByVal ParamName26 As String = "", Optional ByVal ParamValue26 As String = "", Optional ByVal ParamName27 As String = "", Optional ByVal ParamValue27 As String = "", Optional ByVal ParamName28 As String = "", Optional ByVal ParamValue28 As String = "", Optional ByVal ParamName29 As String = "", Optional ByVal ParamValue29 As String = "", Optional ByVal ParamName30 As String = "", Optional ByVal ParamValue30 As String = "", Optional ByVal ParamName31 As String = "", Optional ByVal ParamValue31 As String = "", Optional ByVal ParamName32 As String = "", Optional ByVal ParamValue32 As String = "", Optional ByVal ParamName33 As String = "", Optional ByVal ParamValue33 As String = "", Optional ByVal ParamName34 As String = "", Optional ByVal ParamValue34 As String = "", Optional ByVal ParamName35 As String = "", Optional ByVal ParamValue35 As String = "", Optional ByVal ParamName36 As String = "", Optional ByVal ParamValue36 As String = "", Optional ByVal ParamName37 As String = "", Optional ByVal ParamValue37 As String = "", Optional ByVal ParamName38 As String = "", Optional ByVal ParamValue38 As String = "", Optional ByVal ParamName39 As String = "", Optional ByVal ParamValue39 As String = "", Optional ByVal ParamName40 As String = "", Optional ByVal ParamValue40 As String = "", Optional ByVal ParamName41 As String = "", Optional ByVal ParamValue41 As String = "", Optional ByVal ParamName42 As String = "", Optional ByVal ParamValue42 As String = "", Optional ByVal ParamName43 As String = "", Optional ByVal ParamValue43 As String = "", Optional ByVal ParamName44 As String = "", Optional ByVal ParamValue44 As String = "", Optional ByVal ParamName45 As String = "", Optional ByVal ParamValue45 As String = "", Optional ByVal ParamName46 As String = "", Optional ByVal ParamValue46 As String = "", Optional ByVal ParamName47 As String = "", Optional ByVal ParamValue47 As String = "", Optional ByVal ParamName48 As String = "", Optional ByVal ParamValue48 As String = "", Optional ByVal ParamName49 As String = "", Optional ByVal ParamValue49 As String = "", Optional ByVal ParamName50 As String = "", Optional ByVal ParamValue50 As String = "", Optional ByVal ParamName51 As String = "", Optional ByVal ParamValue51 As String = "", Optional ByVal ParamName52 As String = "", Optional ByVal ParamValue52 As String = "") As ArrayList
+    'Βάζουμε μέχρι 56 παραμέτρους
+    Public Function GetParamArrayList(ByVal ParamName1 As String, ByVal ParamValue1 As String, Optional ByVal ParamName2 As String = "", Optional ByVal ParamValue2 As String = "", Optional ByVal ParamName3 As String = "", Optional ByVal ParamValue3 As String = "", Optional ByVal ParamName4 As String = "", Optional ByVal ParamValue4 As String = "", Optional ByVal ParamName5 As String = "", Optional ByVal ParamValue5 As String = "", Optional ByVal ParamName6 As String = "", Optional ByVal ParamValue6 As String = "", Optional ByVal ParamName7 As String = "", Optional ByVal ParamValue7 As String = "", Optional ByVal ParamName8 As String = "", Optional ByVal ParamValue8 As String = "", Optional ByVal ParamName9 As String = "", Optional ByVal ParamValue9 As String = "", Optional ByVal ParamName10 As String = "", Optional ByVal ParamValue10 As String = "", Optional ByVal ParamName11 As String = "", Optional ByVal ParamValue11 As String = "", Optional ByVal ParamName12 As String = "", Optional ByVal ParamValue12 As String = "", Optional ByVal ParamName13 As String = "", Optional ByVal ParamValue13 As String = "", Optional ByVal ParamName14 As String = "", Optional ByVal ParamValue14 As String = "", Optional ByVal ParamName15 As String = "", Optional ByVal ParamValue15 As String = "", Optional ByVal ParamName16 As String = "", Optional ByVal ParamValue16 As String = "", Optional ByVal ParamName17 As String = "", Optional ByVal ParamValue17 As String = "", Optional ByVal ParamName18 As String = "", Optional ByVal ParamValue18 As String = "", Optional ByVal ParamName19 As String = "", Optional ByVal ParamValue19 As String = "", Optional ByVal ParamName20 As String = "", Optional ByVal ParamValue20 As String = "", Optional ByVal ParamName21 As String = "", Optional ByVal ParamValue21 As String = "", Optional ByVal ParamName22 As String = "", Optional ByVal ParamValue22 As String = "", Optional ByVal ParamName23 As String = "", Optional ByVal ParamValue23 As String = "", Optional ByVal ParamName24 As String = "", Optional ByVal ParamValue24 As String = "", Optional ByVal ParamName25 As String = "", Optional ByVal ParamValue25 As String = "", Optional ByVal ParamName26 As String = "", Optional ByVal ParamValue26 As String = "", Optional ByVal ParamName27 As String = "", Optional ByVal ParamValue27 As String = "", Optional ByVal ParamName28 As String = "", Optional ByVal ParamValue28 As String = "", Optional ByVal ParamName29 As String = "", Optional ByVal ParamValue29 As String = "", Optional ByVal ParamName30 As String = "", Optional ByVal ParamValue30 As String = "", Optional ByVal ParamName31 As String = "", Optional ByVal ParamValue31 As String = "", Optional ByVal ParamName32 As String = "", Optional ByVal ParamValue32 As String = "", Optional ByVal ParamName33 As String = "", Optional ByVal ParamValue33 As String = "", Optional ByVal ParamName34 As String = "", Optional ByVal ParamValue34 As String = "", Optional ByVal ParamName35 As String = "", Optional ByVal ParamValue35 As String = "", Optional ByVal ParamName36 As String = "", Optional ByVal ParamValue36 As String = "", Optional ByVal ParamName37 As String = "", Optional ByVal ParamValue37 As String = "", Optional ByVal ParamName38 As String = "", Optional ByVal ParamValue38 As String = "", Optional ByVal ParamName39 As String = "", Optional ByVal ParamValue39 As String = "", Optional ByVal ParamName40 As String = "", Optional ByVal ParamValue40 As String = "", Optional ByVal ParamName41 As String = "", Optional ByVal ParamValue41 As String = "", Optional ByVal ParamName42 As String = "", Optional ByVal ParamValue42 As String = "", Optional ByVal ParamName43 As String = "", Optional ByVal ParamValue43 As String = "", Optional ByVal ParamName44 As String = "", Optional ByVal ParamValue44 As String = "", Optional ByVal ParamName45 As String = "", Optional ByVal ParamValue45 As String = "", Optional ByVal ParamName46 As String = "", Optional ByVal ParamValue46 As String = "", Optional ByVal ParamName47 As String = "", Optional ByVal ParamValue47 As String = "", Optional ByVal ParamName48 As String = "", Optional ByVal ParamValue48 As String = "", Optional ByVal ParamName49 As String = "", Optional ByVal ParamValue49 As String = "", Optional ByVal ParamName50 As String = "", Optional ByVal ParamValue50 As String = "", Optional ByVal ParamName51 As String = "", Optional ByVal ParamValue51 As String = "", Optional ByVal ParamName52 As String = "", Optional ByVal ParamValue52 As String = "", Optional ByVal ParamName53 As String = "", Optional ByVal ParamValue53 As String = "", Optional ByVal ParamName54 As String = "", Optional ByVal ParamValue54 As String = "", Optional ByVal ParamName55 As String = "", Optional ByVal ParamValue55 As String = "", Optional ByVal ParamName56 As String = "", Optional ByVal ParamValue56 As String = "") As ArrayList
         ' The first pair is always added, even with an empty name. Each later pair is added only
         ' when its name is non-empty, and a skipped pair does not stop the ones after it. A named
         ' pair with an empty value is still sent as "".
@@ -648,7 +719,37 @@ Public Class mySQLServer
             PA.Add(param)
         End If
 
+        If ParamName53 <> "" Then
+            param.ParamName = ParamName53
+            param.ParamValue = ParamValue53
+            PA.Add(param)
+        End If
+
+        If ParamName54 <> "" Then
+            param.ParamName = ParamName54
+            param.ParamValue = ParamValue54
+            PA.Add(param)
+        End If
+
+        If ParamName55 <> "" Then
+            param.ParamName = ParamName55
+            param.ParamValue = ParamValue55
+            PA.Add(param)
+        End If
+
+        If ParamName56 <> "" Then
+            param.ParamName = ParamName56
+            param.ParamValue = ParamValue56
+            PA.Add(param)
+        End If
+
         Return PA
+    End Function
+    ''' <summary>
+    ''' For a statement without parameters.
+    ''' </summary>
+    Public Function GetParamArrayList() As ArrayList
+        Return New ArrayList
     End Function
 #End Region
 #Region "Insert new Record and get ID inserted"
@@ -669,9 +770,10 @@ Public Class mySQLServer
     End Function
     ''' <summary>
     ''' Runs a non-query and returns the affected row count, or with ReturnIDInserted the new
-    ''' auto-increment ID. Returns -1 on failure and 0 when the usage check fails.
+    ''' auto-increment ID. Returns -1 on failure and 0 when the usage check fails. NoRetry makes
+    ''' one attempt only.
     ''' </summary>
-    Public Function ExecuteSqlCommand(ByVal SqlStr As String, ByVal Params As ArrayList, ByRef rm As String, Optional ByVal ReturnIDInserted As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing, Optional ByVal TimeOutSeconds As Integer = -1) As Integer
+    Public Function ExecuteSqlCommand(ByVal SqlStr As String, ByVal Params As ArrayList, ByRef rm As String, Optional ByVal ReturnIDInserted As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing, Optional ByVal TimeOutSeconds As Integer = -1, Optional ByVal SuppressMsgBoxOnReturnConnection As Boolean = False, Optional ByVal NoRetry As Boolean = False) As Integer
         'Οι παράμετροι είναι ένα array list
         'Αρχικά στα SqlStr θα δίνουμε απλώς το όνομα της παραμέτρου με το @. Για παράδειγμα:
         'select * from table where Field = @Field And OtherField = @OtherField
@@ -694,7 +796,7 @@ Public Class mySQLServer
         Dim trytimeout As Integer = 2000 '2 δευτερόλεπτα αναμονή για να δοκιμάσουμε ξανά
 
         If ConnectionToUse Is Nothing Then
-            ReturnConn = Me.ReturnConnection
+            ReturnConn = Me.ReturnConnection(, SuppressMsgBoxOnReturnConnection)
         Else
             ReturnConn = ConnectionToUse
         End If
@@ -764,10 +866,10 @@ Public Class mySQLServer
                 End Try
                 ' Every other failure is retried too, a syntax error included. Retries come every
                 ' 2 seconds until 10 seconds pass, so a statement may be sent five or six times.
-                If Not success AndAlso DateDiff(DateInterval.Second, timeIn, Now()) < maxtries Then 'αν είσαι μέσα στο χρόνο
+                If Not success AndAlso Not NoRetry AndAlso DateDiff(DateInterval.Second, timeIn, Now()) < maxtries Then 'αν είσαι μέσα στο χρόνο
                     System.Threading.Thread.Sleep(trytimeout)
                 End If
-            Loop Until success OrElse DateDiff(DateInterval.Second, timeIn, Now()) >= maxtries
+            Loop Until success OrElse NoRetry OrElse DateDiff(DateInterval.Second, timeIn, Now()) >= maxtries
             If Not success Then
                 'Αν πέρασε το time diff
                 If Not TransactionToUse Is Nothing Then
@@ -1132,7 +1234,7 @@ Public Class mySQLServer
     ''' <param name="SuppressMsgBoxOnReturnConnection">True αν δεν θέλεις να εμφανίσει μήνυμα για όταν δεν μπορεί να συνδεθεί στον server</param>
     ''' <returns>τον datatable</returns>
     ''' <remarks>Αν πάει κάτι στραβά συνεχίζει να προσπαθεί μέχρι να εξαντληθούν τα tries.</remarks>
-    Public Function GetDataTable(ByVal SqlStr As String, ByVal Params As ArrayList, ByRef rm As String, Optional ByVal SuppressMsgBoxOnReturnConnection As Boolean = False, Optional ByVal TimeOutSeconds As Integer = -1, Optional ByVal IgnoreDataConstrains As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing) As DataTable
+    Public Function GetDataTable(ByVal SqlStr As String, Optional ByVal Params As ArrayList = Nothing, Optional ByRef rm As String = "", Optional ByVal SuppressMsgBoxOnReturnConnection As Boolean = False, Optional ByVal TimeOutSeconds As Integer = -1, Optional ByVal IgnoreDataConstrains As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing) As DataTable
         Dim ReturnConn As MySqlConnection
         Dim theDataTable As New DataTable
         Dim eachParam As SqlParam
@@ -1435,13 +1537,13 @@ Public Class mySQLServer
             connStr = "server=" & Me.Enc.DecryptString(Me.mySQLServerHost) & _
             ";User Id=" & Me.Enc.DecryptString(Me.dbUsers(Me.curUserToUse)) & _
             ";Password=" & Me.Enc.DecryptString(Me.dbPasswords(Me.curUserToUse)) & _
-            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;database=mylesson_athina;Ssl Mode=Required;Allow User Variables=True;Connect Timeout=30;"
+            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;database=garnero_athina;Ssl Mode=Required;Allow User Variables=True;Connect Timeout=30;"
             If Not extractFromEnc Then connStr = ""
         ElseIf Me.curmySQLServer = mySQLServers.mylessons_applications Then
             connStr = "server=" & Me.Enc.DecryptString(Me.mySQLServerHost) & _
             ";User Id=" & Me.Enc.DecryptString(Me.dbUsers(Me.curUserToUse)) & _
             ";Password=" & Me.Enc.DecryptString(Me.dbPasswords(Me.curUserToUse)) & _
-            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;Persist Security Info=True;database=mylesson_applications;Ssl Mode=Required;Connect Timeout=30;"
+            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;Persist Security Info=True;database=garnero_applications;Ssl Mode=Required;Connect Timeout=30;"
             If Not extractFromEnc Then connStr = ""
         ElseIf Me.curmySQLServer = mySQLServers.mylessons_schemas Then
             connStr = "server=" & Me.Enc.DecryptString(Me.mySQLServerHost) & _
@@ -1460,7 +1562,7 @@ Public Class mySQLServer
             connStr = "server=" & Me.Enc.DecryptString(Me.mySQLServerHost) & _
             ";User Id=" & Me.Enc.DecryptString(Me.dbUsers(Me.curUserToUse)) & _
             ";Password=" & Me.Enc.DecryptString(Me.dbPasswords(Me.curUserToUse)) & _
-            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;Persist Security Info=True;database=mylesson_sales;Ssl Mode=Required;Allow User Variables=True;Connect Timeout=30;"
+            ";Charset=utf8;convert zero datetime=True;Persist Security Info=True;Persist Security Info=True;database=garnero_sales;Ssl Mode=Required;Allow User Variables=True;Connect Timeout=30;"
             If Not extractFromEnc Then connStr = ""
         ElseIf Me.curmySQLServer = mySQLServers.mylessons_ldb Then
             connStr = "server=" & Me.Enc.DecryptString(Me.mySQLServerHost) & _
@@ -1480,7 +1582,7 @@ Public Class mySQLServer
     ''' Every method that runs SQL checks this and, on mismatch, returns 0, False, Nothing or "".
     ''' </summary>
     Private Function IsUsagePasswordOk() As Boolean
-        If Me.UsagePassword = "USAGE_PASSWORD_PLACEHOLDER" Then
+        If Me.UsagePassword = "00105105400100104<5<:04Z4<51049" Then
             Return True
         Else
             Return False
