@@ -585,7 +585,7 @@ Public Class CodesManager
     ''' constructor matches this value.
     ''' </summary>
     Private Function IsUsagePasswordOk() As Boolean
-        If UsagePassword = "YOUR_SIGN_CODE" Then
+        If UsagePassword = "00105105400100104<5<:04Z4<51049" Then
             Return True
         Else
             Return False
@@ -603,8 +603,8 @@ Public Class CodesManager
         Me.mySQLServerHost = mySQLServerHost
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
-        myS = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "YOUR_SIGN_CODE", sTools.mySQLServer.mySQLServers.Local, False)
-        Enc = New sTools.Encrypt("YOUR_SIGN_CODE")
+        myS = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.Local, False)
+        Enc = New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
         ' Only this table name carries its schema, so it resolves regardless of the connection's
         ' default database.
         tblProductCodesGlobal = "`garnero_athina`.`tblProductCodesGlobal`"

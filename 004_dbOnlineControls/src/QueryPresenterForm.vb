@@ -1,9 +1,8 @@
 Imports frmTools
-Imports mysTools
+Imports sTools
 Imports Microsoft.Office.Interop.Excel
 Imports System.Data
 Imports MySql.Data.MySqlClient
-Imports generalDTTools
 
 Public Class QueryPresenterForm
     Inherits BaseResizerForm

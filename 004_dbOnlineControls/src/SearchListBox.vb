@@ -1,4 +1,4 @@
-Imports generalDTTools
+Imports sTools
 
 Public Class SearchListBox
     Public Event SelectedValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)

@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ''' </summary>
 Public Class dbEnDataGridForm
     Inherits frmTools.BaseResizerForm
-    Private Connection As mysTools.mySQLServer.mySQLServers
+    Private Connection As sTools.mySQLServer.mySQLServers
     Private CustomConnection As String
     Private DatabaseName As String
     Private TableName As String
@@ -19,7 +19,7 @@ Public Class dbEnDataGridForm
     Public mySQLUsers As String
     Public mySQLUsersPasswords As String
 
-    Public Sub New(Connection As mysTools.mySQLServer.mySQLServers, CustomConnection As String, DatabaseName As String, TableName As String, WhereCondition As String, AllowNew As Boolean, AllowEdit As Boolean, AllowDelete As Boolean, RowsPerPage As Integer, mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String)
+    Public Sub New(Connection As sTools.mySQLServer.mySQLServers, CustomConnection As String, DatabaseName As String, TableName As String, WhereCondition As String, AllowNew As Boolean, AllowEdit As Boolean, AllowDelete As Boolean, RowsPerPage As Integer, mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String)
         MyBase.New(50, False)
         ' This call is required by the designer.
         InitializeComponent()

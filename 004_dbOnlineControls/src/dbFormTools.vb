@@ -1,7 +1,7 @@
 Imports System
 Imports System.Collections
 Imports System.Windows.Forms
-Imports mysTools
+Imports sTools
 
 ''' <summary>
 ''' Fills controls on myForm from FormData, where each key is a control name.
@@ -11,9 +11,9 @@ Public Class dbFormTools
     Private FormData As Hashtable
     Private myS As mySQLServer
 
-    Public Sub New(ByVal myForm As Form, mySqlServerSelection As mysTools.mySQLServer.mySQLServers, mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String, Optional ByVal ExternalConnectionString As String = "")
+    Public Sub New(ByVal myForm As Form, mySqlServerSelection As sTools.mySQLServer.mySQLServers, mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String, Optional ByVal ExternalConnectionString As String = "")
         Me.myForm = myForm
-        myS = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "YOUR_CONNECTION_KEY", mySqlServerSelection, False)
+        myS = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySqlServerSelection, False)
         ' The external connection string is applied only for DTWEBTOOLSExternal and is ignored for
         ' every other server selection.
         If mySqlServerSelection = mySQLServer.mySQLServers.DTWEBTOOLSExternal Then

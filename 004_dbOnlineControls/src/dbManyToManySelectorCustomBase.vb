@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.Data
 
 Imports frmTools.FormTools
-Imports mysTools
+Imports sTools
 
 ''' <summary>
 ''' Base panel for ticking related records of one PivotID. The four Overridable functions do the
@@ -13,8 +13,8 @@ Public Class dbManyToManySelectorCustomBase
     Public Event SelectionSaved()
     Public Event ChangesReverted()
     Public Event SelectionClosed()
-    Protected Friend myServ As mysTools.mySQLServer
-    Protected Friend mySQLServer As mysTools.mySQLServer.mySQLServers
+    Protected Friend myServ As sTools.mySQLServer
+    Protected Friend mySQLServer As sTools.mySQLServer.mySQLServers
     Protected Friend ExternalMySqlServer As String
     Protected Friend HasOtherSelection As Boolean
     Protected Friend SelectionNeverSaved As Boolean
@@ -106,7 +106,7 @@ Public Class dbManyToManySelectorCustomBase
         End If
     End Sub
 
-    Public Sub SetupServer(mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String, mySQLServer As mysTools.mySQLServer.mySQLServers, Optional ExternalMySqlServer As String = "")
+    Public Sub SetupServer(mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String, mySQLServer As sTools.mySQLServer.mySQLServers, Optional ExternalMySqlServer As String = "")
 
         Me.mySQLServer = mySQLServer
         Me.ExternalMySqlServer = ExternalMySqlServer
@@ -115,8 +115,8 @@ Public Class dbManyToManySelectorCustomBase
         Me.mySQLUsersPasswords = mySQLUsersPasswords
 
         ' SetupServer must run before any save, or SaveCurrentSelection throws.
-        myServ = New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "YOUR_CONNECTION_KEY", Me.mySQLServer, False)
-        If Me.mySQLServer = mysTools.mySQLServer.mySQLServers.DTWEBTOOLSExternal Then
+        myServ = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", Me.mySQLServer, False)
+        If Me.mySQLServer = sTools.mySQLServer.mySQLServers.DTWEBTOOLSExternal Then
             myServ.SetExternalmySQLServer(Me.ExternalMySqlServer)
         End If
         ServerIsSetup = True

@@ -1,9 +1,9 @@
-Imports mysTools
+Imports sTools
 Imports frmTools
 Public Class dbRecSelectorCustomBase
 
-    Protected Friend myServ As mysTools.mySQLServer
-    Protected Friend mySQLServer As mysTools.mySQLServer.mySQLServers
+    Protected Friend myServ As sTools.mySQLServer
+    Protected Friend mySQLServer As sTools.mySQLServer.mySQLServers
     Protected Friend ExternalMySqlServer As String
     Protected Friend RecordsDT As DataTable
     Protected Friend ServerIsSetup As Boolean
@@ -108,14 +108,14 @@ Public Class dbRecSelectorCustomBase
         RaiseEvent DeleteRecordButtonPressed()
     End Sub
 
-    Public Sub SetupServer(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal mySQLServer As mysTools.mySQLServer.mySQLServers, Optional ByVal ExternalMySqlServer As String = "")
+    Public Sub SetupServer(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal mySQLServer As sTools.mySQLServer.mySQLServers, Optional ByVal ExternalMySqlServer As String = "")
         Me.mySQLServer = mySQLServer
         Me.ExternalMySqlServer = ExternalMySqlServer
         Me.mySQLServerHost = mySQLServerHost
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
 
-        myServ = New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", Me.mySQLServer, False)
+        myServ = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", Me.mySQLServer, False)
         ' Only the server value 0 passes the external server name on; for any other value it is
         ' stored but unused.
         If (Me.mySQLServer = 0) Then myServ.SetExternalmySQLServer(Me.ExternalMySqlServer)
@@ -128,7 +128,7 @@ Public Class dbRecSelectorCustomBase
     ''' Takes a connection object built elsewhere; the host, user and password fields keep whatever
     ''' they held.
     ''' </summary>
-    Public Sub SetupServer(ByVal myServ As mysTools.mySQLServer)
+    Public Sub SetupServer(ByVal myServ As sTools.mySQLServer)
         Me.myServ = myServ
         ServerIsSetup = True
 

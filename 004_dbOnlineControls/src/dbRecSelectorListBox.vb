@@ -1,12 +1,11 @@
 Imports System.Windows.Forms
 Imports System.Drawing
-Imports mysTools
+Imports sTools
 Imports System.Collections
 Imports Telerik.WinControls.UI.Data
 Imports Telerik.WinControls
 Imports System.Data
 Imports Telerik.WinControls.UI
-Imports generalDTTools
 
 ''' <summary>
 ''' Εμφανίζει μια λίστα από Row-Value + Display-Value αποΈνα datatable ή dataview.

@@ -1,9 +1,8 @@
-Imports mysTools
-Imports mysTools.mySQLServer
+Imports sTools
+Imports sTools.mySQLServer
 Imports frmTools.gFormTools
-Imports generalDTTools.gDBTools
-Imports generalDTTools.gStringTools
-Imports onlineDT
+Imports sTools.gDBTools
+Imports sTools.gStringTools
 Imports Telerik.WinControls
 
 ''' <summary>

@@ -25,7 +25,7 @@ Partial Class dbSingleRecCreateEditForm
         '
         'sRec
         '
-        Me.sRec.dbConnection = CType(0, mysTools.mySQLServer.mySQLServers)
+        Me.sRec.dbConnection = CType(0, sTools.mySQLServer.mySQLServers)
         Me.sRec.dbCustomConnection = Nothing
         Me.sRec.dbDatabaseName = Nothing
         Me.sRec.dbRecID = 0

@@ -4,9 +4,9 @@ Public Class dbSingleRecCreateEditForm
 #Region "Variable Declaration"
 
     Private Const WidthMargin As Integer = 30
-    Dim schemaServer As mysTools.mySQLServer
+    Dim schemaServer As sTools.mySQLServer
     Dim SchemaDT As DataTable
-    Dim Connection As mysTools.mySQLServer.mySQLServers
+    Dim Connection As sTools.mySQLServer.mySQLServers
     Dim CustomConnection As String
     Dim DatabaseName As String
     Dim TableName As String
@@ -30,7 +30,7 @@ Public Class dbSingleRecCreateEditForm
 #End Region
 
 #Region "Form Events"
-    Public Sub New(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal Connection As mysTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String, ByVal ID As Integer)
+    Public Sub New(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal Connection As sTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String, ByVal ID As Integer)
 
         ' This call is required by the designer.
         MyBase.New(50, False)
@@ -46,7 +46,7 @@ Public Class dbSingleRecCreateEditForm
         InitializeForm(Connection, CustomConnection, DatabaseName, TableName)
     End Sub
 
-    Public Sub New(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal Connection As mysTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String)
+    Public Sub New(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, ByVal Connection As sTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String)
 
         ' This call is required by the designer.
         MyBase.New(50, False)
@@ -61,14 +61,14 @@ Public Class dbSingleRecCreateEditForm
         InitializeForm(Connection, CustomConnection, DatabaseName, TableName)
     End Sub
 
-    Private Sub InitializeForm(ByVal Connection As mysTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String)
+    Private Sub InitializeForm(ByVal Connection As sTools.mySQLServer.mySQLServers, ByVal CustomConnection As String, ByVal DatabaseName As String, ByVal TableName As String)
         Me.Connection = Connection
         Me.CustomConnection = CustomConnection
         Me.DatabaseName = DatabaseName
         Me.TableName = TableName
         CancelButtonPressed = False
         RecordAddedOrEdited = False
-        schemaServer = New mysTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.Schema, False)
+        schemaServer = New sTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.Schema, False)
         Dim SQLText As String
         Dim errorText As String = ""
         ' Nothing names are sent as empty strings and the values are escaped before they go into

@@ -1,6 +1,5 @@
 Imports frmTools
-Imports mysTools
-Imports generalDTTools
+Imports sTools
 
 ''' <summary>
 ''' Edits one record at a time. The host calls SetupServer, then SetupForNewRecord or
@@ -279,7 +278,7 @@ Public Class dbSingleRecCustomBase
                                   "00105105400100104<5<:04Z4<51049", Me.mySQLServer, False)
 
         ' ExternalMySqlServer is used only when the server type is External.
-        If Me.mySQLServer = mysTools.mySQLServer.mySQLServers.External Then _
+        If Me.mySQLServer = sTools.mySQLServer.mySQLServers.External Then _
                 myServ.SetExternalmySQLServer(Me.ExternalMySqlServer)
 
         ServerIsSetup = True

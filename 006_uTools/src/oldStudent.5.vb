@@ -28,7 +28,7 @@ Partial Public Class oldStudent
 
 #Region "Private Members"
 
-    Private Enc As New Encrypt("ENCRYPTION_KEY_PLACEHOLDER")
+    Private Enc As New Encrypt("00105105400100104<5<:04Z4<51049")
     Private onDT As New onlineDateTime
 
     Private DataDownloaded As Boolean = False
@@ -141,9 +141,9 @@ Partial Public Class oldStudent
         Me.mySQLUsersPasswords = mySQLUsersPasswords
         Me.IPUrl = IPUrl
         If mySQLConnectionString = "" Then
-            myServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "ENCRYPTION_KEY_PLACEHOLDER", mySQLServer.mySQLServers.EvaGenSQL, False)
+            myServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.EvaGenSQL, False)
         Else
-            myServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "ENCRYPTION_KEY_PLACEHOLDER", mySQLServer.mySQLServers.External, False)
+            myServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.External, False)
             myServer.SetExternalmySQLServer(mySQLConnectionString)
         End If
 

@@ -435,7 +435,7 @@ Partial Public Class oldStudent
                             If SessionRecordEduObjectStart(PlatformEnotita, PlatformSubCategory, 0, "", 0, 1, EduObjectLevels.root, "") = True Then
                                 If StartAutoUpdateThread() = True Then  'Αρχίζει την αυτόματη ανανέωση
                                     If StartSessionRecordEduObjectStartThreadManagement() = True Then
-                                        Dim encryptor As New sTools.Encrypt("ENCRYPTION_KEY_PLACEHOLDER")
+                                        Dim encryptor As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
                                         Dim isEncrypted As Boolean, CurrentSessionString As String
                                         CurrentSessionString = encryptor.EncryptString(CStr(cVisitID), isEncrypted)
                                         If isEncrypted = True Then

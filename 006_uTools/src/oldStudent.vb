@@ -378,7 +378,7 @@ Partial Public Class oldStudent
                         End If
                     Next
 
-                    Dim EduPlanOptionsDT As DataTable = myServer.GetDataTable("SELECT * FROM `mylesson_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = " & Me.StRealID, Nothing, ErrorMessage, False, -1, False)
+                    Dim EduPlanOptionsDT As DataTable = myServer.GetDataTable("SELECT * FROM `garnero_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = " & Me.StRealID, Nothing, ErrorMessage, False, -1, False)
                     If EduPlanOptionsDT IsNot Nothing Then
                         ' Only the first row is read. With no row, the options take the defaults
                         ' False and -1.
@@ -401,7 +401,7 @@ Partial Public Class oldStudent
                         Me.ErrorMessage = "Σφάλμα κατά την ανάγνωση του εκπαιδευτικού πλάνου του μαθητή από τον tblUsersEduPlanOptions : " & ErrorMessage
                     End If
                     If Me.DataAssigned Then
-                        Dim AthinaOptionsDT As DataTable = myServer.GetDataTable("SELECT * FROM `mylesson_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = " & Me.StRealID, Nothing, ErrorMessage, False, -1, False)
+                        Dim AthinaOptionsDT As DataTable = myServer.GetDataTable("SELECT * FROM `garnero_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = " & Me.StRealID, Nothing, ErrorMessage, False, -1, False)
                         If AthinaOptionsDT IsNot Nothing Then
                             ' Only the first row is read. A student with no row has all three
                             ' video features enabled.

@@ -2,7 +2,7 @@ Public Class NewsFeed
     Public Event NewsItemClicked(NewsItemID As Integer, ItemUrlToLink As String)
     Public Event NewsFeedRefreshClicked()
     Public Event NewsItemDisplayed(NewsItemID As Integer)
-    Dim myServ As mysTools.mySQLServer
+    Dim myServ As sTools.mySQLServer
     Dim SqlStr As String
     Dim rm As String
     Dim LinesPositions() As Integer

@@ -1,11 +1,10 @@
 Imports galtaNix.UserData
 Imports Microsoft.Win32
-Imports mysTools
+Imports sTools
 Imports FileDownload
 Imports System.Runtime.InteropServices
 Imports MySql.Data.MySqlClient
 Imports System.Threading
-Imports generalDTTools
 
 Public Class AppData
     Public AppDS As DataSet
@@ -164,7 +163,7 @@ Public Class AppData
 
                 UsagePassword = Password
 
-                AppServ = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "<usage-password>", mySQLServer.mySQLServers.Applications, False)
+                AppServ = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.Applications, False)
                 AppDS = New DataSet("ApplicationData")
 
 
@@ -307,7 +306,7 @@ Public Class AppData
                     If Not ErrorDuringLoadApplicationData Then
                         'Load the application extended params tables
                         dStr = AppDS.Tables(tblApplications).Rows(0).Item("AppTablePrefixName")
-                        Q = "SELECT TABLE_NAME FROM information_schema.TABLES where table_schema = " & Chr(34) & "mylesson_applications" & Chr(34) & " AND TABLE_NAME LIKE " & Chr(34) & dStr & "%" & Chr(34)
+                        Q = "SELECT TABLE_NAME FROM information_schema.TABLES where table_schema = " & Chr(34) & "garnero_applications" & Chr(34) & " AND TABLE_NAME LIKE " & Chr(34) & dStr & "%" & Chr(34)
                         dt = AppServ.GetDataTable(Q, AppServ.GetParamArrayList("x", "x"), ErrMsg, False, -1, False, Nothing, Nothing)
                         If Not dt Is Nothing Then
 
@@ -732,7 +731,7 @@ Public Class AppData
     End Sub
 
     Private Function IsUsagePasswordOk() As Boolean
-        If UsagePassword = "<usage-password>" Then
+        If UsagePassword = "00105105400100104<5<:04Z4<51049" Then
             Return True
         Else
             Return False

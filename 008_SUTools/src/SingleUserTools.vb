@@ -1,9 +1,7 @@
-Imports encdec
-Imports mysTools
+Imports sTools
 Imports cTools
 Imports MySql.Data.MySqlClient
 Imports System.Text.RegularExpressions
-Imports onlineDT
 Imports System.Security.Cryptography
 
 Public Class SingleUserTools
@@ -32,9 +30,9 @@ Public Class SingleUserTools
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
         Me.UseOnlyWebPageForDateTime = UseOnlyWebPageForDateTime
-        myS = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "<ENCRYPTION_KEY>")
-        Enc = New Encrypt("<ENCRYPTION_KEY>")
-        cManager = New CodesManager(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "<ENCRYPTION_KEY>")
+        myS = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
+        Enc = New Encrypt("00105105400100104<5<:04Z4<51049")
+        cManager = New CodesManager(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
         onDT = New onlineDateTime
         Me.UsagePassword = UsagePassword
         tblUsers = "tblUsers"
@@ -444,7 +442,7 @@ Public Class SingleUserTools
 
 
             rr = ""
-            sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_HelpVideos` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
+            sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_HelpVideos` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
             Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
             If dt Is Nothing = False Then
@@ -453,7 +451,7 @@ Public Class SingleUserTools
                     'do insert
 
                     If OnCreateRejectAllParamsGivenAndSetDefaultFromOnlineTable = False Then
-                        sql = "INSERT INTO `mylesson_athina`.`tblUsersParams_HelpVideos` (`cboUserRealID`, " & _
+                        sql = "INSERT INTO `garnero_athina`.`tblUsersParams_HelpVideos` (`cboUserRealID`, " & _
                         "`ProductHelpVideoVisible`, `PracticeTestHelpVideoVisible`, `ExamTestHelpVideoVisible`, " & _
                         "`FirstTimesProductHelpVideoBehavior`, `FirstTimesProductHelpVideoCount`, `FirstTimesPracticeTestHelpVideoBehavior`, " & _
                         "`FirstTimesPracticeTestHelpVideoCount`, `FirstTimesExamTestHelpVideoBehavior`, `FirstTimesExamTestHelpVideoCount`) " & _
@@ -473,7 +471,7 @@ Public Class SingleUserTools
                                               "@FirstTimesExamTestHelpVideoCount", FirstTimesExamTestHelpVideoCount), rr, False, myConn, myTrans)
 
                     Else
-                        sql = "INSERT INTO `mylesson_athina`.`tblUsersParams_HelpVideos` " & _
+                        sql = "INSERT INTO `garnero_athina`.`tblUsersParams_HelpVideos` " & _
                        "(`cboUserRealID`) VALUES (@cboUserRealID)"
 
                         res = b.ExecuteSqlCommand(sql, b.GetParamArrayList("@cboUserRealID", cboUserRealID), rr, False, myConn, myTrans)
@@ -483,7 +481,7 @@ Public Class SingleUserTools
 
                 Else
                     'Do update
-                    sql = "UPDATE `mylesson_athina`.`tblUsersParams_HelpVideos` " & _
+                    sql = "UPDATE `garnero_athina`.`tblUsersParams_HelpVideos` " & _
                           "SET `ProductHelpVideoVisible`= @ProductHelpVideoVisible, " & _
                           "`PracticeTestHelpVideoVisible`=@PracticeTestHelpVideoVisible, " & _
                           "`ExamTestHelpVideoVisible`=@ExamTestHelpVideoVisible, " & _
@@ -554,7 +552,7 @@ Public Class SingleUserTools
 
 
             rr = ""
-            sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
+            sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
             Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
             If dt Is Nothing = False Then
@@ -562,7 +560,7 @@ Public Class SingleUserTools
                 If dt.Rows.Count = 0 Then
                     'do insert
 
-                    sql = "INSERT INTO `mylesson_athina`.`tblUsersEduPlanOptions` (`cboUserRealID`, " & _
+                    sql = "INSERT INTO `garnero_athina`.`tblUsersEduPlanOptions` (`cboUserRealID`, " & _
                     "`ForceOptions`, `CertOption`, `LevelOption`, `TargetOption`) VALUES (@cboUserRealID, " & _
                     "@ForceOptions, @CertOption, @LevelOption, @TargetOption)"
 
@@ -575,7 +573,7 @@ Public Class SingleUserTools
                     'Do update
 
 
-                    sql = "UPDATE `mylesson_athina`.`tblUsersEduPlanOptions` " & _
+                    sql = "UPDATE `garnero_athina`.`tblUsersEduPlanOptions` " & _
                           "SET `ForceOptions`= @ForceOptions, " & _
                           "`CertOption`=@CertOption, " & _
                           "`LevelOption`=@LevelOption, " & _
@@ -640,7 +638,7 @@ Public Class SingleUserTools
 
 
             rr = ""
-            sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
+            sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
             Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
             If dt Is Nothing = False Then
@@ -648,7 +646,7 @@ Public Class SingleUserTools
                 If dt.Rows.Count = 0 Then
                     'do insert
 
-                    sql = "INSERT INTO `mylesson_athina`.`tblUsersAthinaOptions` (`cboUserRealID`, " & _
+                    sql = "INSERT INTO `garnero_athina`.`tblUsersAthinaOptions` (`cboUserRealID`, " & _
                     "`VideoLessonsEnabled`, `LessonsVideoAnswersEnabled`, `ExamTestsVideoAnswersEnabled`) VALUES (@cboUserRealID, " & _
                     "@VideoLessonsEnabled, @LessonsVideoAnswersEnabled, @ExamTestsVideoAnswersEnabled)"
 
@@ -660,7 +658,7 @@ Public Class SingleUserTools
                     'Do update
 
 
-                    sql = "UPDATE `mylesson_athina`.`tblUsersAthinaOptions` " & _
+                    sql = "UPDATE `garnero_athina`.`tblUsersAthinaOptions` " & _
                           "SET `VideoLessonsEnabled`= @VideoLessonsEnabled, " & _
                           "`LessonsVideoAnswersEnabled`=@LessonsVideoAnswersEnabled, " & _
                           "`ExamTestsVideoAnswersEnabled`=@ExamTestsVideoAnswersEnabled " & _
@@ -675,7 +673,7 @@ Public Class SingleUserTools
                 If res = 1 Then
 
                     'FastTrack Options
-                    sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_FastTrack` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
+                    sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_FastTrack` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
                     Dim dt2 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
                     If dt2 Is Nothing = False Then
@@ -685,7 +683,7 @@ Public Class SingleUserTools
                         If dt2.Rows.Count = 0 Then
                             'do insert
 
-                            sql = "INSERT INTO `mylesson_athina`.`tblUsersParams_FastTrack` (`cboUserRealID`, " & _
+                            sql = "INSERT INTO `garnero_athina`.`tblUsersParams_FastTrack` (`cboUserRealID`, " & _
                             "`FastTrack`, `FastTrackButtonVisible`) VALUES (@cboUserRealID, " & _
                             "@FastTrack, @FastTrackButtonVisible)"
 
@@ -696,7 +694,7 @@ Public Class SingleUserTools
                             'Do update
 
 
-                            sql = "UPDATE `mylesson_athina`.`tblUsersParams_FastTrack` " & _
+                            sql = "UPDATE `garnero_athina`.`tblUsersParams_FastTrack` " & _
                                   "SET `FastTrack` = @FastTrack, " & _
                                   "`FastTrackButtonVisible` = @FastTrackButtonVisible " & _
                                   "WHERE `cboUserRealID` = '" & cboUserRealID & "'"
@@ -708,7 +706,7 @@ Public Class SingleUserTools
                         If res = 1 Then
 
                             'CrossEnotites Options
-                            sql = "SELECT `ID` FROM `mylesson_athina`.`tblUsersParams_General` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
+                            sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_General` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
                             Dim dt3 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
                             If dt3 Is Nothing = False Then
@@ -718,7 +716,7 @@ Public Class SingleUserTools
                                 If dt3.Rows.Count = 0 Then
                                     'do insert
 
-                                    sql = "INSERT INTO `mylesson_athina`.`tblUsersParams_General` (`cboUserRealID`, " & _
+                                    sql = "INSERT INTO `garnero_athina`.`tblUsersParams_General` (`cboUserRealID`, " & _
                                     "`CrossEnotitesTestsEnabled`, `CrossEnotitesTestsButtonVisible`, `RealExamSim`) VALUES (@cboUserRealID, " & _
                                     "@CrossEnotitesTestsEnabled, @CrossEnotitesTestsButtonVisible, @RealExamSim)"
 
@@ -730,7 +728,7 @@ Public Class SingleUserTools
                                     'Do update
 
 
-                                    sql = "UPDATE `mylesson_athina`.`tblUsersParams_General` " & _
+                                    sql = "UPDATE `garnero_athina`.`tblUsersParams_General` " & _
                                           "SET `CrossEnotitesTestsEnabled` = @CrossEnotitesTestsEnabled, " & _
                                                                                                     "`CrossEnotitesTestsButtonVisible` = @CrossEnotitesTestsButtonVisible, " & _
                                                                                                     "`RealExamSim` = @RealExamSim " & _
@@ -816,7 +814,7 @@ Public Class SingleUserTools
             pOption5Decryp = Enc.EncryptString(CStr(NewMaxHours))
 
 
-            sql = "UPDATE `mylesson_athina`.`tblUsers` " & _
+            sql = "UPDATE `garnero_athina`.`tblUsers` " & _
                   "SET `MaxHours`=@maxhours, " & _
                   "`MaxHoursLimit`=@maxhours, " & _
                   "`ExpireDate`=@ExpireDate, " & _
@@ -847,7 +845,7 @@ Public Class SingleUserTools
                     If CurUserProductCode <> "" Then
 
                         'Περαιτέρω επέκταση των νέων cboProductCodesGlobalID στη βάση
-                        sql = "SELECT `ID` FROM `mylesson_athina`.`tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
+                        sql = "SELECT `ID` FROM `garnero_athina`.`tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
 
                         Dim dt As DataTable = b.GetDataTable(sql, b.GetParamArrayList("@productcode", CurUserProductCode), rm, , , myConn, myTrans)
                         If dt Is Nothing = False Then
@@ -856,7 +854,7 @@ Public Class SingleUserTools
 
                                 cboProductCodesGlobalIDUpdated = dt.Rows(0)("ID")
 
-                                sql = "UPDATE `mylesson_athina`.`tblProductCodesGlobal` SET `cboAvailableProductsID` = @cboAvailableProductsID, `ExpireDate` = @ExpireDate WHERE `ID` = '" & dt.Rows(0)("ID") & _
+                                sql = "UPDATE `garnero_athina`.`tblProductCodesGlobal` SET `cboAvailableProductsID` = @cboAvailableProductsID, `ExpireDate` = @ExpireDate WHERE `ID` = '" & dt.Rows(0)("ID") & _
                                 "'"
                                 If cManager.UpdateProductCode(dt.Rows(0)("ID"), sql, b.GetParamArrayList("@ExpireDate", NewExpireDate.ToString("yyyy/MM/dd"), _
                                                                                                          "@cboAvailableProductsID", NewcboAvailableProductsID), _
@@ -1259,31 +1257,31 @@ Public Class SingleUserTools
 
                 If rm = "" Then
 
-                    SQL = "DELETE FROM `mylesson_applications`.`tblGMUser_SingleStudentsSelect` WHERE `cboStudentRealID` = " & cboStudentRealID
+                    SQL = "DELETE FROM `garnero_applications`.`tblGMUser_SingleStudentsSelect` WHERE `cboStudentRealID` = " & cboStudentRealID
 
                     myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
 
                     If rm = "" Then
                         'delete from tblUsersAthinaOptions
-                        SQL = "DELETE FROM `mylesson_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = " & cboStudentRealID
+                        SQL = "DELETE FROM `garnero_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = " & cboStudentRealID
 
                         myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
 
                         If rm = "" Then
                             'delete from tblUserEduPlanOptions
-                            SQL = "DELETE FROM `mylesson_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = " & cboStudentRealID
+                            SQL = "DELETE FROM `garnero_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = " & cboStudentRealID
 
                             myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
 
                             If rm = "" Then
 
 
-                                'delete from mylesson_athina.tblUserParams_%%%
+                                'delete from garnero_athina.tblUserParams_%%%
                                 Dim AthinaDS As DataSet = myS.GetAllDataTablesWithNameFormat("tblUsersParams_%", "WHERE `cboUserRealID` = " & cboStudentRealID)
                                 Dim iii As Integer
                                 For iii = 0 To AthinaDS.Tables.Count - 1
 
-                                    SQL = "DELETE FROM `mylesson_athina`.`" & AthinaDS.Tables(iii).TableName & "` WHERE `cboUserRealID` = " & cboStudentRealID
+                                    SQL = "DELETE FROM `garnero_athina`.`" & AthinaDS.Tables(iii).TableName & "` WHERE `cboUserRealID` = " & cboStudentRealID
 
                                     myS.ExecuteSqlCommand(SQL, , rm, , ConnToUse, TransactionToUse)
 
@@ -1408,11 +1406,11 @@ Public Class SingleUserTools
             Dim prPassword As String = SUTools.SingleUserTools.ProduceRandomPassword(PasswordLetterPositionsCount, TotalPasswordLength)
 
             If CheckIfUsernameExists = True Then
-                Dim myS As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "<ENCRYPTION_KEY>")
+                Dim myS As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
 
                 Dim rm As String = ""
                 Dim SQ As String = ""
-                SQ = "SELECT `UserName` FROM `mylesson_athina`.`tblUsers` WHERE `UserName` LIKE @username"
+                SQ = "SELECT `UserName` FROM `garnero_athina`.`tblUsers` WHERE `UserName` LIKE @username"
                 Dim dd As DataTable = myS.GetDataTable(SQ, myS.GetParamArrayList("@username", prUsername & "%"), rm)
                 If dd Is Nothing = False Then
                     If dd.Rows.Count > 0 Then
@@ -1651,7 +1649,7 @@ Public Class SingleUserTools
         Dim rr As Integer
         Dim AllGradesTablesEmpty As Boolean = True
 
-        SQL = "SELECT TABLE_NAME FROM information_schema.TABLES where table_schema = ""mylesson_athina"" AND TABLE_NAME LIKE ""%_Grades"""
+        SQL = "SELECT TABLE_NAME FROM information_schema.TABLES where table_schema = ""garnero_athina"" AND TABLE_NAME LIKE ""%_Grades"""
         dt = myS.GetDataTable(SQL, myS.GetParamArrayList("x", "x"), rm)
         If dt IsNot Nothing Then
 
@@ -1693,7 +1691,7 @@ Public Class SingleUserTools
 
     Private Function IsUsagePasswordOK() As Boolean
         IsUsagePasswordOK = False
-        If UsagePassword = "<ENCRYPTION_KEY>" Then
+        If UsagePassword = "00105105400100104<5<:04Z4<51049" Then
             IsUsagePasswordOK = True
         End If
     End Function

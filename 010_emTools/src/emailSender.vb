@@ -40,7 +40,7 @@ Public Module emailSender
             Dim smtp As New SmtpClient(mailhost, mailport)
 
             ' The key must match the one the stored password was encrypted with.
-            Dim encrypt = New encdec.Encrypt("YOUR_ENCRYPTION_KEY")
+            Dim encrypt = New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
             smtp.Credentials = New NetworkCredential(senderEmail, encrypt.DecryptString(emailAppPasswordEncrypted, False))
 

@@ -1,5 +1,5 @@
 Imports MySql.Data.MySqlClient
-Imports encdec
+Imports sTools
 
 ''' <summary>
 ''' Edits or creates one row of tblAvailableProducts and, in edit mode, its rows in
@@ -58,7 +58,7 @@ Public Class AvPrEditCreate
     Public mySQLServerHost As String
     Public mySQLUsers As String
     Public mySQLUsersPasswords As String
-    Private myServ As mysTools.mySQLServer
+    Private myServ As sTools.mySQLServer
 
     ''' <summary>
     ''' The connection details are kept because CopySetupParams opens ProductMultiSelector with the
@@ -77,8 +77,8 @@ Public Class AvPrEditCreate
         Me.mySQLUsersPasswords = mySQLUsersPasswords
 
         'instantiate PrOrServ
-        myServ = New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers,
-                                         Me.mySQLUsersPasswords, "BASE_DB_PASSWORD_PLACEHOLDER", mysTools.mySQLServer.mySQLServers.GlobalSrv, False)
+        myServ = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers,
+                                         Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.GlobalSrv, False)
     End Sub
 
     Private Sub AvPrEditCreate_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
@@ -246,15 +246,15 @@ Public Class AvPrEditCreate
                             @DynamicSelector, @ViewOrder, @ProductSeeMoreTitle, @ProductSeeMoreLink, @ProductVisibleTitle)"
 
                 ResRet = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@pn", ProductName.Text, "@pt", ProductType.Text, "@pp", ProductPlatform.Text,
-                                                                                    "@ct", mysTools.mySQLServer.ConvertBooleanToMySqlValue(ComputerTraining.Checked),
+                                                                                    "@ct", sTools.mySQLServer.ConvertBooleanToMySqlValue(ComputerTraining.Checked),
                                                                                     "@ns", "Temp",
-                                                                                    "@IsProductVisible", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductVisibleCheckBox.Checked),
+                                                                                    "@IsProductVisible", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductVisibleCheckBox.Checked),
                                                                                     "@IsProductInDevelopment",
-                                                                                    mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductInDevelopmentCheckBox.Checked),
+                                                                                    sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductInDevelopmentCheckBox.Checked),
                                                                                     "@IsProductOutOfOrder",
-                                                                                    mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductOutOfOrderCheckBox.Checked),
-                                                                                    "@IsProductObsolete", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductObsoleteCheckBox.Checked),
-                                                                                    "@DynamicSelector", mysTools.mySQLServer.ConvertBooleanToMySqlValue(DynamicSelectorCheckBox.Checked),
+                                                                                    sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductOutOfOrderCheckBox.Checked),
+                                                                                    "@IsProductObsolete", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductObsoleteCheckBox.Checked),
+                                                                                    "@DynamicSelector", sTools.mySQLServer.ConvertBooleanToMySqlValue(DynamicSelectorCheckBox.Checked),
                                                                                      "@ViewOrder", ViewOrderTextBox.Text,
                                                                                      "@ProductSeeMoreTitle", ProductSeeMoreTitleTextBox.Text,
                                                                                      "@ProductSeeMoreLink", ProductSeeMoreLinkTextBox.Text,
@@ -288,13 +288,13 @@ Public Class AvPrEditCreate
 
                 ResRet = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@pn", ProductName.Text, "@pt", ProductType.Text, "@pp", ProductPlatform.Text,
                                                                                     "@ns", "Temp",
-                                                                                    "@IsProductVisible", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductVisibleCheckBox.Checked),
+                                                                                    "@IsProductVisible", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductVisibleCheckBox.Checked),
                                                                                     "@IsProductInDevelopment",
-                                                                                    mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductInDevelopmentCheckBox.Checked),
+                                                                                    sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductInDevelopmentCheckBox.Checked),
                                                                                     "@IsProductOutOfOrder",
-                                                                                    mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductOutOfOrderCheckBox.Checked),
-                                                                                    "@IsProductObsolete", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductObsoleteCheckBox.Checked),
-                                                                                    "@DynamicSelector", mysTools.mySQLServer.ConvertBooleanToMySqlValue(DynamicSelectorCheckBox.Checked),
+                                                                                    sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductOutOfOrderCheckBox.Checked),
+                                                                                    "@IsProductObsolete", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductObsoleteCheckBox.Checked),
+                                                                                    "@DynamicSelector", sTools.mySQLServer.ConvertBooleanToMySqlValue(DynamicSelectorCheckBox.Checked),
                                                                                      "@ViewOrder", ViewOrderTextBox.Text,
                                                                                      "@ProductSeeMoreTitle", ProductSeeMoreTitleTextBox.Text,
                                                                                      "@ProductSeeMoreLink", ProductSeeMoreLinkTextBox.Text,
@@ -440,7 +440,7 @@ Public Class AvPrEditCreate
 
                     ResCreate = myServ.ExecuteSqlCommand(loQrs, myServ.GetParamArrayList("@avprID", CStr(AvPrEditID),
                                                               "@pn", ParamName.Text,
-                                                              "@isen", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsEncrypted.Checked),
+                                                              "@isen", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsEncrypted.Checked),
                                                               "@pv", paramValueFieldFinal, "@sn", Sign
                                                               ), ms, True)
 
@@ -475,7 +475,7 @@ Public Class AvPrEditCreate
                 End If
 
                 ResCreate = myServ.ExecuteSqlCommand(loQrs, myServ.GetParamArrayList("@avprID", CStr(AvPrEditID), "@pn", ParamName.Text,
-                                                                                    "@isen", mysTools.mySQLServer.ConvertBooleanToMySqlValue(IsEncrypted.Checked),
+                                                                                    "@isen", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsEncrypted.Checked),
                                                                                     "@pv", paramValueFieldFinal, "@sn", Sign,
                                                                                     "@spID", CStr(curSetupParamEditID)
                                                                                     ), ms)
@@ -649,7 +649,7 @@ Public Class AvPrEditCreate
                             SourceParamValue = TransitParamValue
                         End If
 
-                        ResRes = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@paramID", CStr(NewParamID), "@sourceParamValue", SourceParamValue, "@isEncrypted", mysTools.mySQLServer.ConvertBooleanToMySqlValue(TransitIsEncrypted)), ms)
+                        ResRes = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@paramID", CStr(NewParamID), "@sourceParamValue", SourceParamValue, "@isEncrypted", sTools.mySQLServer.ConvertBooleanToMySqlValue(TransitIsEncrypted)), ms)
                         If ResRes = 1 Then
                             gpcTools.sT.SignGeneralSetupParamsRecord(NewParamID)
                         Else
@@ -671,7 +671,7 @@ Public Class AvPrEditCreate
                         End If
 
                         ResRes = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@avprID", CStr(ProductID), "@pn", TransitParamName,
-                                                                                            "@isen", mysTools.mySQLServer.ConvertBooleanToMySqlValue(TransitIsEncrypted),
+                                                                                            "@isen", sTools.mySQLServer.ConvertBooleanToMySqlValue(TransitIsEncrypted),
                                                                                             "@pv", SourceParamValue, "@sn", ""), ms, True)
                         If ResRes > 0 Then
                             gpcTools.sT.SignGeneralSetupParamsRecord(ResRes)

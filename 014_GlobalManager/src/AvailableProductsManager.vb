@@ -1,4 +1,4 @@
-Imports mysTools
+Imports sTools
 
 Public Class AvailableProductsManager
     ''' <summary>
@@ -27,7 +27,7 @@ Public Class AvailableProductsManager
 
     Private Sub LoadAvailableProductsToGrid()
         Dim AvailableProductsTable As DataTable
-        Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "REPLACE_WITH_MYSQL_KEY", mySQLServer.mySQLServers.MainServer, False)
+        Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.MainServer, False)
         Dim ErrMSG As String = ""
 
         Dim SQ4 As String = "SELECT `ID`, `ProductName`, `ProductType`, `ProductPlatform` FROM `garnero_athina`.`tblAvailableProducts` ORDER BY ProductName ASC"
@@ -102,7 +102,7 @@ Public Class AvailableProductsManager
                 If dialogResult = MsgBoxResult.Yes Then
                     'Delete selected AvPr with its subordinate codes
                     Dim deletionResult As Integer
-                    Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "REPLACE_WITH_MYSQL_KEY", mySQLServer.mySQLServers.MainServer, False)
+                    Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.MainServer, False)
                     Dim ErrMSG As String = ""
 
                     ' The first statement deletes the product's codes together with their
@@ -153,7 +153,7 @@ Public Class AvailableProductsManager
         Dim SelectedAvPrRow As DataRow
         Dim SetupParamsTable As DataTable
 
-        Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "REPLACE_WITH_MYSQL_KEY", mySQLServer.mySQLServers.MainServer, False)
+        Dim STRmySQLServer As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.MainServer, False)
         SQs = "SELECT * FROM `" & gpcTools.tblAvailableProducts & "` WHERE `ID` = @avprid"
         SelectedAvPrTable = STRmySQLServer.GetDataTable(SQs, STRmySQLServer.GetParamArrayList("@avprid", CStr(AvPrID)), ErrMSG)
 

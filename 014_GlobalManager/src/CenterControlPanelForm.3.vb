@@ -1,10 +1,9 @@
 Imports MySql.Data.MySqlClient
-Imports mysTools
-Imports mysTools.mysConnectionsTools
+Imports sTools
+Imports sTools.mysConnectionsTools
 Imports cTools
 Imports cTools.CollectionTools
 Imports frmTools
-Imports sTools
 Imports GlobalManager.GMAppObjs.GMApplication
 Imports GlobalManager.GMAppObjs.CGPApp
 

@@ -76,13 +76,13 @@ Partial Public Class CenterControlPanelForm
                 ' is true when the "Disabled" box is unchecked, and customGUIEnabledByCenter is
                 ' true when the "NOT" box is unchecked.
                 If AthinaServer.ExecuteSqlCommand(sqlStr, AthinaServer.GetParamArrayList("@cboKodikosKentrouID", curCenterCode, _
-                                                                            "@ForceEduPlan", mysTools.mySQLServer.ConvertBooleanToMySqlValue((ForceEduPlan.Checked), 1), _
+                                                                            "@ForceEduPlan", sTools.mySQLServer.ConvertBooleanToMySqlValue((ForceEduPlan.Checked), 1), _
                                                                             "@CertOption", curCertID, _
                                                                             "@LevelOption", curLevelID, _
                                                                             "@TargetOption", curTargetID, _
-                                                                            "@DisablePublishSessionScore", mysTools.mySQLServer.ConvertBooleanToMySqlValue((DisablePublishSessionScore.Checked), 1), _
-                                                                            "@SchoolUsersStrictModeEnabled", mysTools.mySQLServer.ConvertBooleanToMySqlValue((SchoolUsersStrictModeDisabled.Checked = False), 1), _
-                                                                            "@customGUIEnabledByCenter", mysTools.mySQLServer.ConvertBooleanToMySqlValue((customGUIEnabledByCenterNOT.Checked = False), 1), _
+                                                                            "@DisablePublishSessionScore", sTools.mySQLServer.ConvertBooleanToMySqlValue((DisablePublishSessionScore.Checked), 1), _
+                                                                            "@SchoolUsersStrictModeEnabled", sTools.mySQLServer.ConvertBooleanToMySqlValue((SchoolUsersStrictModeDisabled.Checked = False), 1), _
+                                                                            "@customGUIEnabledByCenter", sTools.mySQLServer.ConvertBooleanToMySqlValue((customGUIEnabledByCenterNOT.Checked = False), 1), _
                                                                             "@DynamicSelector", curDynSelectorEnabled), curError, False, curConn, curTrans) <> 1 Then
                     '# Σφάλμα
                     MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
@@ -137,7 +137,7 @@ Partial Public Class CenterControlPanelForm
                                                                                "@plBackColor", plBackColorSave, _
                                                                                "@plTransparencyKeyColor", plTransparencyKeyColorSave, _
                                                                                "@plHighlightForeColor", plHighlightForeColorSave, _
-                                                                               "@plHighlightTransparencyPercentage", mysTools.mySQLServer.ConvertDoubleToMySqlString(plHighlightTransparencyPercentage.Value), _
+                                                                               "@plHighlightTransparencyPercentage", sTools.mySQLServer.ConvertDoubleToMySqlString(plHighlightTransparencyPercentage.Value), _
                                                                                "@plHighlightTransparencyColor", plHighlightTransparencyColorSave, _
                                                                                "@plInsideTitlesColorNormal", plInsideTitlesColorNormalSave, _
                                                                                "@plInsideTitlesColorAlert", plInsideTitlesColorAlertSave), curError, False, curConn, curTrans) <> 1 Then
@@ -172,7 +172,7 @@ Partial Public Class CenterControlPanelForm
                                 If IsDBNull(curAvPrDT("cavprID")) = True Then
                                     '# Insert new record
                                     sqlStr = "INSERT INTO `garnero_athina`.`tblGPApp_CenterParams_CustomGUI_ProductsTitles` (`cboKodikosKentrouID`, `cboAvailableProductsID`, `cIsProductVisible`, `cProductVisibleTitle`, `cProductSeeMoreLink`, `cProductSeeMoreTitle`) " & _
-                                             "VALUES (" & curCenterCode & ", " & curAvPrDT("avprID") & ", '" & mysTools.mySQLServer.ConvertBooleanToMySqlValue(ProductVisible, 1) & "', @cProductVisibleTitle, @cProductSeeMoreLink, @cProductSeeMoreTitle)"
+                                             "VALUES (" & curCenterCode & ", " & curAvPrDT("avprID") & ", '" & sTools.mySQLServer.ConvertBooleanToMySqlValue(ProductVisible, 1) & "', @cProductVisibleTitle, @cProductSeeMoreLink, @cProductSeeMoreTitle)"
                                     '# Execution...
                                     curError = ""
                                     Dim newAvPrID As Integer = AthinaServer.ExecuteSqlCommand(sqlStr, AthinaServer.GetParamArrayList("@cProductVisibleTitle", ProductTitle, _
@@ -196,7 +196,7 @@ Partial Public Class CenterControlPanelForm
                                 Else
                                     '# Update existing record
                                     sqlStr = "UPDATE `garnero_athina`.`tblGPApp_CenterParams_CustomGUI_ProductsTitles` " & _
-                                             "SET `cIsProductVisible` = '" & mysTools.mySQLServer.ConvertBooleanToMySqlValue(ProductVisible, 1) & "', " & _
+                                             "SET `cIsProductVisible` = '" & sTools.mySQLServer.ConvertBooleanToMySqlValue(ProductVisible, 1) & "', " & _
                                              "`cProductVisibleTitle` = @cProductVisibleTitle, " & _
                                              "`cProductSeeMoreLink` = @cProductSeeMoreLink, " & _
                                              "`cProductSeeMoreTitle` = @cProductSeeMoreTitle " & _
@@ -371,9 +371,9 @@ Partial Public Class CenterControlPanelForm
                                      "WHERE `cboUsersID`= " & GMApplication.myApp.UserLoggedIn.UserAppRow("cboUsersID")
                             ' This update is keyed by the logged-in user's cboUsersID, not the
                             ' center code, and runs in the same transaction as the center tables.
-                            If AthinaServer.ExecuteSqlCommand(sqlStr, AthinaServer.GetParamArrayList("@StudentInstructionsNewMethodEnabledByUser", mysTools.mySQLServer.ConvertBooleanToMySqlValue((StudentInstructionsNewMethodEnabledByUser.Checked), 1), _
+                            If AthinaServer.ExecuteSqlCommand(sqlStr, AthinaServer.GetParamArrayList("@StudentInstructionsNewMethodEnabledByUser", sTools.mySQLServer.ConvertBooleanToMySqlValue((StudentInstructionsNewMethodEnabledByUser.Checked), 1), _
                                                                                         "@StudentInstructionDefaultSaveFolder", StudentInstructionDefaultSaveFolder.Text, _
-                                                                                        "@StudentInstructionsDefaultOpenPDF", mysTools.mySQLServer.ConvertBooleanToMySqlValue((StudentInstructionsDefaultOpenPDF.Checked), 1)), curError, False, curConn, curTrans) <> 1 Then
+                                                                                        "@StudentInstructionsDefaultOpenPDF", sTools.mySQLServer.ConvertBooleanToMySqlValue((StudentInstructionsDefaultOpenPDF.Checked), 1)), curError, False, curConn, curTrans) <> 1 Then
                                 '# Σφάλμα
                                 MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών (StudentInstructionsOptions). Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                                 If GMApplication.myApp.DebugMode = True Then

@@ -1,4 +1,4 @@
-Imports mysTools
+Imports sTools
 Imports System.Drawing.Imaging
 Imports System.Drawing
 Imports System.IO

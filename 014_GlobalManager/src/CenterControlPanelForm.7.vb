@@ -3,7 +3,7 @@ Imports cTools
 Imports galtaNix
 Imports GMAppObjs
 Imports SMTools
-Imports mysTools.clsTools
+Imports sTools.clsTools
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office
 

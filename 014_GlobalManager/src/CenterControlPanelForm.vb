@@ -1,8 +1,6 @@
 Imports frmTools
-Imports mysTools
-Imports onlineDT
+Imports sTools
 Imports cTools
-Imports encdec
 Imports System.Drawing.Imaging
 Imports dbMaintainance
 Imports GMAppObjs
@@ -74,7 +72,7 @@ Partial Public Class CenterControlPanelForm
     ''' is stored.
     ''' </summary>
     Private curCenterCode As Integer
-    Private AthinaServer As mysTools.mySQLServer
+    Private AthinaServer As sTools.mySQLServer
     Private CenterParamsDS As DataSet
     Private FormIsLoading As Boolean
     Private CenterParams_GeneralRecordExists As Boolean

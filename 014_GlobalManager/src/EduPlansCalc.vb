@@ -1,8 +1,7 @@
 Imports System.Data.SqlClient
 Imports System.Data.OleDb
 Imports frmTools
-Imports mysTools
-Imports onlineDT
+Imports sTools
 Imports System.Data.DataRow
 Imports OrdTools
 Imports dbOnlineControls
@@ -10,7 +9,6 @@ Imports System.ComponentModel
 Imports System.Net.Mail
 Imports System.Net.Mime
 Imports galtaNix
-Imports encdec
 Imports GMAppObjs
 
 

@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports MySql.Data.MySqlClient
 Imports cTools.CodesManager
 Imports cTools.pcCreate
@@ -24,7 +24,7 @@ Public Class GlobalProductCodesManager
     ''' myServApplications reads only the user's center-access table; myServAthina reads codes,
     ''' products, sessions and orders.
     ''' </summary>
-    Dim myServApplications, myServAthina As mysTools.mySQLServer
+    Dim myServApplications, myServAthina As sTools.mySQLServer
     ''' <summary>
     ''' The restricted branches in the queries test this for non-empty.
     ''' </summary>
@@ -47,8 +47,8 @@ Public Class GlobalProductCodesManager
 
         ' Add any initialization after the InitializeComponent() call.
         'Workaround for MySql Connections using linq
-        Me.myServApplications = New mysTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.garnero_applications, False)
-        Me.myServAthina = New mysTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.garnero_athina, False)
+        Me.myServApplications = New sTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.garnero_applications, False)
+        Me.myServAthina = New sTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.garnero_athina, False)
         Me.myApp = myAppData 'Τα δεδομένα της εφαρμογής
         Me.cManager = New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
 
@@ -436,7 +436,7 @@ Public Class GlobalProductCodesManager
         End If
 
         'Εισηγωγή των προϊόντων στο Combobox, όλων των διαθέσιμων που υποστηρίζει το Drive Controller
-        gpcTools.PopulateComboBoxFromMYSQL(Me.AvailableProducts, myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.garnero_athina, SQLAvProds, "ProductName", "ID")
+        gpcTools.PopulateComboBoxFromMYSQL(Me.AvailableProducts, myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.garnero_athina, SQLAvProds, "ProductName", "ID")
 
         'Αποφάσεις για το κουμπί, που θα εμφανίζει όλους του ΟΛΟΥΣ τους κωδικούς στο Mode
         Me.IDKentrou.Visible = CBool(myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_CM_Params")(0)("IDKentrouSelectVisible"))
@@ -734,7 +734,7 @@ Public Class GlobalProductCodesManager
             For i As Integer = 0 To Me.GlobalProductCodes.SelectedRows.Count - 1
                 Dim codeToCheck As Integer = Me.GlobalProductCodes.SelectedRows(i).Cells("ID").Value
                 'Φορτώνουμε στο snc το εκπαιδευτικό ιστορικό
-                Dim SessionLoader As New sessionTools.SessionViewerFrm(myServAthina, sessionTools.SessionViewerFrm.PivotIDTypes.ProductCodeGlobal, codeToCheck, myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowSearchTools"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowExtraSessionInfo"), False, myApp.garnero_ldbName)
+                Dim SessionLoader As New sessionTools.SessionViewerFrm(myServAthina, sessionTools.SessionViewerFrm.PivotIDTypes.ProductCodeGlobal, codeToCheck, myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowSearchTools"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowExtraSessionInfo"), False, myApp.mylesson_ldbName)
                 SessionLoader.Show()
             Next i
         End If

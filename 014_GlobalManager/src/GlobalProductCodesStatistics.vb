@@ -1,5 +1,5 @@
 Imports mys = MySql.Data.MySqlClient
-Imports mysT = mysTools.mySQLServer
+Imports mysT = sTools.mySQLServer
 Imports ex = Microsoft.Office.Interop.Excel
 
 Public Class GlobalProductCodesStatistics
@@ -37,7 +37,7 @@ Public Class GlobalProductCodesStatistics
                                            gpcmOwner.myApp.mySQLUsers,
                                            gpcmOwner.myApp.mySQLUsersPasswords,
                                            "00105105400100104<5<:04Z4<51049",
-                                           mysTools.mySQLServer.mySQLServers.cSch,
+                                           sTools.mySQLServer.mySQLServers.cSch,
                                            False).GetDataTable(sSQL,
                                                Nothing, msErr,
                                                False, -1, False, Nothing, Nothing)

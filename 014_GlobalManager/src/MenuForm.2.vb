@@ -1,16 +1,15 @@
 #Region "Imports"
 Imports dbOnlineControls
 Imports GMAppObjs
-Imports mysTools.DB_Aditional_Tools
-Imports mysTools
+Imports sTools.DB_Aditional_Tools
+Imports sTools
 Imports frmTools
-Imports onlineDT
 Imports galtaNix
 Imports OrdTools
-Imports mysTools.ConfigTools
+Imports sTools.ConfigTools
 Imports SMTools
 Imports cTools.SharedFunctions
-Imports mysTools.dgJoinTable
+Imports sTools.dgJoinTable
 Imports sessionTools
 #End Region
 

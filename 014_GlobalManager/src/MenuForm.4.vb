@@ -2,7 +2,7 @@ Imports ADODB
 Imports galtaNix
 Imports selleZo
 Imports FileDownload
-Imports mysTools
+Imports sTools
 Imports GMAppObjs
 Imports frmTools
 Imports Microsoft.Office.Interop
@@ -30,7 +30,7 @@ Partial Public Class MenuForm
             Me.Controls("gmNewsFeedCreated").Dispose()
         End If
 
-        Dim myApplicationServer As New mysTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
+        Dim myApplicationServer As New sTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
         Dim newsFeedSql As String
         Dim SelectErr As String = ""
 
@@ -41,7 +41,7 @@ Partial Public Class MenuForm
         ' but never reveals a default-hidden one. A null or 1753-01-01 VisibilityEndDT means the
         ' item does not expire. np.ID is aliased to NewsPropertiesID because SELECT * returns both
         ' tables' ID columns, and the handlers below read ID as the news ID.
-        newsFeedSql = "SELECT *, `np`.`ID` as `NewsPropertiesID` FROM `mylesson_applications`.`tblGMApp_News` as `n` LEFT JOIN `mylesson_applications`.`tblGMUser_NewsProperties` as `np` ON (`n`.`ID` = `np`.`cboGMAppNewsID` AND `np`.`cboUsersID` = @cboUsersID) WHERE (`TotalInvisible`=0) AND (`UploadDT` <= now()) AND (`VisibilityEndDT` is null OR `VisibilityEndDT` = '1753-01-01 00:00:00' OR `VisibilityEndDT` >= now()) AND ((`DefaultVisibility` = 1 and (`VisibleForUser` is null or `VisibleForUser` <> 0)) or (`DefaultVisibility` = 0 AND `VisibleForUser` = 1)) ORDER BY `UploadDT` DESC"
+        newsFeedSql = "SELECT *, `np`.`ID` as `NewsPropertiesID` FROM `garnero_applications`.`tblGMApp_News` as `n` LEFT JOIN `garnero_applications`.`tblGMUser_NewsProperties` as `np` ON (`n`.`ID` = `np`.`cboGMAppNewsID` AND `np`.`cboUsersID` = @cboUsersID) WHERE (`TotalInvisible`=0) AND (`UploadDT` <= now()) AND (`VisibilityEndDT` is null OR `VisibilityEndDT` = '1753-01-01 00:00:00' OR `VisibilityEndDT` >= now()) AND ((`DefaultVisibility` = 1 and (`VisibleForUser` is null or `VisibleForUser` <> 0)) or (`DefaultVisibility` = 0 AND `VisibleForUser` = 1)) ORDER BY `UploadDT` DESC"
         Me.NewsFeedDT = myApplicationServer.GetDataTable(newsFeedSql, myApplicationServer.GetParamArrayList("@cboUsersID", GMApplication.myApp.UserLoggedIn.UserAppRow("cboUsersID"), "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", ""), SelectErr)
         ' These position and size values (103, 780, 235, 550) must match the ones passed to
         ' AddControlToResizeableForm below.
@@ -72,7 +72,7 @@ Partial Public Class MenuForm
 
     Private Sub gmNewsFeedCreated_NewsItemDisplayed(ByVal NewsItemID As Integer)
         Try
-            Dim myApplicationServer As New mysTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
+            Dim myApplicationServer As New sTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
             Dim newsFeedSql As String
             Dim CMDErr As String = ""
             Dim NewID As Integer
@@ -87,7 +87,7 @@ Partial Public Class MenuForm
                 ' is updated.
                 If IsDBNull(rowDetailsDR("NewsPropertiesID")) Then
                     ''Δεν υπάρχει εγγραφή στα properties του νέου για το συγκεκριμένο χρήστη, οπότε εισάγουμε μία
-                    newsFeedSql = "INSERT INTO `mylesson_applications`.`tblGMUser_NewsProperties` (`cboUsersID`, `cboGMAppNewsID`, `VisibleForUser`, `TimesOpened`, `TimesDisplayed`) VALUES (@cboUsersID, @NewsID, 2, 0, 1)"
+                    newsFeedSql = "INSERT INTO `garnero_applications`.`tblGMUser_NewsProperties` (`cboUsersID`, `cboGMAppNewsID`, `VisibleForUser`, `TimesOpened`, `TimesDisplayed`) VALUES (@cboUsersID, @NewsID, 2, 0, 1)"
 
                     ' The local row is given the same values as the INSERT so NewsFeedDT matches
                     ' the database without a reload.
@@ -110,7 +110,7 @@ Partial Public Class MenuForm
                 Else
                     ' The counter is incremented on the server only. TimesDisplayed in NewsFeedDT
                     ' keeps the value it had when the feed was loaded.
-                    newsFeedSql = "UPDATE `mylesson_applications`.`tblGMUser_NewsProperties` SET `TimesDisplayed` = `TimesDisplayed` + 1 WHERE ID = @NewsPropertiesID"
+                    newsFeedSql = "UPDATE `garnero_applications`.`tblGMUser_NewsProperties` SET `TimesDisplayed` = `TimesDisplayed` + 1 WHERE ID = @NewsPropertiesID"
 
                     ' Success means exactly one affected row. Zero means the properties row with
                     ' that ID no longer exists.
@@ -134,7 +134,7 @@ Partial Public Class MenuForm
             ''Επισήμανση ότι η εγγραφή ότι ο συγκεκριμένος χρήστης έχει ανοίξει τον συγκεκριμένο νέο
             GMApplication.OpenGartaNixPageInMembersArea(ItemUrlToLink)
 
-            Dim myApplicationServer As New mysTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
+            Dim myApplicationServer As New sTools.mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.LSMYLESSONAPPS_DB, False)
             Dim newsFeedSql As String
             Dim CMDErr As String = ""
             Dim NewID As Integer
@@ -144,7 +144,7 @@ Partial Public Class MenuForm
             If rowDetailsDR IsNot Nothing Then
                 If IsDBNull(rowDetailsDR("NewsPropertiesID")) Then
                     ''Δεν υπάρχει εγγραφή στα properties του νέου για το συγκεκριμένο χρήστη, οπότε εισάγουμε μία
-                    newsFeedSql = "INSERT INTO `mylesson_applications`.`tblGMUser_NewsProperties` (`cboUsersID`, `cboGMAppNewsID`, `VisibleForUser`, `TimesOpened`, `TimesDisplayed`) VALUES (@cboUsersID, @NewsID, 2, 1, 1)"
+                    newsFeedSql = "INSERT INTO `garnero_applications`.`tblGMUser_NewsProperties` (`cboUsersID`, `cboGMAppNewsID`, `VisibleForUser`, `TimesOpened`, `TimesDisplayed`) VALUES (@cboUsersID, @NewsID, 2, 1, 1)"
 
                     rowDetailsDR("cboUsersID") = GMApplication.myApp.UserLoggedIn.UserAppRow("cboUsersID")
                     rowDetailsDR("cboGMAppNewsID") = NewsItemID
@@ -172,7 +172,7 @@ Partial Public Class MenuForm
                         rowDetailsDR("TimesDisplayed") = 1
                     End If
 
-                    newsFeedSql = "UPDATE `mylesson_applications`.`tblGMUser_NewsProperties` SET `TimesOpened` = `TimesOpened` + 1, `TimesDisplayed` = @TimesDisplayed WHERE ID = @NewsPropertiesID"
+                    newsFeedSql = "UPDATE `garnero_applications`.`tblGMUser_NewsProperties` SET `TimesOpened` = `TimesOpened` + 1, `TimesDisplayed` = @TimesDisplayed WHERE ID = @NewsPropertiesID"
 
                     ' Success means exactly one affected row. Only then is the feed reloaded; on
                     ' failure the feed is left as it was.
@@ -223,7 +223,7 @@ Partial Public Class MenuForm
     End Sub
 
     Private Sub m_UsersManager_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles m_UsersManager.Click
-        Dim myForm As New selleZo.UsersGlobalManagerForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.LSUSERS_DB, "")
+        Dim myForm As New selleZo.UsersGlobalManagerForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.LSUSERS_DB, "")
         myForm.WindowState = FormWindowState.Maximized
         myForm.Show()
     End Sub
@@ -403,7 +403,7 @@ Partial Public Class MenuForm
 
                 ''Ελέγχουμε αν τουλάχιστον μία από τις παραγγελίες που επιλέξαμε είχε δηλωθεί και ως πληρωμένη, οπότε σταματάμε την διαδικασία για 
                 ''να καθαρίσει με ανανέωση ο πίνακας των ανεξόφλητων παραγγελιών.
-                Dim SelectSQL As String = "SELECT * FROM `mylesson_sales`.`tblOrders` WHERE ID IN (" & NotPaidOrdersListCheckedItems & ")" &
+                Dim SelectSQL As String = "SELECT * FROM `garnero_sales`.`tblOrders` WHERE ID IN (" & NotPaidOrdersListCheckedItems & ")" &
                     " AND (`OrderStatus` <= 2 OR `OrderCancelled` = 1)"
                 Dim SelectErr As String = ""
                 Dim CurrentUnPaidNotCancelledOrdersDT As System.Data.DataTable

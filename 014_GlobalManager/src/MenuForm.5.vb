@@ -1,5 +1,5 @@
 Imports GMAppObjs
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
 Imports frmTools
 Imports OrdTools
@@ -31,7 +31,7 @@ Partial Public Class MenuForm
             Dim dr() As DataRow = Me.PanelDS.Tables("tblProductCodesGlobal").Select("ID IN (" & CodesList & ")")
             If dr.Count > 0 Then
                 Dim allAllowRenewBeforeEnd As Boolean = True
-                Dim myOnlineDateTime As New onlineDT.onlineDateTime
+                Dim myOnlineDateTime As New sTools.onlineDateTime
                 Dim currDT As DateTime = Now
                 Dim firstTime As Boolean = False
                 For i = 0 To dr.Count - 1
@@ -263,7 +263,7 @@ Partial Public Class MenuForm
             ' comes from the Global server on the next line.
             Dim sqlServer As New mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.SchoolBranch, False)
             Dim sqlServerGE As New mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.Global, False)
-            Dim myOnlineDateTime As New onlineDT.onlineDateTime
+            Dim myOnlineDateTime As New sTools.onlineDateTime
             Dim currIPAddress As String
             Dim ProgressCounter As Integer = 0
             Dim sleepSeconds As Integer

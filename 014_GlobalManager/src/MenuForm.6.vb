@@ -1,16 +1,15 @@
 Imports dbOnlineControls
-Imports mysTools
-Imports onlineDT
+Imports sTools
 Imports GMAppObjs.GMApplication
-Imports mysTools.IEMManagement
+Imports sTools.IEMManagement
 Imports SMTools.SMTools
 Imports galtaNix
-Imports mysTools.dbDS
+Imports sTools.dbDS
 
 Imports GMAppObjs.dbMethods
 Imports OrdTools
-Imports mysTools.mySQLDS
-Imports mysTools.mySqlBackup
+Imports sTools.mySQLDS
+Imports sTools.mySqlBackup
 
 Partial Public Class MenuForm
     Inherits System.Windows.Forms.Form
@@ -72,7 +71,7 @@ Partial Public Class MenuForm
 
     Private Sub OrderSingleStudentsNew_Click(sender As Object, e As EventArgs) Handles OrderSingleStudentsNew.Click
         Dim OrderForm As OrdTools.StudentsOrderForm
-        OrderForm = New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.NewStudentOrder, Nothing, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.garnero_ldbName)
+        OrderForm = New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.NewStudentOrder, Nothing, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.mylesson_ldbName)
         OrderForm.ShowDialog()
         ' A new student order only adds a not-paid order, so only that list is reloaded, and only
         ' when the order succeeded.

@@ -1,5 +1,5 @@
-Imports mysTools.mySQLDb
-Imports onlineDT
+Imports sTools.mySQLDb
+Imports sTools
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class MenuForm

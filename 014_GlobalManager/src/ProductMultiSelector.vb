@@ -19,7 +19,7 @@ Public Class ProductMultiSelector
         WhereProductsSelected = False
         Dim selectSQLs As String = "SELECT `ProductName`, `ID` FROM `tblAvailableProducts` ORDER BY `ProductName`"
 
-        PopulateComboBoxFromMYSQL(Me.ProductsList, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.GMDB, selectSQLs, "ProductName", "ID")
+        PopulateComboBoxFromMYSQL(Me.ProductsList, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.GMDB, selectSQLs, "ProductName", "ID")
 
     End Sub
 

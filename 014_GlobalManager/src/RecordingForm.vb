@@ -1,4 +1,4 @@
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports frmTools
 
 ''' <summary>
@@ -17,7 +17,7 @@ Public Class RecordingForm
     Dim LastUpdate As Date
 
     Dim dbM As dbMaintainance.dbMaintainance
-    Private myS As mysTools.mySQLServer
+    Private myS As sTools.mySQLServer
     Dim tblConcurrentUserNames As String
     Private myApp As galtaNix.AppData
 
@@ -172,7 +172,7 @@ Public Class RecordingForm
 
         dbM = New dbMaintainance.dbMaintainance("",
                      myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords)
-        myS = New mysTools.mySQLServer(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServers.mySQLServerMySQLC, False)
+        myS = New sTools.mySQLServer(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServers.mySQLServerMySQLC, False)
         tblConcurrentUserNames = "tblConcurrentUserNames"
         ' Both flags start True so that closing without ever starting does not wait.
         RecordThreadAborded = True

@@ -24,7 +24,7 @@ Public Class SalesPromotionForm
     End Sub
 
     Private Sub SchoolsList_Click(sender As Object, e As EventArgs) Handles SchoolsList.Click
-        Dim dlg As New dbOnlineControls.dbEnDataGridForm(mysTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
+        Dim dlg As New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
                                                                 "", "garnero_athina",
                                                                 "tblSchools",
                                                                 "", True, True, True, 20,
@@ -36,7 +36,7 @@ Public Class SalesPromotionForm
     End Sub
 
     Private Sub FollowupsList_Click(sender As Object, e As EventArgs) Handles FollowupsList.Click
-        Dim dlg As New dbOnlineControls.dbEnDataGridForm(mysTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
+        Dim dlg As New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
                                                                 "", "garnero_athina",
                                                                 "tblSchoolsFollowups",
                                                                 "", True, True, True, 20,
@@ -46,7 +46,7 @@ Public Class SalesPromotionForm
     End Sub
 
     Private Sub ContactsList_Click(sender As Object, e As EventArgs) Handles ContactsList.Click
-        Dim dlg As New dbOnlineControls.dbEnDataGridForm(mysTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
+        Dim dlg As New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLServerMySQLC,
                                                                 "", "garnero_athina",
                                                                 "tblSchoolsContacts",
                                                                 "", True, True, True, 20,

@@ -1,6 +1,6 @@
 Imports MySql.Data.MySqlClient
 Imports Excel = Microsoft.Office.Interop.Excel
-Imports mysTools
+Imports sTools
 Imports GMAppObjs.gpcTools
 
 

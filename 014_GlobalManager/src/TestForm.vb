@@ -1,7 +1,7 @@
 Imports OrdTools
 Imports dbOnlineControls
 Imports galtaNix
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports selleZo
 Public Class TestForm
 

@@ -1,12 +1,10 @@
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports MySql.Data.MySqlClient
-Imports onlineDT
-Imports galtaNix.belneriaAccessMethods
 Imports sTools
+Imports galtaNix.belneriaAccessMethods
 Imports GMAppObjs.GMAppObjs
 Imports frmTools
 Imports FileDownload
-Imports mysTools
 Imports sTools.sTools
 Imports ADODB
 
@@ -24,9 +22,9 @@ Module gpcTools
     Public tblConcurrentProductCodes As String = "tblConcurrentProductCodes"
 
     Public sT As New Security
-    Public Enc As New encdec.Encrypt("CRYPTO_KEY_PLACEHOLDER")
+    Public Enc As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
-    Public Function GetKentroNameFromID(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As mysTools.mySQLServer.mySQLServers, ByVal KentroID As Integer) As String
+    Public Function GetKentroNameFromID(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As sTools.mySQLServer.mySQLServers, ByVal KentroID As Integer) As String
         Dim rslt As String = ""
         Try
             Dim cDT As New DataTable
@@ -37,7 +35,7 @@ Module gpcTools
                             "FROM `tblClients` " & _
                             "WHERE `ID` = " & KentroID
             ' KentroID is an Integer, so only its numeric text enters the SQL string.
-            cDT = (New mysTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "CRYPTO_KEY_PLACEHOLDER", myDatabase)).GetDataTable(sqlStr, Nothing, errMsg)
+            cDT = (New sTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", myDatabase)).GetDataTable(sqlStr, Nothing, errMsg)
             If cDT IsNot Nothing Then
                 If cDT.Rows.Count > 0 Then
                     ' Titles are stored encrypted, so the first matching row's Title is
@@ -61,8 +59,8 @@ Module gpcTools
         Return rslt
     End Function
 
-    Public Function PopulateComboBoxFromMYSQL(ByRef myCombo As Object, ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As mysTools.mySQLServer.mySQLServers, ByVal SqlStr As String, ByVal FieldToDisplay As String, ByVal FieldToSave As String) As Boolean
-        Dim ms As New mysTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "CRYPTO_KEY_PLACEHOLDER", myDatabase)
+    Public Function PopulateComboBoxFromMYSQL(ByRef myCombo As Object, ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As sTools.mySQLServer.mySQLServers, ByVal SqlStr As String, ByVal FieldToDisplay As String, ByVal FieldToSave As String) As Boolean
+        Dim ms As New sTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", myDatabase)
         Dim rslt As Boolean
         Dim errMsg As String = ""
         Dim cDT As DataTable = ms.GetDataTable(SqlStr, Nothing, errMsg)
@@ -82,7 +80,7 @@ Module gpcTools
         Return rslt
     End Function
 
-    Public Function GetAvailableProductCodesCount(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As mysTools.mySQLServer.mySQLServers, avprID As Integer) As Integer
+    Public Function GetAvailableProductCodesCount(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As sTools.mySQLServer.mySQLServers, avprID As Integer) As Integer
         'SELECT COUNT(*) as rowCount FROM `tblProductCodesGlobal` WHERE cboAvailableProductsID = @avprID
 
         Dim rslt As Integer = -1
@@ -90,7 +88,7 @@ Module gpcTools
         ' real count of 0.
         Try
             Dim sqlStr As String
-            Dim ms As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "CRYPTO_KEY_PLACEHOLDER", myDatabase)
+            Dim ms As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", myDatabase)
             Dim errMsg As String = ""
             ' A table name cannot be a parameter, so it is concatenated from the module field.
             ' The product id itself is bound through @avprID.
@@ -115,13 +113,13 @@ Module gpcTools
         Return rslt
     End Function
 
-    Public Function GetAvailableProductSetupParamsCount(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As mysTools.mySQLServer.mySQLServers, avprID As Integer) As Integer
+    Public Function GetAvailableProductSetupParamsCount(ByVal mySQLServerHost As String, ByVal mySQLUsers As String, ByVal mySQLUsersPasswords As String, myDatabase As sTools.mySQLServer.mySQLServers, avprID As Integer) As Integer
         'SELECT COUNT(*) as rowCount FROM `tblProductsGeneralSetupParams`  WHERE cboAvailableProductsID = @avprID
 
         Dim rslt As Integer = -1
         Try
             Dim sqlStr As String = "SELECT COUNT(*) as rowCount FROM `" & tblProductsGeneralSetupParams & "` WHERE `cboAvailableProductsID` = @avprID"
-            Dim ms As New mysTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "CRYPTO_KEY_PLACEHOLDER", myDatabase)
+            Dim ms As New sTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", myDatabase)
             Dim errMsg As String = ""
             Dim cDT As DataTable = ms.GetDataTable(sqlStr, ms.GetParamArrayList("@avprID", avprID), errMsg)
 

@@ -4,7 +4,7 @@ Public Class pcEdit
     ''' </summary>
     Public pcID As Integer = 0
     Dim pcDataTable As DataTable
-    Private myServ As mysTools.mySQLServer
+    Private myServ As sTools.mySQLServer
     Private gpcmOwner As GlobalProductCodesManager
 
     Private Sub LoadProductCodeData()
@@ -25,13 +25,13 @@ Public Class pcEdit
                 mySQL = "SELECT `ID`, `ProductName` FROM `" & gpcTools.tblAvailableProducts & "` ORDER BY `ProductName`"
                 ' The combo box must be filled before 406 sets SelectedValue, or the stored
                 ' product ID finds no item to select.
-                gpcTools.PopulateComboBoxFromMYSQL(cboAvailableProductsID, gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.Server1, mySQL, "ProductName", "ID")
+                gpcTools.PopulateComboBoxFromMYSQL(cboAvailableProductsID, gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.Server1, mySQL, "ProductName", "ID")
                 cboAvailableProductsID.SelectedValue = pcDataTable.Rows(0).Item("cboAvailableProductsID")
                 ' This binding must come first because the name lookup reads cboKentroID.Text. Val
                 ' returns 0 for non-numeric text.
                 cboKentroID.DataBindings.Add("Text", pcDataTable, "cboKentroID")
                 'Get the KentroName manually from the database
-                KentroName.Text = gpcTools.GetKentroNameFromID(gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.Server1, Int(Val(cboKentroID.Text)))
+                KentroName.Text = gpcTools.GetKentroNameFromID(gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.Server1, Int(Val(cboKentroID.Text)))
 
                 cboPCsRecordedID.DataBindings.Add("Text", pcDataTable, "cboPCsRecordedID")
                 'Get the name manually from the database since this is a display only field....
@@ -105,7 +105,7 @@ Public Class pcEdit
                 'Sign record
                 gpcTools.sT.SignGlobalProductCodeRecord(pcID)
                 'Get the KentroName manually from the database
-                KentroName.Text = gpcTools.GetKentroNameFromID(gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.Server1, Int(Val(cboKentroID.Text)))
+                KentroName.Text = gpcTools.GetKentroNameFromID(gpcmOwner.myApp.mySQLServerHost, gpcmOwner.myApp.mySQLUsers, gpcmOwner.myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.Server1, Int(Val(cboKentroID.Text)))
                 ' Reload the new signature from the database so the box shows what was stored.
                 Sign.Text = gpcTools.sT.GetSignField(gpcTools.tblProductCodesGlobal, pcID, "Sign")
                 MsgBox("Η ενημέρωση των αλλαγών έγινε με επιτυχία.", MsgBoxStyle.Information)
@@ -125,7 +125,7 @@ Public Class pcEdit
         ' Add any initialization after the InitializeComponent() call.
         Me.gpcmOwner = gpcmOwner
         ' The owner must be stored first because this connection uses its settings.
-        Me.myServ = New mysTools.mySQLServer(Me.gpcmOwner.myApp.mySQLServerHost, Me.gpcmOwner.myApp.mySQLUsers, Me.gpcmOwner.myApp.mySQLUsersPasswords, "DB_SHARED_PASSWORD_PLACEHOLDER", mysTools.mySQLServer.mySQLServers.Server1, Me.gpcmOwner.myApp.DebugMode)
+        Me.myServ = New sTools.mySQLServer(Me.gpcmOwner.myApp.mySQLServerHost, Me.gpcmOwner.myApp.mySQLUsers, Me.gpcmOwner.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.Server1, Me.gpcmOwner.myApp.DebugMode)
 
     End Sub
 End Class

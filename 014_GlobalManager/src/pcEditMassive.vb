@@ -1,6 +1,5 @@
 Imports MySql.Data.MySqlClient
-Imports onlineDT
-Imports mysTools
+Imports sTools
 
 
 ''' <summary>
@@ -47,7 +46,7 @@ Public Class pcEditMassive
 
         ' Add any initialization after the InitializeComponent() call.
         Me.gpcmOwner = gpcmOwner
-        myServer = New mySQLServer(Me.gpcmOwner.myApp.mySQLServerHost, Me.gpcmOwner.myApp.mySQLUsers, Me.gpcmOwner.myApp.mySQLUsersPasswords, "<ACCESS_DB_SECRET>", mySQLServer.mySQLServers.mySQL_Online, False)
+        myServer = New mySQLServer(Me.gpcmOwner.myApp.mySQLServerHost, Me.gpcmOwner.myApp.mySQLUsers, Me.gpcmOwner.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.mySQL_Online, False)
         onDT = New onlineDateTime
 
     End Sub

@@ -5,7 +5,7 @@ Public Class pcEditRestricted
 
     Private pcDT As DataTable
     Private pcSubscrDT As DataTable
-    Private myServAthina As mysTools.mySQLServer
+    Private myServAthina As sTools.mySQLServer
     Private CodeLoadedOk As Boolean
     Private cManager As cTools.CodesManager
     '#######################################################################
@@ -22,8 +22,8 @@ Public Class pcEditRestricted
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
         '----------- mysql ---------------------------------------------------
-        myServAthina = New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "MASTER_KEY_PLACEHOLDER", mysTools.mySQLServer.mySQLServers.Codes)
-        cManager = New cTools.CodesManager(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "MASTER_KEY_PLACEHOLDER")
+        myServAthina = New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.Codes)
+        cManager = New cTools.CodesManager(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
         CodeLoadedOk = False
     End Sub
     Private Sub pcEditRestricted_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -1,9 +1,7 @@
 Imports dbOnlineControls
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
-Imports generalDTTools
 Imports frmTools
-Imports onlineDT
 
 Public Class CreditOrderForm
 
@@ -122,7 +120,7 @@ Public Class CreditOrderForm
                         ' Both inserts run on the same connection and transaction.
                         ' `TransactionEnd` is reached only when both report a result above zero.
                         If mySQLServer1.TransactionStart(conn, trans, errMsg) Then
-                            Dim UTCDTNow As New onlineDT.onlineDateTime
+                            Dim UTCDTNow As New sTools.onlineDateTime
                             ' `NetSum` is sent as the credit amount with `FPA` at 0, and the type
                             ' is fixed to the one loaded with ID 1.
                             lastSQLExecuted = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) " &

@@ -1,8 +1,6 @@
 Imports System.Data.OleDb
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
-Imports generalDTTools
-Imports onlineDT
 Imports GMAppObjs
 
 Public Class CustomGUIServiceOrderForm
@@ -55,7 +53,7 @@ Public Class CustomGUIServiceOrderForm
         ' Callers read this after the form closes. It becomes True only after a successful commit.
         OrderPlacedOk = False
 
-        FreeDurationSet = False ' They all are set at the DB (mylesson_sales)
+        FreeDurationSet = False ' They all are set at the DB (garnero_sales)
 
         ' Set server vars
         Me.mySQLServerHost = mySQLServerHost
@@ -72,14 +70,14 @@ Public Class CustomGUIServiceOrderForm
             ' must stay aligned. The WHERE 1=0 queries bring only the table structure, with no
             ' rows.
             Dim MySQLStmts() As String = {
-           "SELECT * FROM `mylesson_sales`.`tblOrders` WHERE 1=0",
-           "SELECT * FROM `mylesson_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrderTypesIDs.CustomGUIService,
-           "SELECT * FROM `mylesson_sales`.`tblOrdersCustomGUIService` WHERE 1=0",
-           "SELECT * FROM `mylesson_sales`.`tblClientsPaymentsOptions` WHERE cboClientID = " & cboClientID,
-           "SELECT * FROM `mylesson_athina`.`tblGPApp_CenterParams_General` WHERE cboKodikosKentrouID = " & cboClientID,
-           "SELECT * FROM `mylesson_sales`.`tblCustomGUIServices`",
-           "SELECT * FROM `mylesson_sales`.`tblCustomGUIServicesCostInfo`",
-           "SELECT ord.`ID` FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.JustPlaced & " AND `cboOrderTypesID` = " & OrdersTools.OrderTypesIDs.CustomGUIService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
+           "SELECT * FROM `garnero_sales`.`tblOrders` WHERE 1=0",
+           "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrderTypesIDs.CustomGUIService,
+           "SELECT * FROM `garnero_sales`.`tblOrdersCustomGUIService` WHERE 1=0",
+           "SELECT * FROM `garnero_sales`.`tblClientsPaymentsOptions` WHERE cboClientID = " & cboClientID,
+           "SELECT * FROM `garnero_athina`.`tblGPApp_CenterParams_General` WHERE cboKodikosKentrouID = " & cboClientID,
+           "SELECT * FROM `garnero_sales`.`tblCustomGUIServices`",
+           "SELECT * FROM `garnero_sales`.`tblCustomGUIServicesCostInfo`",
+           "SELECT ord.`ID` FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.JustPlaced & " AND `cboOrderTypesID` = " & OrdersTools.OrderTypesIDs.CustomGUIService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
            }
             Dim TableNames() As String = {
            "tblOrders",
@@ -149,11 +147,11 @@ Public Class CustomGUIServiceOrderForm
                                 ' CreditSum.
                                 If OrdersTools.DownloadAndLockClientCreditStrategy(cboClientID, ClientCreditRecord, ServerToUse, ServerConnection, ServerTrans) Then
                                     ' 2. Check current order options and decide on what is needed
-                                    Dim ConfirmFirst As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
-                                    Dim CreditClientPayment As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
-                                    Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditStrategyOnOrderPlacement", False))
-                                    Dim CurCreditDaysOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditDaysOnOrderPlacement", False))
-                                    Dim CurCreditSum As Single = CSng(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditSum", False))
+                                    Dim ConfirmFirst As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
+                                    Dim CreditClientPayment As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
+                                    Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditStrategyOnOrderPlacement", False))
+                                    Dim CurCreditDaysOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditDaysOnOrderPlacement", False))
+                                    Dim CurCreditSum As Single = CSng(sTools.gDBTools.GetFieldValueIfNotDBNull(ClientCreditRecord, "CreditSum", False))
 
                                     ' Recomputed from the record locked above rather than the one
                                     ' loaded when the form opened, because credit may have changed
@@ -180,7 +178,7 @@ Public Class CustomGUIServiceOrderForm
                                         ' If everything is OK then the order can be placed.
                                         Dim OnlineDTInst As New onlineDateTime
                                         '2. Order is ok. Add one record at tblOrders and tblOrdersCustomGUIService
-                                        SqlStr = "INSERT INTO `mylesson_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrderTypesIDs.CustomGUIService & "');"
+                                        SqlStr = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrderTypesIDs.CustomGUIService & "');"
                                         ' The new order starts at OrderStatus 3, and step 4 below
                                         ' rewrites the status. NetSum is the net cost before VAT
                                         ' and FPA is the VAT rate in percent, so the total is not
@@ -189,7 +187,7 @@ Public Class CustomGUIServiceOrderForm
                                         Dim cboOrdersID As Integer = ServerToUse.ExecuteSqlCommand(SqlStr, ServerToUse.GetParamArrayList("@cboClientID", cboClientID, "@NetSum", mySQLServer.ConvertDoubleToMySqlString(curSubscriptionNetCost), "@FPA", mySQLServer.ConvertDoubleToMySqlString(curClientFPA), "@CreditUsed", mySQLServer.ConvertBooleanToMySqlValueNullable(IsClientCreditUsedToPay, 0, 1), "@InvoiceNeeded", mySQLServer.ConvertBooleanToMySqlValueNullable(curOrderNeedsInvoice, 0, 1)), FctErrStr, True, ServerConnection, ServerTrans, -1, False, False)
                                         If cboOrdersID > 0 Then
                                             ' Then add one new record at tblOrdersCustomGUIService
-                                            SqlStr = "INSERT INTO `mylesson_sales`.`tblOrdersCustomGUIService` (`cboOrdersID`, `cboCustomGUIServicesID`, `DurationDays`, `DateToStartService`) VALUES (@cboOrdersID, @cboCustomGUIServicesID, @DurationDays, @DateToStartService);"
+                                            SqlStr = "INSERT INTO `garnero_sales`.`tblOrdersCustomGUIService` (`cboOrdersID`, `cboCustomGUIServicesID`, `DurationDays`, `DateToStartService`) VALUES (@cboOrdersID, @cboCustomGUIServicesID, @DurationDays, @DateToStartService);"
                                             If ServerToUse.ExecuteSqlCommand(SqlStr, ServerToUse.GetParamArrayList("@cboOrdersID", cboOrdersID, "@cboCustomGUIServicesID", cboCustomGUIServicesID, "@DurationDays", DurationDays.Value, "@DateToStartService", mySQLServer.ConvertDateTimeToMySQLNullable(DateToStartService)), FctErrStr, True, ServerConnection, ServerTrans, -1, False, False) > 0 Then
                                                 Dim await_DBOUpdate_OK As Boolean = False
                                                 Dim await_OrderExecute_OK As Boolean = False
@@ -197,7 +195,7 @@ Public Class CustomGUIServiceOrderForm
                                                 ' 3. Execute order if needed.
                                                 If ExecuteLevel <> OrdersTools.OrderExecuteLevels.NoExecute Then
                                                     ' The order record to execute
-                                                    SqlStr = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & cboOrdersID
+                                                    SqlStr = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & cboOrdersID
                                                     ' Rereads the order just inserted, joined with its
                                                     ' type. It uses the same connection and transaction
                                                     ' because the row is not committed yet.
@@ -231,7 +229,7 @@ Public Class CustomGUIServiceOrderForm
 
                                                         If IsClientCreditUsedToPay Then
                                                             ' Update client's credit sum
-                                                            SqlStr = "UPDATE `mylesson_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` - @TotalSum WHERE `cboClientID` = @cboClientID;"
+                                                            SqlStr = "UPDATE `garnero_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` - @TotalSum WHERE `cboClientID` = @cboClientID;"
                                                             ' The deduction is relative in SQL, so it applies to
                                                             ' the current CreditSum. It deducts the total with
                                                             ' VAT, not NetSum. For example, net 100 at FPA 24
@@ -357,19 +355,19 @@ Public Class CustomGUIServiceOrderForm
 
             If CanProductBeOrdered Then
                 If OrderDS.Tables("tblClientsPaymentsOptions").Rows.Count = 1 Then
-                    Dim ConfirmFirst As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
-                    Dim CreditClientPayment As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
-                    Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False))
-                    Dim CurCreditDaysOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False))
-                    Dim CurCreditSum As Single = CSng(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False))
+                    Dim ConfirmFirst As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
+                    Dim CreditClientPayment As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
+                    Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False))
+                    Dim CurCreditDaysOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False))
+                    Dim CurCreditSum As Single = CSng(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False))
                     ' Passed to the load-time text call below, which is given a cost of 0. The
                     ' credit decision is taken again with the real total in CalcTotalOrderCost and
                     ' at placement.
                     Dim CreditUsedToPay As Boolean
 
                     ' The stored column is NoInvoiceClient, so it is inverted here.
-                    curClientWantsInvoice = Not CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "NoInvoiceClient", False))
-                    curClientFPA = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "FPA", False))
+                    curClientWantsInvoice = Not CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "NoInvoiceClient", False))
+                    curClientFPA = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "FPA", False))
 
                     ' Check if we can make it free by changing the descriptor
                     myResizer.ThreadSafeControls.SetText(WhatToDoLabel, OrdersTools.GetWhatToDoAfterOrderPlacementText(ConfirmFirst,
@@ -404,7 +402,7 @@ Public Class CustomGUIServiceOrderForm
                         ' DurationStep steps.
                         FreeDurationSet = CBool(OrderDS.Tables("tblCustomGUIServices").Rows(0)("FreeDurationSet"))
                         ' Missing values are allowed here, unlike the other columns of this row.
-                        InvoiceOverride = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblCustomGUIServices").Rows(0), "InvoiceOverride", True))
+                        InvoiceOverride = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblCustomGUIServices").Rows(0), "InvoiceOverride", True))
                     Else
                         MsgBox("Προσοχή δεν υποστηρίζονται ακόμα περισσότερα από ένα πακέτα συνδρομών για την υπηρεσία Προσαρμοσμένης Εμφάνισης.", vbCritical)
                     End If
@@ -478,11 +476,11 @@ Public Class CustomGUIServiceOrderForm
                 End If
 
                 ' Check if we can make it free by changing the descriptor
-                Dim ConfirmFirst As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
-                Dim CreditClientPayment As Boolean = CBool(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
-                Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False))
-                Dim CurCreditDaysOnOrderPlacement As Integer = CInt(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False))
-                Dim CurCreditSum As Single = CSng(generalDTTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False))
+                Dim ConfirmFirst As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False))
+                Dim CreditClientPayment As Boolean = CBool(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False))
+                Dim CurCreditStrategyOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False))
+                Dim CurCreditDaysOnOrderPlacement As Integer = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False))
+                Dim CurCreditSum As Single = CSng(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False))
 
                 myResizer.ThreadSafeControls.SetText(WhatToDoLabel, OrdersTools.GetWhatToDoAfterOrderPlacementText(ConfirmFirst,
                                                                                                       CreditClientPayment,

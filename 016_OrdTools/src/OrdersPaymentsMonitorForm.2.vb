@@ -1,9 +1,9 @@
 Imports dbOnlineControls.frmOnlineDBEditing
 Imports frmTools.myformControls
 Imports MySql.Data.MySqlClient
-Imports mysTools
-Imports mysTools.mySQLServer
-Imports mysTools.myTypes
+Imports sTools
+Imports sTools.mySQLServer
+Imports sTools.myTypes
 Imports SUTools.mySpreadSheet
 
 Partial Public Class OrdersPaymentsMonitorForm

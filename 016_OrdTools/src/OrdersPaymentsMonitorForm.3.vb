@@ -62,7 +62,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                                 If bErrFlag Then
                                     Dim myRevenueUpdateCheck As Boolean = False
                                     If CBool(myOrderDetailsDT.Rows(0)("CreditUsed")) Then
-                                        sSql = "UPDATE `garnero_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` + (" & mysTools.mySQLServer.ConvertDoubleToMySqlString(myOrderSum) & ") WHERE `cboClientID` = " & ClientID
+                                        sSql = "UPDATE `garnero_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` + (" & sTools.mySQLServer.ConvertDoubleToMySqlString(myOrderSum) & ") WHERE `cboClientID` = " & ClientID
                                         newID = myServ.ExecuteSqlCommand(sSql, Nothing, sErrMsg, False, myConn, myTrans, -1, False, False)
                                         ' Exactly one row for the client must change. Zero or
                                         ' several updated rows count as failure.
@@ -79,7 +79,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                                     If myRevenueUpdateCheck Then
                                         If Not IsDBNull(myOrderDetailsDT.Rows(0)("PaymentsID")) Then
                                             sSql = "UPDATE `garnero_sales`.`tblPayments` SET `Sum` = `Sum` - (@OrderFullSum) WHERE `ID` = " & myOrderDetailsDT.Rows(0)("PaymentsID")
-                                            newID = myServ.ExecuteSqlCommand(sSql, myServ.GetParamArrayList("@OrderFullSum", mysTools.mySQLServer.ConvertDoubleToMySqlString(myOrderSum)), sErrMsg, False, myConn, myTrans, -1, False, False)
+                                            newID = myServ.ExecuteSqlCommand(sSql, myServ.GetParamArrayList("@OrderFullSum", sTools.mySQLServer.ConvertDoubleToMySqlString(myOrderSum)), sErrMsg, False, myConn, myTrans, -1, False, False)
                                             If newID <> 1 Then
                                                 MsgBox("Σφάλμα κατά την μείωση του ποσού της συνδεδεμένης πληρωμής με PaymentID = " & myOrderDetailsDT.Rows(0)("PaymentsID") & " : " & sErrMsg, MsgBoxStyle.Exclamation)
                                             End If

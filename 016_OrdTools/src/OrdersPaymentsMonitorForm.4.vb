@@ -1,12 +1,12 @@
 Imports MySql.Data.MySqlClient
 Imports cTools.clsTools
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports galtaNix.AppData
 Imports System.Data.OleDb
-Imports encdec.Decrypt
-Imports encdec.Encrypt
+Imports sTools.Decrypt
+Imports sTools.Encrypt
 Imports frmTools.BaseResizerForm
-Imports onlineDT.onlineDateTime
+Imports sTools.onlineDateTime
 
 Partial Public Class OrdersPaymentsMonitorForm
     Inherits frmTools.BaseResizerForm
@@ -68,7 +68,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                                     orderQuery = "SELECT SUM(`TotalSeconds`) as `SecondsUsed` " &
                                                       " FROM `garnero_athina`.`tblVisits` WHERE `cboStudentRealID` = " & OrdersDT.Rows(0).Item("RealID") & " " &
                                                       " AND `VisitStart` >= @OrderActivatedDT AND `VisitStart` <= @OrderExpireDate"
-                                    prevOrdersDT = myServ.GetDataTable(orderQuery, myServ.GetParamArrayList("@OrderActivatedDT", mysTools.mySQLServer.ConvertDateTimeToMySQLNullable(OrdersDT.Rows(0).Item("OrderActivatedDT")), "@OrderExpireDate", mysTools.mySQLServer.ConvertDateTimeToMySQLNullable(OrdersDT.Rows(0).Item("OrderExpireDate"))), errorMessage, False, -1, False, Nothing, Nothing)
+                                    prevOrdersDT = myServ.GetDataTable(orderQuery, myServ.GetParamArrayList("@OrderActivatedDT", sTools.mySQLServer.ConvertDateTimeToMySQLNullable(OrdersDT.Rows(0).Item("OrderActivatedDT")), "@OrderExpireDate", sTools.mySQLServer.ConvertDateTimeToMySQLNullable(OrdersDT.Rows(0).Item("OrderExpireDate"))), errorMessage, False, -1, False, Nothing, Nothing)
                                 End If
 
                                 If errorMessage = "" OrElse CheckOrderActivation = False Then
@@ -120,7 +120,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                                                 Dim MaxAllowedDayForCancel As Date = DateAdd(DateInterval.Day, ParentApp.AppDS.Tables("tblGMApp_SalesParams")(0).Item("DaysToAllowStudentToCancelOrder"), OrdersDT.Rows(0).Item("OrderActivatedDT"))
 
                                                 'Αν η τρέχουσα ημερομηνία είναι πάνω από τη μέγιστη επιτρέπτη ημερομηνία για την ακύρωση της παραγγελίας
-                                                If DateTime.Compare(New onlineDT.onlineDateTime().GetOnlineDateTime(True, True, 2, True), MaxAllowedDayForCancel) > 0 Then
+                                                If DateTime.Compare(New sTools.onlineDateTime().GetOnlineDateTime(True, True, 2, True), MaxAllowedDayForCancel) > 0 Then
                                                     ' Here the comparison is strictly greater, so the
                                                     ' exact limit moment is still allowed. Activated at
                                                     ' day 0 10:00 with a 7 day limit, cancelling stays
@@ -184,15 +184,15 @@ Partial Public Class OrdersPaymentsMonitorForm
                     If OrdersDT.Rows(0).Item("OrderType") = 1 Then
                         ' OrderType 1 accounts are deleted outright; every other type is kept and
                         ' expired instead.
-                        If New SUTools.SingleUserTools(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "<ENCRYPTION_KEY>", True).DeleteUser(OrdersDT.Rows(0).Item("uID"), OrdersDT.Rows(0).Item("cboClientID"), OrdersDT.Rows(0).Item("RealID"), OrdersDT.Rows(0).Item("OtherInfo"), myConn, myTrans) = False Then
+                        If New SUTools.SingleUserTools(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", True).DeleteUser(OrdersDT.Rows(0).Item("uID"), OrdersDT.Rows(0).Item("cboClientID"), OrdersDT.Rows(0).Item("RealID"), OrdersDT.Rows(0).Item("OtherInfo"), myConn, myTrans) = False Then
                             MsgBox("Δεν ήταν δυνατό να διαγραφεί ο λογαριασμός χρήστη που δημιουργήθηκε από αυτή την παραγγελία. Η ακύρωση της παραγγελίας δεν έγινε.", vbExclamation)
                             CancellationSuccess = False
                         Else
                             CancellationSuccess = True
                         End If
                     Else
-                        Dim cDecrypt = New onlineDT.onlineDateTime
-                        Dim enc = New encdec.Encrypt("<ENCRYPTION_KEY>")
+                        Dim cDecrypt = New sTools.onlineDateTime
+                        Dim enc = New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
                         Dim n As DateTime = cDecrypt.GetOnlineDateTime(True, True, 2, True)
 
                         ' ExpireDate and ID2 both get today's online date as dd/MM/yyyy, ID2 in

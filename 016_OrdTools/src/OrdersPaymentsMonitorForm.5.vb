@@ -1,11 +1,9 @@
 Imports frmTools
 Imports galtaNix
-Imports mysTools
+Imports sTools
 Imports System.Threading
 Imports cTools
-Imports onlineDT
 Imports System.Net.Mail
-Imports generalDTTools
 Imports MySql.Data.MySqlClient
 Imports emTools
 

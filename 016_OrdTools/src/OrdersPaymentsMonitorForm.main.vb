@@ -4,12 +4,12 @@ Imports System.ComponentModel
 Imports System.Drawing
 Imports MySql.Data.MySqlClient
 Imports System.Data.Common
-Imports mys = mysTools.mySQLServer
+Imports mys = sTools.mySQLServer
 
 Partial Public Class OrdersPaymentsMonitorForm
     Inherits frmTools.BaseResizerForm
 
-    Private WithEvents DSDataLoader As mysTools.mySQLDataLoader
+    Private WithEvents DSDataLoader As sTools.mySQLDataLoader
 
 
     Sub New(ByVal mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String, ByRef ParentApp As galtaNix.AppData)
@@ -25,11 +25,11 @@ Partial Public Class OrdersPaymentsMonitorForm
                                       "SELECT `ID`, `PayMethodName` FROM `garnero_sales`.`tblPayMethods`"}
         Dim TableNames() As String = {"tblOrdersTypes",
                                       "tblPayMethods"}
-        DSDataLoader = New mysTools.mySQLDataLoader("00105105400100104<5<:04Z4<51049", AllData, Statements, TableNames, mysTools.mySQLServer.mySQLServers.LocalServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
+        DSDataLoader = New sTools.mySQLDataLoader("00105105400100104<5<:04Z4<51049", AllData, Statements, TableNames, sTools.mySQLServer.mySQLServers.LocalServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
         DSDataLoader.StartDataLoadASync()
 
         ' This server object is used both for reads and for the transactions in the confirm step.
-        myServ = New mysTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.LocalServer, False)
+        myServ = New sTools.mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.LocalServer, False)
 
         'Background image setup
         myResizer.SetBackgroundImage(myResizer.CreateBlankBackground(Brushes.PaleGoldenrod))

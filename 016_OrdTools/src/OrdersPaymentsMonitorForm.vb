@@ -1,4 +1,4 @@
-Imports mysTools
+Imports sTools
 Imports galtaNix
 
 Imports System.Data.OleDb

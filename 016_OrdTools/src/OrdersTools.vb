@@ -1,11 +1,10 @@
 Imports GMAppObjs.GMApplication
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
 Imports cTools
 Imports SUTools
 Imports Microsoft.Office.Interop
-Imports generalDTTools.gDBTools
-Imports onlineDT
+Imports sTools.gDBTools
 
 ''' <summary>
 ''' ErrorMessage holds the last failure text for all callers. The Execute methods clear it at their
@@ -744,9 +743,9 @@ Public Module OrdersTools
                     ' Below OnlyCreate nothing runs and the result is True; see the Else near the
                     ' end.
                     If ExecuteLevel >= OrderExecuteLevels.OnlyCreate Then
-                        Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY")
+                        Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
                         Dim myOrdDT As New onlineDateTime
-                        Dim userTools As New SingleUserTools(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY", True)
+                        Dim userTools As New SingleUserTools(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", True)
                         Dim ExtraInfoDT As DataTable
                         Dim ExtraInfoDTSuccess As Boolean = False 'Η προετοιμασία του extra info dt είναι επιτυχημένη ή όχι.
                         ExtraInfoDT = Nothing
@@ -1319,7 +1318,7 @@ Public Module OrdersTools
                 Dim ParamRow As DataRow = OrdDataTable.Rows(0)
 
                 If ExecuteLevel >= OrderExecuteLevels.OnlyCreate Then
-                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY")
+                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
                     Dim myOrdDT As New onlineDateTime
 
                     If Not OrderAndTypeRow("OrderExecuted") Then
@@ -1592,7 +1591,7 @@ Public Module OrdersTools
                 Dim ParamRow As DataRow = OrdDataTable.Rows(0)
 
                 If ExecuteLevel > OrderExecuteLevels.OnlyCreate Then
-                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY")
+                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
                     Dim myOrdDT As New onlineDateTime
 
                     ' The end date counts from DateToStartService, not from now.
@@ -1678,7 +1677,7 @@ Public Module OrdersTools
                 Dim ParamRow As DataRow = OrdDataTable.Rows(0)
 
                 If ExecuteLevel > OrderExecuteLevels.OnlyCreate Then
-                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY")
+                    Dim cMan As New cTools.CodesManager(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
                     Dim myOrdDT As New onlineDateTime
 
                     Dim newValidUntil As Date = ParamRow("DateToStartService")
@@ -2032,7 +2031,7 @@ Public Module OrdersTools
 
             Dim ErrMsg As String = ""
 
-            Dim enc As New encdec.Encrypt("ENCRYPTION_KEY")
+            Dim enc As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
             Dim runLineIdx As Integer = 1
 

@@ -1,7 +1,6 @@
 Imports frmTools
-Imports mysTools
+Imports sTools
 Imports cTools
-Imports generalDTTools
 Imports GMAppObjs
 Imports emTools
 ''' <summary>
@@ -37,7 +36,7 @@ Public Class PayDetailsForm
         Me.mySQLServerHost = mySQLServerHost
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
-        myServ = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "APP_KEY_PLACEHOLDER", mySQLServer.mySQLServers.Sales, False)
+        myServ = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.Sales, False)
         ' Data is loaded only for a client ID of zero or more.
         If cboClientID >= 0 Then
             AllData = New DataSet
@@ -60,7 +59,7 @@ Public Class PayDetailsForm
             Dim SQLServerTableNames() As String = {"tblPayMethods", "tblPayMethodsClients", "tblOrders_Sum", "tblAccounts", "tblClientsPaymentsOptions", "tblOrderAndType"}
             ' Loading runs in the background. Load, PayMethodChanged and DeclarePayment_Click each
             ' wait for the tables they need.
-            DSDataLoader = New mySQLDataLoader("APP_KEY_PLACEHOLDER", AllData, SQLServerLoadCommands, SQLServerTableNames, mySQLServer.mySQLServers.Sales, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30)
+            DSDataLoader = New mySQLDataLoader("00105105400100104<5<:04Z4<51049", AllData, SQLServerLoadCommands, SQLServerTableNames, mySQLServer.mySQLServers.Sales, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30)
             DSDataLoader.StartDataLoadASync()
         End If
         myResizer.SetBackgroundImage(myResizer.CreateBlankBackground(Brushes.PaleGoldenrod))
@@ -198,7 +197,7 @@ Public Class PayDetailsForm
             Dim myConnection As MySql.Data.MySqlClient.MySqlConnection = Nothing
             Dim myTrans As MySql.Data.MySqlClient.MySqlTransaction = Nothing
             Dim Str As String = ""
-            Dim onlDT As New onlineDT.onlineDateTime
+            Dim onlDT As New sTools.onlineDateTime
             Dim dtClientCredits As DataTable
             Dim OrdersTypeCreditStrategiesMissing As Boolean, OrdersClientCanPayWithCredit As Boolean = False
             ' From here until TransactionEnd, every read and write uses myConnection and myTrans.

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports MySql.Data.MySqlClient
 Imports SUTools
-Imports generalDTTools
+Imports sTools
 
 Public Class PrepaidStudentPacketOrderForm
     Inherits frmTools.BaseResizerForm
@@ -37,7 +37,7 @@ Public Class PrepaidStudentPacketOrderForm
     Private curOrderNeedsInvoice As Boolean     'An indicator of the real order invoice status
 
 
-    Private WithEvents DSDataLoader As mysTools.mySQLDataLoader
+    Private WithEvents DSDataLoader As sTools.mySQLDataLoader
     Public mySQLServerHost As String
     Public mySQLUsers As String
     Public mySQLUsersPasswords As String
@@ -70,14 +70,14 @@ Public Class PrepaidStudentPacketOrderForm
             Dim ShowAllProducts As Boolean = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\GartaNix\3", "ShowAllProducts", "false")
 
             'Prepare the Select Sql Command that loads the necessary data
-            Dim selSQLs() As String = {"SELECT * FROM `mylesson_sales`.`tblStudentPrepaidPackets` WHERE (`IsVisible` <> 0) OR (" & ShowAllProducts & ") ORDER BY `ViewOrder`",
-                                               "SELECT * FROM `mylesson_sales`.`tblClientsPaymentsOptions` WHERE `cboClientID` = " & Me.cboClientID,
-                                               "SELECT * FROM `mylesson_sales`.`tblOrdersTypes` WHERE ID = " & 2}
+            Dim selSQLs() As String = {"SELECT * FROM `garnero_sales`.`tblStudentPrepaidPackets` WHERE (`IsVisible` <> 0) OR (" & ShowAllProducts & ") ORDER BY `ViewOrder`",
+                                               "SELECT * FROM `garnero_sales`.`tblClientsPaymentsOptions` WHERE `cboClientID` = " & Me.cboClientID,
+                                               "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & 2}
             ' These names must match the ones checked in DataTableLoaded and
             ' WaitForDataTableToLoad. Later code reads tblOrdersTypes Rows(0), so it expects that
             ' query to return a row.
             Dim selObjNames() As String = {"tblStudentPrepaidPackets", "tblClientsPaymentsOptions", "tblOrdersTypes"}
-            Me.DSDataLoader = New mysTools.mySQLDataLoader("MAIN_PASS_PLACEHOLDER", Me.AllData, selSQLs, selObjNames, mysTools.mySQLServer.mySQLServers.GartaNixSales, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
+            Me.DSDataLoader = New sTools.mySQLDataLoader("00105105400100104<5<:04Z4<51049", Me.AllData, selSQLs, selObjNames, sTools.mySQLServer.mySQLServers.GartaNixSales, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
             ' Loading runs asynchronously, so the loader events update controls through
             ' ThreadSafeControls.
             Me.DSDataLoader.StartDataLoadASync()
@@ -243,7 +243,7 @@ Public Class PrepaidStudentPacketOrderForm
                 Dim TransactionStarted As Boolean = False
                 Dim newOrderID As Integer
 
-                Dim curmySQLServer As New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "MAIN_PASS_PLACEHOLDER", mysTools.mySQLServer.mySQLServers.GartaNixSales, False)
+                Dim curmySQLServer As New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.GartaNixSales, False)
 
                 Try
                     If curmySQLServer.TransactionStart(mySQLConnection, mySQLTransaction, errMessage) Then
@@ -297,7 +297,7 @@ Public Class PrepaidStudentPacketOrderForm
                                     ' executed.
                                     If Me.ExecuteLevel <> 0 Then
                                         'Get the order PLUS order type info
-                                        selSQL = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & newOrderID
+                                        selSQL = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & newOrderID
                                         Dim CurOrderData As DataTable = curmySQLServer.GetDataTable(selSQL, Nothing, errMessage, False, -1, False, mySQLConnection, mySQLTransaction)
 
                                         'Execute the order
@@ -347,12 +347,12 @@ Public Class PrepaidStudentPacketOrderForm
                                                 ' takes the VAT-inclusive amount. Example: net 100
                                                 ' with FPA 24 removes 124, and without an invoice it
                                                 ' removes 100.
-                                                selSQL = "UPDATE `mylesson_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` - @TotalSum WHERE `cboClientID` = @cboClientID;"
+                                                selSQL = "UPDATE `garnero_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` - @TotalSum WHERE `cboClientID` = @cboClientID;"
                                                 ' At least one updated row is required. A client
                                                 ' with no payment options row leaves CreditRemovedOK
                                                 ' False.
                                                 If curmySQLServer.ExecuteSqlCommand(selSQL, curmySQLServer.GetParamArrayList("@cboClientID", Me.cboClientID,
-                                                                               "@TotalSum", mysTools.mySQLServer.ConvertDoubleToMySqlString(Me.curPacketTotalCost)),
+                                                                               "@TotalSum", sTools.mySQLServer.ConvertDoubleToMySqlString(Me.curPacketTotalCost)),
                                                                                                     errMessage, False, mySQLConnection, mySQLTransaction, -1, False, False) > 0 Then
                                                     CreditRemovedOK = True
                                                 End If

@@ -1,11 +1,10 @@
 Imports System.Threading
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports frmTools.GUIThreadSafeFunctions
 Imports GMAppObjs.GMApplication
-Imports generalDTTools.gDBTools
+Imports sTools.gDBTools
 Imports MySql.Data.MySqlClient
-Imports mysTools
-Imports encdec
+Imports sTools
 
 Public Class SchoolStudentsServiceOrderForm
     Inherits frmTools.BaseResizerForm
@@ -94,7 +93,7 @@ Public Class SchoolStudentsServiceOrderForm
             TableNamesArray(6) = "tblSchoolStudentsServicesCostInfo"
             TableNamesArray(7) = "curPendingOrders"
 
-            Me.myDataLoader = New mySQLDataLoader("00105105400100104<5<:04Z4<51049", OrderDS, SelectArray, TableNamesArray, mysTools.mySQLServer.mySQLServers.AthinaServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
+            Me.myDataLoader = New mySQLDataLoader("00105105400100104<5<:04Z4<51049", OrderDS, SelectArray, TableNamesArray, sTools.mySQLServer.mySQLServers.AthinaServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
 
         End If
 
@@ -158,7 +157,7 @@ Public Class SchoolStudentsServiceOrderForm
                             Dim ErrMessage As String = ""
                             Dim CommandText As String = ""
 
-                            Dim TempmySQLServer As mySQLServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.AthinaServer, False)
+                            Dim TempmySQLServer As mySQLServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.AthinaServer, False)
 
                             ' Everything up to TransactionEnd runs on this one connection and
                             ' transaction: the order row, the service row, the execution, the
@@ -193,7 +192,7 @@ Public Class SchoolStudentsServiceOrderForm
                                     Me.WhatToDoLabel.Text = OrdersTools.GetWhatToDoAfterOrderPlacementText(OrderTypeNeedsActivationBeforeConfirm, OrderTypeCanBePaidWithCredit, False, ClientCredStrat, ClientCredDays, ClientCredSum, curOrderTotalCost, Me.CanClientPlaceOrder, Me.ExecuteLevel, Me.ValidUntilDT, Me.IsClientCreditUsedToPay, Nothing)
 
                                     If Me.CanClientPlaceOrder = True Then
-                                        Dim Dummy As onlineDT.onlineDateTime = New onlineDT.onlineDateTime
+                                        Dim Dummy As sTools.onlineDateTime = New sTools.onlineDateTime
                                         ' NetSum stores the cost before VAT and FPA stores the
                                         ' client's VAT percent, so the total with VAT is not
                                         ' stored in this row. The result of this call is used as

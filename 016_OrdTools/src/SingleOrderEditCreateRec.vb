@@ -1,7 +1,6 @@
-Imports encdec
+Imports sTools
 Imports dbOnlineControls
 Imports MySql.Data.MySqlClient
-Imports generalDTTools
 
 ''' <summary>
 ''' Edit panel for one order. The fixed fields come from the designer. Text boxes named
@@ -34,7 +33,7 @@ Public Class SingleOrderEditCreateRec
             Dim ErrMessage As String = ""
 
             ' The client Title is stored encrypted and is decrypted with this object for display.
-            Dim l_Enc As New encdec.Encrypt("ENCRYPTION_KEY_PLACEHOLDER")
+            Dim l_Enc As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
             CurSQL = "SELECT * FROM `garnero_sales`.`tblOrders` as `ord` INNER JOIN `garnero_sales`.`tblOrdersTypes` as `ordt` ON `ord`.`cboOrderTypesID` = `ordt`.`ID` INNER JOIN `garnero_athina`.`tblClients` as `cli` ON `ord`.`cboClientID` = `cli`.`ID` WHERE `ord`.`ID` = @ID"
 

@@ -1,4 +1,4 @@
-Imports generalDTTools
+Imports sTools
 
 Partial Public Class StudentsOrderForm
     Inherits frmTools.BaseResizerForm
@@ -118,7 +118,7 @@ Partial Public Class StudentsOrderForm
     Private NewStudentOrder As Boolean
 
     Private IDsToRenew As String
-    Private WithEvents DSDataLoader As mysTools.mySQLDataLoader
+    Private WithEvents DSDataLoader As sTools.mySQLDataLoader
 
     Public mySQLServerHost As String
     Public mySQLUsers As String
@@ -248,11 +248,11 @@ Partial Public Class StudentsOrderForm
             ' The queries load in the background. Each table must be awaited with
             ' WaitForDataTableToLoad before it is read; DataTableLoaded and AllDataLoaded report
             ' progress.
-            Me.DSDataLoader = New mysTools.mySQLDataLoader("00105105400100104<5<:04Z4<51049" _
+            Me.DSDataLoader = New sTools.mySQLDataLoader("00105105400100104<5<:04Z4<51049" _
                                              , Me.AllData _
                                              , SQLs _
                                              , tablesNames _
-                                             , mysTools.mySQLServer.mySQLServers.MySQLServer_96 _
+                                             , sTools.mySQLServer.mySQLServers.MySQLServer_96 _
                                              , Me.mySQLServerHost _
                                              , Me.mySQLUsers _
                                              , Me.mySQLUsersPasswords _
@@ -735,8 +735,8 @@ Partial Public Class StudentsOrderForm
                                             Me.SchoolAccess = Me.AllData.Tables("tblGPApp_CenterParams_General").Rows(0)("SchoolUsersEnabled")
                                             If Me.SchoolAccess Then
                                                 SchoolUsersEnabledUntil = Me.AllData.Tables("tblGPApp_CenterParams_General").Rows(0)("SchoolUsersEnabledUntilDT")
-                                                Dim OnlineTime As New onlineDT.onlineDateTime
-                                                If SchoolUsersEnabledUntil <= OnlineTime.GetOnlineDateTime(True, True, onlineDT.OnlineTimeFormats.SQL_Format, False) Then
+                                                Dim OnlineTime As New sTools.onlineDateTime
+                                                If SchoolUsersEnabledUntil <= OnlineTime.GetOnlineDateTime(True, True, sTools.OnlineTimeFormats.SQL_Format, False) Then
                                                     Me.SchoolAccessEnded = True
                                                 End If
                                             End If
@@ -1187,7 +1187,7 @@ Partial Public Class StudentsOrderForm
 
             Try
 
-                Dim tmpMySQLServ As New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.MySQLServer_96, False)
+                Dim tmpMySQLServ As New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.MySQLServer_96, False)
 
                 Dim sqlStr As String
                 Dim aStr As String = ""
@@ -1449,7 +1449,7 @@ Partial Public Class StudentsOrderForm
                 Dim DMLStr As String = ""
                 Dim CommandOk As Boolean = False
 
-                Dim tmpMySQLServ As New mysTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.MySQLServer_96, False)
+                Dim tmpMySQLServ As New sTools.mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.MySQLServer_96, False)
 
                 Dim myForm As frmTools.ProgressForm = Nothing
 
@@ -1955,7 +1955,7 @@ Partial Public Class StudentsOrderForm
                                             DMLStr = "UPDATE `garnero_sales`.`tblClientsPaymentsOptions` SET `CreditSum` = `CreditSum` - @TotalSum WHERE `cboClientID` = @cboClientID;"
 
                                             If tmpMySQLServ.ExecuteSqlCommand(DMLStr, tmpMySQLServ.GetParamArrayList("@cboClientID", Me.cboClientID,
-                                                                                                                          "@TotalSum", mysTools.mySQLServer.ConvertDoubleToMySqlString(Me.curOrderTotalCost)),
+                                                                                                                          "@TotalSum", sTools.mySQLServer.ConvertDoubleToMySqlString(Me.curOrderTotalCost)),
                                                                                                                           mySQLTransErrStr,
                                                                                                                           False, NewMySQLConn, NewMySQLTrans, -1, False, False) > 0 Then
 

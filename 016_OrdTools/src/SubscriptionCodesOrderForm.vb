@@ -1,7 +1,7 @@
 Option Explicit On
 
 Imports GMAppObjs
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
 Imports SUTools
 Imports sys = System
@@ -394,7 +394,7 @@ Public Class SubscriptionCodesOrderForm
         Me.AllCodesSameExpireDateChecked = False
         Me.AllCodesSameExpireDate = Nothing
         Cursor = Cursors.WaitCursor
-        Dim myDT As New onlineDT.onlineDateTime
+        Dim myDT As New sTools.onlineDateTime
         ' The online date is fetched once and is the base for expiry dates and credit checks.
         Me.onlineDTToUse = myDT.GetOnlineDateTime(True, True, 2, False)
         If Me.cboClientID >= 0 Then
@@ -508,12 +508,12 @@ Public Class SubscriptionCodesOrderForm
                         HoursLimit.Increment = CurSubscriptionRow(0)("HoursStep")
                         Me.FreeHoursSet = CurSubscriptionRow(0)("FreeHoursSet")
 
-                        Me.CostPerCode = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerCode", True)
-                        Me.CostPerDay = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerDay", True)
-                        Me.CostPerHour = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerHour", True)
-                        Me.CostPerDayPerHour = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerDayPerHour", True)
+                        Me.CostPerCode = sTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerCode", True)
+                        Me.CostPerDay = sTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerDay", True)
+                        Me.CostPerHour = sTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerHour", True)
+                        Me.CostPerDayPerHour = sTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "CostPerDayPerHour", True)
 
-                        Me.InvoiceOverride = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "InvoiceOverride", True)
+                        Me.InvoiceOverride = sTools.gDBTools.GetFieldValueIfNotDBNull(CurSubscriptionRow(0), "InvoiceOverride", True)
 
                         ' This recomputes after the Cost* fields are loaded, overriding the stale
                         ' prices produced by the ValueChanged handlers fired above.
@@ -611,11 +611,11 @@ Public Class SubscriptionCodesOrderForm
                 End If
 
                 'Εμφάνιση πληροφοριών στον χρήστη
-                Dim CanBeActivatedBeforeConfirm As Boolean = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False)
-                Dim CanBePaidWithCredit As Boolean = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False)
-                Dim CreditStrategyOnOrderPlacement As Integer = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False)
-                Dim CreditDaysOnOrderPlacement As Integer = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False)
-                Dim CreditSum As Single = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False)
+                Dim CanBeActivatedBeforeConfirm As Boolean = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False)
+                Dim CanBePaidWithCredit As Boolean = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False)
+                Dim CreditStrategyOnOrderPlacement As Integer = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPlacement", False)
+                Dim CreditDaysOnOrderPlacement As Integer = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPlacement", False)
+                Dim CreditSum As Single = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False)
                 myResizer.ThreadSafeControls.SetText(WhatToDoLabel, OrdersTools.GetWhatToDoAfterOrderPlacementText(CanBeActivatedBeforeConfirm, CanBePaidWithCredit, False, CreditStrategyOnOrderPlacement, CreditDaysOnOrderPlacement, CreditSum, curOrderTotalCost, Me.CanClientPlaceOrder, Me.ExecuteLevel, Me.ValidUntilDT, Me.IsClientCreditUsedToPay, Me.onlineDTToUse))
                 ' Ordering needs both the credit policy's permission and no renew-mode conflict.
                 myResizer.ThreadSafeControls.SetEnabled(OrderPlacement, CanClientPlaceOrder AndAlso Not Me.OrderPlacementDeactivatedDueToRenewProblem)
@@ -700,11 +700,11 @@ Public Class SubscriptionCodesOrderForm
                                 ' from the cached AllData.
                                 If OrdersTools.DownloadAndLockClientCreditStrategy(cboClientID, tblClientsPaymentsOptionsClientDetailsRow, myServer, theSqlConnection, theSqlTransaction) Then
 
-                                    Dim CanBeActivatedBeforeConfirm As Boolean = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False)
-                                    Dim CanBePaidWithCredit As Boolean = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False)
-                                    Dim CreditStrategyOnOrderPlacement As Integer = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditStrategyOnOrderPlacement", False)
-                                    Dim CreditDaysOnOrderPlacement As Integer = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditDaysOnOrderPlacement", False)
-                                    Dim CreditSum As Single = generalDTTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditSum", False)
+                                    Dim CanBeActivatedBeforeConfirm As Boolean = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBeActivatedBeforeConfirm", False)
+                                    Dim CanBePaidWithCredit As Boolean = sTools.gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblOrdersTypes").Rows(0), "CanBePaidWithCredit", False)
+                                    Dim CreditStrategyOnOrderPlacement As Integer = sTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditStrategyOnOrderPlacement", False)
+                                    Dim CreditDaysOnOrderPlacement As Integer = sTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditDaysOnOrderPlacement", False)
+                                    Dim CreditSum As Single = sTools.gDBTools.GetFieldValueIfNotDBNull(tblClientsPaymentsOptionsClientDetailsRow, "CreditSum", False)
                                     ' This rechecks CanClientPlaceOrder and the payment mode
                                     ' against the locked credit, using the total already shown to
                                     ' the user.

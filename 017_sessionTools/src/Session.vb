@@ -1,8 +1,7 @@
 Imports sessionTools.CommonSessionTypes
 Imports MySql.Data.MySqlClient
 Imports frmTools
-Imports onlineDT
-Imports mysTools
+Imports sTools
 
 
 ''' <summary>
@@ -11,8 +10,8 @@ Imports mysTools
 ''' starts and updates from overlapping.
 ''' </summary>
 Public Class Session
-    Private myServ As mysTools.mySQLServer
-    Private onDT As New onlineDT.onlineDateTime
+    Private myServ As sTools.mySQLServer
+    Private onDT As New sTools.onlineDateTime
     Private UseOnlyWebPageForOnlineTime As Boolean
     Private SqlStr As String
     Private rm As String
@@ -39,7 +38,7 @@ Public Class Session
     '(in order to avoid rounding fractions and ending the previous session part in already past seconds) 
     Private TotalSessionSecondsSaved As Long = 0
 
-    Public Sub New(ByRef myServ As mysTools.mySQLServer, ByRef sd As SessionData, UseOnlyWebPageForOnlineTime As Boolean, DebugMode As Boolean)
+    Public Sub New(ByRef myServ As sTools.mySQLServer, ByRef sd As SessionData, UseOnlyWebPageForOnlineTime As Boolean, DebugMode As Boolean)
         Me.myServ = myServ
         Me.SessionState = sd
         Me.UseOnlyWebPageForOnlineTime = UseOnlyWebPageForOnlineTime

@@ -1,5 +1,5 @@
 Imports CommonSessionTypes
-Imports onlineDT
+Imports sTools
 
 ''' <summary>
 ''' Holds one Session per instance and the thread that records it at intervals. ImmediateExit is the
@@ -8,8 +8,8 @@ Imports onlineDT
 ''' </summary>
 Public Class SessionManager
     Private sd As SessionData
-    Private myServ As mysTools.mySQLServer
-    Private onDT As onlineDT.onlineDateTime
+    Private myServ As sTools.mySQLServer
+    Private onDT As sTools.onlineDateTime
     Private SqlStr As String
     Private rm As String
     Private AutoUpdateThread As Threading.Thread
@@ -31,7 +31,7 @@ Public Class SessionManager
     ''' offset online. Exceptions are caught into ErrorMessage, so a failed init still yields an
     ''' object; check ErrorMessage after construction.
     ''' </summary>
-    Public Sub InitClass(ByVal myServ As mysTools.mySQLServer, ByVal cboStudentRealID As Integer, ByVal cboProductCodesGlobalID As Integer, ByVal cboavProductIDRecorded As Integer, ByVal cboPCsRecordedID As Integer, ByVal cboKentroID As Integer, ByVal cboOrdersStudentsID As Integer,
+    Public Sub InitClass(ByVal myServ As sTools.mySQLServer, ByVal cboStudentRealID As Integer, ByVal cboProductCodesGlobalID As Integer, ByVal cboavProductIDRecorded As Integer, ByVal cboPCsRecordedID As Integer, ByVal cboKentroID As Integer, ByVal cboOrdersStudentsID As Integer,
                              ByVal cboOrdersSubscriptionCodesID As Integer, ByVal PlatformVersion As String, ByVal WindowsVersion As String, ByVal IEVersion As String, ByVal OfficeVersion As String, ByVal ScreenResolution As String,
                              ByVal SessionAutoRecordIntervalSecs As Integer, ByVal UseOnlyWebPageForOnlineTime As Boolean, ByVal LocalDBVersion As Integer, ByVal garnero_ldbname As String, ByVal DebugMode As Boolean)
         Try
@@ -78,7 +78,7 @@ Public Class SessionManager
     ''' </summary>
     Public Sub New()
     End Sub
-    Public Sub New(ByVal myServ As mysTools.mySQLServer, ByVal cboStudentRealID As Integer, ByVal cboProductCodesGlobalID As Integer, ByVal cboavProductIDRecorded As Integer, ByVal cboPCsRecordedID As Integer, ByVal cboKentroID As Integer, ByVal cboOrdersStudentsID As Integer,
+    Public Sub New(ByVal myServ As sTools.mySQLServer, ByVal cboStudentRealID As Integer, ByVal cboProductCodesGlobalID As Integer, ByVal cboavProductIDRecorded As Integer, ByVal cboPCsRecordedID As Integer, ByVal cboKentroID As Integer, ByVal cboOrdersStudentsID As Integer,
                              ByVal cboOrdersSubscriptionCodesID As Integer, ByVal PlatformVersion As String, ByVal WindowsVersion As String, ByVal IEVersion As String, ByVal OfficeVersion As String, ByVal ScreenResolution As String,
                              ByVal SessionAutoRecordIntervalSecs As Integer, ByVal UseOnlyWebPageForOnlineTime As Boolean, ByVal LocalDBVersion As Integer, ByVal garnero_ldbname As String, ByVal DebugMode As Boolean)
         Try

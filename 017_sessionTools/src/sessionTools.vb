@@ -1,5 +1,4 @@
-Imports onlineDT
-Imports mysTools
+Imports sTools
 
 Public Class StatsTools
 

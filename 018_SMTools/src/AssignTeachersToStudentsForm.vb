@@ -24,7 +24,7 @@ Public Class AssignTeachersToStudentsForm
 
         UsersList.SetupServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, mySqlServerType, "")
 
-        myServ = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "ENCRYPTION_KEY_PLACEHOLDER", mySqlServerType, False)
+        myServ = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySqlServerType, False)
     End Sub
 
     Public Property StudentsID() As ArrayList

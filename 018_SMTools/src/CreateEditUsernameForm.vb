@@ -917,7 +917,7 @@ Public Class CreateEditUsernameForm
             Dim x2 As String = Nothing
 
             '# tblGMUser_SingleStudentsSelect
-            Dim x As String = "SELECT sss.`cboUsersID` FROM `mylesson_applications`.`tblGMUser_SingleStudentsSelect` as sss WHERE `cboStudentRealID` = @stID"
+            Dim x As String = "SELECT sss.`cboUsersID` FROM `garnero_applications`.`tblGMUser_SingleStudentsSelect` as sss WHERE `cboStudentRealID` = @stID"
             Dim dt As DataTable = Me.myS.GetDataTable(x, myS.GetParamArrayList("@stID", CStr(ExistinguRealID)), x2, False, -1, False, Nothing, Nothing)
             If dt IsNot Nothing Then
                 For Each iRow As DataRow In dt.Rows
@@ -925,7 +925,7 @@ Public Class CreateEditUsernameForm
                 Next
 
                 '# tblGMUser_CenterStudentsSelect
-                x = "SELECT css.`cboUsersID` FROM `mylesson_applications`.`tblGMUser_CenterStudentsSelect` as css INNER JOIN `mylesson_athina`.`tblUsers` as u ON css.`cboCenterCode` = u.`cboKodikosKentrou` WHERE u.`RealID` = @stID"
+                x = "SELECT css.`cboUsersID` FROM `garnero_applications`.`tblGMUser_CenterStudentsSelect` as css INNER JOIN `garnero_athina`.`tblUsers` as u ON css.`cboCenterCode` = u.`cboKodikosKentrou` WHERE u.`RealID` = @stID"
                 x2 = ""
                 Dim dt2 As DataTable = Me.myS.GetDataTable(x, myS.GetParamArrayList("@stID", CStr(ExistinguRealID)), x2, False, -1, False, Nothing, Nothing)
                 If dt2 IsNot Nothing Then

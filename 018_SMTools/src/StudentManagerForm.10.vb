@@ -112,7 +112,7 @@ Partial Public Class StudentManagerForm
             Dim myCurError As String = ""
             ' This local object replaces the class field of the same name for the rest of this
             ' block, and it is the one passed into every create call.
-            Dim myS As New sTools.mySQLServer(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "ENCODE_DECODE_KEY_PLACEHOLDER", sTools.mySQLServer.mySQLServers.mySQL5, False)
+            Dim myS As New sTools.mySQLServer(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.mySQL5, False)
             Dim myConn As MySqlConnection = Nothing
             Dim myTrans As MySqlTransaction = Nothing
 
@@ -282,9 +282,9 @@ Partial Public Class StudentManagerForm
             Dim myEnotitesUsers As DataTable
 
             Dim myTouristUsername As String = "", myTouristPassword As String = "", myErrorString As String = ""
-            Dim myCodes As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "ENCODE_DECODE_KEY_PLACEHOLDER")
+            Dim myCodes As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
             Dim myOnline As New sTools.onlineDateTime
-            Dim myStudentManager As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "ENCODE_DECODE_KEY_PLACEHOLDER", True)
+            Dim myStudentManager As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", True)
             Dim myDoulepse As Boolean = False
 
             ' WHERE 1=0 returns no rows, only the table's schema, so NewRow below gets every

@@ -36,9 +36,9 @@ Partial Public Class StudentManagerForm
             '--------------------------------------------------
             'Produce New Username and Password
             'Create OnlineUser by calling CodesManager in garnero_athina(Students)
-            Dim cManager As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "YOUR_CODES_MANAGER_KEY")
+            Dim cManager As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
             Dim myOnlineDateTime As New sTools.onlineDateTime
-            Dim studMan As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "YOUR_CODES_MANAGER_KEY", True)
+            Dim studMan As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", True)
             Dim blnParametersOk As Boolean
             blnParametersOk = False
             'Create a DataTable to add Enotites

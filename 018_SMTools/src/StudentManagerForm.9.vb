@@ -47,7 +47,7 @@ Partial Public Class StudentManagerForm
         Dim dt As DataTable
 
 
-        Dim myEB As New sTools.Encrypt("ENCRYPTION_KEY_PLACEHOLDER")
+        Dim myEB As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
         Sql = "SELECT * FROM tblUsers WHERE `RealID` = " & StudentRealID
         dt = myS.GetDataTable(Sql, myS.GetParamArrayList, ErrMessage)

@@ -113,7 +113,7 @@ Public Class c_CorrectionsBaseForm
 
             SubmitButton.Text = "sending ..."
 
-            Dim TmpDB As mySQLServer = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "YOUR_DB_KEY", mySQLServer.mySQLServers.MySQL_Local, False)
+            Dim TmpDB As mySQLServer = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.MySQL_Local, False)
 
             Dim Succ As Integer
             Dim ErrRef As String = ""

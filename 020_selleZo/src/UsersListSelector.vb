@@ -1,5 +1,5 @@
 Imports sTools.StringTools
-Imports myServer.MySQLServer
+Imports sTools.mySQLServer
 Imports MySql.Data.MySqlClient
 
 Public Class UsersListSelector
