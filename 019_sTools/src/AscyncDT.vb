@@ -266,7 +266,7 @@ Public Class AscyncDT
                             If CurrentColumn.DataType Is GetType(String) Then
                                 RowToInsert.Item(CurrentColumn.ColumnName) = ""
                             ElseIf CurrentColumn.DataType Is GetType(Boolean) Then
-                                RowToInsert.Item(CurrentColumn.ColumnName) = "0"
+                                RowToInsert.Item(CurrentColumn.ColumnName) = False
                             ElseIf CurrentColumn.DataType Is GetType(Date) Then
                                 RowToInsert.Item(CurrentColumn.ColumnName) = "2010-01-01 00:00:01"
                             Else

@@ -1133,6 +1133,8 @@ Public Class mySQLServer
                 Else
                     Me.ErrorMessage = "GetAllDataTablesWithNameFormat : Error getting the tables names with format " & TablesNamesFormat & " (" & rm & ")"
                 End If
+                ' The connection that the per-table queries shared is closed before returning.
+                connectionToUse.Close()
             Else
                 Me.ErrorMessage = "GetAllDataTablesWithNameFormat : Error opening the connection to mySQL server : " & Me.ErrorMessage
             End If
@@ -1169,6 +1171,8 @@ Public Class mySQLServer
                         Exit For
                     End If
                 Next
+                ' The connection that the per-table queries shared is closed before returning.
+                connectionToUse.Close()
             Else
                 Me.ErrorMessage = "GetAllDataTablesWithNames : Error opening the connection to mySQL server : " & Me.ErrorMessage
             End If
@@ -1216,6 +1220,8 @@ Public Class mySQLServer
                         End If
                     End Try
                 Next
+                ' The connection that the per-table queries shared is closed before returning.
+                connectionToUse.Close()
             Else
                 Me.ErrorMessage = "GetAllDataTablesWithmySQLStatements : Error opening the connection to mySQL server : " & Me.ErrorMessage
             End If
