@@ -2,7 +2,7 @@ Imports System.Drawing
 Imports System.Windows.Forms
 Imports Microsoft.VisualBasic
 
-Module FormTools
+Public Module FormTools
     ''' <summary>
     ''' Returns an unattached balloon tooltip. The caller must call SetToolTip on it. AutoPopDelay
     ''' 30000 ms keeps the balloon up for 30 seconds, and InitialDelay 500 ms is the hover time
@@ -17,8 +17,7 @@ Module FormTools
             .ShowAlways = True,
             .AutoPopDelay = 30000,
             .InitialDelay = 500,
-            .ReshowDelay = 100,
-            .IsBalloon = True
+            .ReshowDelay = 100
         }
     End Function
 
@@ -35,8 +34,7 @@ Module FormTools
             .ShowAlways = True,
             .AutoPopDelay = 30000,
             .InitialDelay = 500,
-            .ReshowDelay = 100,
-            .IsBalloon = True
+            .ReshowDelay = 100
         }
         myToolTip.SetToolTip(myControl, Caption)
     End Sub

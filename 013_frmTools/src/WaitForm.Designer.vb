@@ -73,7 +73,7 @@ Partial Class WaitForm
 
     End Sub
 
-    Friend WithEvents LabelText As Label
+    Public WithEvents LabelText As Label
     Friend WithEvents myTimer As Timer
     Friend WithEvents myProgress As ProgressBar
 End Class
