@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Web
 Imports System.Runtime.InteropServices
 Imports System.Security.Authentication
-Imports onlineDT
+Imports sTools
 
 <Global.Microsoft.VisualBasic.ComClass("27F7152C-813B-4d6d-934E-E3496332E9CA", "96E7F256-EF14-487f-A921-A617B5E7784E", "65C9A527-E6B1-48db-8569-C751FED6A90D")>
 Public Class FtpFileDownloader
@@ -13,11 +13,17 @@ Public Class FtpFileDownloader
         ReplaceLocalFileAlways = 1
         ReplaceLocalFileIfOlder = 2
         DoNotReplaceLocalFileIfExists = 3
+        ' Other names that callers use.
+        AlwaysDownload = ReplaceLocalFileAlways
+        DownloadAlways = ReplaceLocalFileAlways
+        Synchronous = ReplaceLocalFileAlways
     End Enum
     Public Enum UploadMethods
         ReplaceOnlineFileAlways = 1
         ReplaceOnlineFileIfOlder = 2
         DoNotReplaceOnlineFileIfExists = 3
+        ' Another name that callers use.
+        File = ReplaceOnlineFileAlways
     End Enum
     Public Const ClassId As String = "27F7152C-813B-4d6d-934E-E3496332E9CA"
     Public Const InterfaceId As String = "96E7F256-EF14-487f-A921-A617B5E7784E"
@@ -476,7 +482,7 @@ Public Class FtpFileDownloader
                     BooleanToReturn = True
                 End If
             ElseIf CheckOnlineIfNeeded = True Then
-                If GetFTPFileSize(remoteFilePath & "/" & remoteFileName) > 0 Then
+                If GetFTPFileSize(Host & remoteFilePath & "/" & remoteFileName) > 0 Then
                     BooleanToReturn = True
                 End If
             End If
@@ -1981,7 +1987,7 @@ Public Class FtpFileDownloader
                                             End Try
                                             If DateConvertSuccess = False Then
                                                 Try
-                                                    Dim MyCultureDT As New Globalization.CultureInfo("el-GR")
+                                                    Dim MyCultureDT As New System.Globalization.CultureInfo("el-GR")
                                                     LocalDirListDateTimeDT = Convert.ToDateTime(LocalDirListDateTime, MyCultureDT)
                                                 Catch ex As Exception
                                                     LocalDirListDateTimeDT = Now().AddYears(-1)

@@ -16,6 +16,10 @@ Public Class HttpDownloader
         FileExists = 1
         FileDoesNotExist = 2
         NotSure = 3
+        ' Other names that callers use.
+        DoNotKnow = NotSure
+        Unknown = NotSure
+        DownloadNotSuccessful = FileDoesNotExist
     End Enum
 
     Public Enum DownloadMethods

@@ -4,12 +4,12 @@ Imports System.Runtime.InteropServices
 Imports System.Reflection
 Imports System.Net.Configuration
 
+Namespace Global.sTools
 ''' <summary>
 ''' Get online date.<br/>
 ''' Date and time getting using either the NTP protocol or a web page, no references needed.
 ''' </summary>
 ''' <remarks></remarks>
-<Guid("58BAF313-B04A-4870-BC9C-8C9DBF16AD7E")>
 <ComClass(onlineDateTime.ClassId, onlineDateTime.InterfaceId, onlineDateTime.EventsId)>
 Public Class onlineDateTime
 
@@ -476,3 +476,4 @@ Public Class onlineDateTime
 
 
 End Class
+End Namespace
