@@ -8,7 +8,7 @@ Public Module GeneralTools
         Dim RegistryKeyTool As Microsoft.Win32.RegistryKey
         Dim OfficeActualVersion As String = ""
         Try
-            OfficeActualVersion = officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+            OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             ' Only the part before the first "|" is used. Example: "15.0|x" gives "15.0".
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             If OfficeVersion = "2007" Then
@@ -36,7 +36,7 @@ Public Module GeneralTools
     Public Sub OnlineContentDisable(OfficeVersion As String)
         Dim OfficeActualVersion As String = ""
         Try
-            OfficeActualVersion = officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+            OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             If OfficeVersion = "2007" Then
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\12.0\Common\Internet\", "UseOnlineContent", Val(1), RegistryValueKind.DWord)
@@ -56,7 +56,7 @@ Public Module GeneralTools
         Dim OnlineContent As String = "Not Found"
         Dim OfficeActualVersion As String = ""
         Try
-            OfficeActualVersion = officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+            OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             If OfficeVersion = "2007" Then
                 ' The DWord read here is assigned to a String, so a stored 2 compares as "2".
@@ -87,7 +87,7 @@ Public Module GeneralTools
         Dim OnlineContent As String = "Not Found"
         Dim OfficeActualVersion As String = ""
         Try
-            OfficeActualVersion = officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+            OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             ' ProgramRegKey is relative to HKEY_CURRENT_USER. A stored value here means the Office
             ' setting was already saved and not yet restored.
@@ -127,7 +127,7 @@ Public Module GeneralTools
         Dim RegistryKeyTool As Microsoft.Win32.RegistryKey
         Dim OfficeActualVersion As String = ""
         Try
-            OfficeActualVersion = officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+            OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             ProgramOnlineContent = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\All", "UseOnlineContent", "Not Found")
             If ProgramOnlineContent = "Not Found" Then

@@ -378,7 +378,7 @@ Partial Public Class OutlookTools
             ' The result of GetOfficeVersion is not assigned here. OfficeVersion stays empty for
             ' the rest of this routine.
             If OfficeVersion = "" Then
-                officeUI.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
+                WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             End If
 
             ErrStep = "1"

@@ -2,7 +2,6 @@ Imports SHDOCVW
 Imports CheckersLS
 Imports System.Printing
 Imports System.Management
-Imports OfficeTools
 
 ''' <summary>
 ''' Every public member traps its own exceptions, shows a modal message box and returns a sentinel
@@ -638,9 +637,9 @@ Public Module GeneralWindowsTools
         If OSVer(0) = 1 Then
             If OSVer(2) = 0 Then
                 retVal = "Windows 95"
-            ElseIf OSVer(2) = 0 Then
+            ElseIf OSVer(2) = 10 Then
                 retVal = "Windows 98"
-            ElseIf OSVer(2) = 0 Then
+            ElseIf OSVer(2) = 90 Then
                 retVal = "Windows Millennium"
             End If
         ElseIf OSVer(0) = 2 Then
@@ -675,9 +674,125 @@ Public Module GeneralWindowsTools
         Return retVal
     End Function
 
-    Public Function GetOfficeVersion(Optional ByVal LookInRegKeyPathFirst As String = "Software\GartaNix", Optional ByVal RegValueToCheck As String = "OfficeVersion", Optional ByVal ReturnVersionNumberInRegistry As Boolean = True, Optional ByVal PredefinedOfficeVersionEnabled As Boolean = True) As String
-        Dim retVal As String = OfficeTools.officeUI.GetOfficeVersion(LookInRegKeyPathFirst, RegValueToCheck, ReturnVersionNumberInRegistry, PredefinedOfficeVersionEnabled)
-        Return retVal
+    ''' <summary>
+    ''' Returns the Office MS OFFICE Suite version installed on the computer
+    ''' </summary>
+    ''' <returns>String Office Version Ex: 12.0</returns>
+    ''' <remarks>A new suite 365 class has been added to differentiate the main suite version</remarks>
+    Public Function GetOfficeVersion(Optional LookInRegKeyPathFirst As String = "Software\GartaNix", Optional RegValueToCheck As String = "OfficeVersion", Optional ReturnVersionNumberInRegistry As Boolean = True, Optional PredefinedOfficeVersionEnabled As Boolean = True) As String
+        Dim RetString As String = ""
+        Try
+            Dim tmpString As String = ""
+            'find office version in software registry path
+            Dim Found As Boolean = False
+            If PredefinedOfficeVersionEnabled Then
+                Try
+                    ' PredefinedOfficeVersion in the program's own key overrides detection.
+                    ' "Auto", or any text not listed below, leaves tmpString empty, so the stored
+                    ' value and then Word are tried next.
+                    Dim OfficeVersionEnabledValue As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\GartaNix", "PredefinedOfficeVersion", "Auto")
+                    Select Case OfficeVersionEnabledValue
+                        Case "Auto" 'do nothing let detection code find it
+                        Case "2007"   'detected office version is overwriten by registry value PredefinedOfficeVersion = 2007
+                            tmpString = "12.0"
+                        Case "2010"  'detected office version is overwriten by registry value PredefinedOfficeVersion = 2010
+                            tmpString = "14.0"
+                        Case "2013"  'detected office version is overwriten by registry value PredefinedOfficeVersion = 2013
+                            tmpString = "15.0"
+                        Case "2016"  'detected office version is overwriten by registry value PredefinedOfficeVersion = 2016
+                            tmpString = "16.0"
+                        Case "2019" 'detected office version is overwriten by registry value PredefinedOfficeVersion = 2019
+                            ' 2019, 2021 and 365 all share the 16.0 registry key. The product
+                            ' token is returned only when the caller asks for it instead of the
+                            ' number.
+                            If ReturnVersionNumberInRegistry Then
+                                tmpString = "16.0"
+                            Else
+                                tmpString = "of2019"
+                            End If
+                        Case "2021" 'detected office version is overwriten by registry value PredefinedOfficeVersion = 2021
+                            If ReturnVersionNumberInRegistry Then
+                                tmpString = "16.0"
+                            Else
+                                tmpString = "of2021"
+                            End If
+                        Case "365" 'detected office version is overwriten by registry value PredefinedOfficeVersion = 365
+                            If ReturnVersionNumberInRegistry Then
+                                tmpString = "16.0"
+                            Else
+                                tmpString = "of365"
+                            End If
+                    End Select
+                    ' Only a recognised predefined value skips the lookups. An exception while
+                    ' reading it is treated the same as "Auto".
+                    If tmpString <> "" Then Found = True
+                Catch ex As Exception
+                    Found = False
+                End Try
+            End If
+            'look in registry if value exists
+            If Not Found Then
+
+                If LookInRegKeyPathFirst <> "" Then
+                    ' When the key is missing, GetValue returns Nothing. VB compares Nothing as
+                    ' equal to "", so a missing key also falls through to Word detection.
+                    tmpString = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & LookInRegKeyPathFirst, RegValueToCheck, "")
+                    If ReturnVersionNumberInRegistry Then
+                        ' Stored product tokens are turned back into the shared 16.0 key number
+                        ' when the caller wants a registry number.
+                        If tmpString = "of2019" Or tmpString = "of2021" Or tmpString = "of365" Then
+                            tmpString = "16.0"  'office 2019 office
+                        End If
+                    End If
+                End If
+                If tmpString = "" Then
+                    'if value was not found in the software registry key
+
+                    Try
+                        Dim WordApp As Object
+                        ' This starts a hidden Word instance only to read its version, for example
+                        ' "16.0". It is quit below so no Word process is left running.
+                        WordApp = CreateObject("Word.Application")
+                        tmpString = WordApp.Version
+                        If Not ReturnVersionNumberInRegistry Then
+                            ' Only 16.x builds are told apart by product. The ClickToRun release
+                            ' IDs are tested for 2019, then 2021, then 365. If none matches, the
+                            ' plain version such as "16.0" is kept.
+                            If tmpString.Contains("16.") Then
+                                Dim tmpString2 As String = ""
+                                Dim tmpstring3 As String = ""
+                                tmpString2 = GetRegistryKeyValue(Of String)("SOFTWARE\Microsoft\Office\ClickToRun\Configuration", "ProductReleaseIDs", "dne", tmpstring3, RegRootNames.HKEY_LOCAL_MACHINE)
+                                If tmpString2.Contains("2019") Then
+                                    tmpString = "of2019"
+                                ElseIf tmpString2.Contains("2021") Then
+                                    tmpString = "of2021"
+                                ElseIf tmpString2.Contains("365") Then
+                                    tmpString = "of365"
+                                End If
+                            End If
+
+                        End If
+                        If WordApp IsNot Nothing Then
+                            WordApp.Quit()
+                            WordApp = Nothing
+                        End If
+                    Catch ex As Exception
+                        ' Reaching this means Word could not be created or queried. If a version
+                        ' was already read before the failure, it is kept.
+                        If tmpString = "" Then tmpString = "no office"
+                    End Try
+                    If tmpString = "" Then
+                        tmpString = GetOfficeVersion(LookInRegKeyPathFirst, RegValueToCheck, True, True)
+                    End If
+                End If
+            End If
+            RetString = tmpString
+        Catch ex As Exception
+            ' "error" and "no office" are returned as ordinary strings. Callers that split on "|"
+            ' will use them as the Office key segment.
+            RetString = "error"
+        End Try
+        Return RetString
     End Function
 
     Public Function GetOfficeVersionString(Optional ByVal LookInRegKeyPathFirst As String = "Software\GartaNix", Optional ByVal RegValueToCheck As String = "OfficeVersion", Optional ByVal PredefinedOfficeVersionEnabled As Boolean = True) As String
@@ -691,6 +806,8 @@ Public Module GeneralWindowsTools
             ' Unrecognised versions give "".
             If OfficeVer.Contains("of365") Then
                 OfficeVerStr = "Office 365"
+            ElseIf OfficeVer.Contains("of2021") Then
+                OfficeVerStr = "Office 2021"
             ElseIf OfficeVer.Contains("of2019") Then
                 OfficeVerStr = "Office 2019"
             ElseIf OfficeVer.Contains("16.") Then
