@@ -32,6 +32,12 @@ Public Class WindowsToolsTests
     End Sub
 
     <Fact>
+    Public Sub OfficeVersionStringAsksWordWhenTheRegistryHasNone()
+        ' CreateObject("Word.Application") finds the Office stand-in, whose Word is version 16.0.
+        Assert.Equal("Office 2016", GetOfficeVersionString(TestKey, "OfficeVersion", True))
+    End Sub
+
+    <Fact>
     Public Sub WindowsVersionStringNamesNoWindowsOnThisPlatform()
         Assert.Equal("unrecognized", GetWindowsVersionString())
     End Sub
