@@ -36,6 +36,7 @@ Partial Public Class OutlookTools
         DeliveryReportRequested
         MessageClass
         DueDate
+        ReceiveOnly
     End Enum
     Enum MailReplyOrForwardStatues
         ''' <summary>

@@ -84,7 +84,7 @@ Partial Public Class OutlookTools
                                 UserAnswerData &= "`" & oItem.Start
                                 ' The start is checked, and added to the trace, only when aStartDT
                                 ' is given.
-                                bStartOK = GeneralTools.IsDateTimeInRange(CDate(oItem.Start), aStartDT, True)
+                                bStartOK = WindowsTools.GeneralTools.IsDateTimeInRange(CDate(oItem.Start), aStartDT, True)
                             End If
                             If bStartOK Then
                                 UserAnswerData &= "`" & oItem.Duration
@@ -128,7 +128,7 @@ Partial Public Class OutlookTools
                                                     idx += 1
                                                 End If
                                             Next
-                                            If aRecipients <> "-2" AndAlso GeneralTools.ItemsInListExistInOtherList(aRecipientsList, aItemRecipients, True, False, bMatchCase, True) Then
+                                            If aRecipients <> "-2" AndAlso WindowsTools.GeneralTools.ItemsInListExistInOtherList(aRecipientsList, aItemRecipients, True, False, bMatchCase, True) Then
                                                 bRecipientsOK = True
                                             End If
                                         End If

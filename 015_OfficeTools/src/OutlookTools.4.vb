@@ -128,7 +128,7 @@ Partial Public Class OutlookTools
                                                 MsgBox("#" & I & " : " & NewMsg.Attachments(I).FileName, MsgBoxStyle.Information)
                                             End If
                                         Next
-                                        If GeneralTools.ItemsInListExistInOtherList(ValuesForCheck, AttachmentsList, False, True, False, False) Then
+                                        If WindowsTools.GeneralTools.ItemsInListExistInOtherList(ValuesForCheck, AttachmentsList, False, True, False, False) Then
                                             Result = True
                                         End If
                                     End If
@@ -183,7 +183,7 @@ Partial Public Class OutlookTools
                                     PropertyChecked &= NewMsg.TaskDueDate.ToString() & ","
                                     If ValueToCheck = "-2" Then
                                         FormTools.MsgBoxEditable("Due Date", NewMsg.TaskDueDate.ToString(), Nothing)
-                                    ElseIf GeneralTools.IsDateTimeInRange(CDate(NewMsg.TaskDueDate), ValueToCheck, True) Then
+                                    ElseIf WindowsTools.GeneralTools.IsDateTimeInRange(CDate(NewMsg.TaskDueDate), ValueToCheck, True) Then
                                         Result = True
                                     End If
                             End Select

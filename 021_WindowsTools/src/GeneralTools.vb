@@ -63,6 +63,21 @@ Public Module GeneralTools
     End Function
 
     ''' <summary>
+    ''' Reads a text file, as FileTools.GetStringFromTextFile does.
+    ''' </summary>
+    Public Function GetTextFromFile(ByVal FullFilePath As String, ByVal EncodingToUse As Encoding) As String
+        Return New FileTools().GetStringFromTextFile(FullFilePath, EncodingToUse)
+    End Function
+
+    ''' <summary>
+    ''' Tells whether a date falls in DateRange, written as for CheckersLS.DateCheckers.IsDateInArea,
+    ''' e.g. "1/3/2024 09:00~1/3/2024 17:00"; GreekDates reads the dates as el-GR, else as en-US.
+    ''' </summary>
+    Public Function IsDateTimeInRange(ByVal DateToCheck As Date, ByVal DateRange As String, ByVal GreekDates As Boolean) As Boolean
+        Return CheckersLS.DateCheckers.IsDateInArea(DateToCheck, DateRange, If(GreekDates, CheckersLS.DateCheckers.ParseCulture.elGR, CheckersLS.DateCheckers.ParseCulture.enUS))
+    End Function
+
+    ''' <summary>
     ''' Tells whether the items of ItemsToFind stand in OtherList, ignoring order.
     ''' </summary>
     ''' <param name="AllItemsMustExist">every item must be found; otherwise one is enough</param>

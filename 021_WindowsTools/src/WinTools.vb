@@ -56,6 +56,63 @@ Public Class WinTools
         Return 0
     End Function
 
+    ''' <summary>
+    ''' Sets the state of a window of this program; other programs' windows are left as they are.
+    ''' </summary>
+    Public Sub SetWindowState(ByVal WindowHandle As Integer, ByVal State As WindowStates)
+        Dim Window As Form = TryCast(Control.FromHandle(New IntPtr(WindowHandle)), Form)
+        If Window Is Nothing Then Exit Sub
+        Select Case State
+            Case WindowStates.Show
+                Window.Show()
+            Case WindowStates.Minimize
+                Window.WindowState = FormWindowState.Minimized
+            Case WindowStates.Restore
+                Window.WindowState = FormWindowState.Normal
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Returns the ID of the first running process with this name, or 0.
+    ''' </summary>
+    Public Function getProcessID(ByVal ProcessName As String, ByVal MatchCase As Boolean) As Integer
+        Dim Found As Process = ProcessesWithName(ProcessName, MatchCase).FirstOrDefault
+        Return If(Found Is Nothing, 0, Found.Id)
+    End Function
+
+    Public Function ProcessExists(ByVal ProcessName As String, ByVal MatchCase As Boolean) As Boolean
+        Return getProcessID(ProcessName, MatchCase) > 0
+    End Function
+
+    ''' <summary>
+    ''' Ends every running process with this name.
+    ''' </summary>
+    Public Sub CloseProcessWithName(ByVal ProcessName As String, ByVal MatchCase As Boolean)
+        For Each RunningProcess As Process In ProcessesWithName(ProcessName, MatchCase)
+            Try
+                RunningProcess.Kill()
+            Catch ex As Exception
+                ' A process that has ended meanwhile needs nothing more.
+            End Try
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Waits up to SecondsToWait for the processes with this name to end, then ends those left.
+    ''' </summary>
+    Public Sub WaitForProcessToCloseAndCloseAtEnd(ByVal ProcessName As String, ByVal SecondsToWait As Integer)
+        Dim WaitUntil As Date = Now.AddSeconds(SecondsToWait)
+        Do While ProcessExists(ProcessName, False) AndAlso Now < WaitUntil
+            Threading.Thread.Sleep(250)
+        Loop
+        CloseProcessWithName(ProcessName, False)
+    End Sub
+
+    Private Function ProcessesWithName(ByVal ProcessName As String, ByVal MatchCase As Boolean) As Process()
+        If ProcessName.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then ProcessName = ProcessName.Substring(0, ProcessName.Length - 4)
+        Return Process.GetProcesses.Where(Function(p) String.Equals(p.ProcessName, ProcessName, Comparison(MatchCase))).ToArray
+    End Function
+
     Private Shared Function Comparison(ByVal MatchCase As Boolean) As StringComparison
         Return If(MatchCase, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
     End Function
