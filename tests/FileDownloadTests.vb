@@ -93,7 +93,7 @@ Public Class FileDownloadTests
     End Sub
 
     Private Function NewLocalFolder() As String
-        Dim d = Path.Combine(Path.GetTempPath(), "gnx-fdl-" & Guid.NewGuid().ToString("N"))
+        Dim d = Path.Combine(S.Work, "local-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(d)
         Return d
     End Function
