@@ -212,7 +212,7 @@ Partial Public Module AccessTools
                     ' heading, but its controls are still listed.
                     If InArea = FormReportAreas.AllAreas Then
                         sp = sp & " > Όλα τα controls" & vbCrLf
-                    ElseIf InArea = FormReportAreas.Detail Then
+                    ElseIf InArea = FormReportAreas.Details Then
                         sp = sp & " > Όλα τα controls στην περιοχή της λεπτομέρειας" & vbCrLf
                     ElseIf InArea = FormReportAreas.Header Then
                         sp = sp & " > Όλα τα controls στην περιοχή της κεφαλίδας" & vbCrLf
