@@ -28,9 +28,8 @@ Public Class FileServers
         Servers.Add(Start("/usr/bin/python3", "-m http.server " & HttpPort & " --bind " & Host & " --directory " & Root, HttpPort))
         FtpHost = "ftp://" & Host & ":" & FtpPort
         HttpHost = "http://" & Host & ":" & HttpPort
-        ' Requests for the date-time page that the code names go to a closed port here, never out;
-        ' the code then falls back to the local clock.
-        WebRequest.DefaultWebProxy = New WebProxy("http://" & Host & ":9", True, New String() {"^127\."})
+        ' Requests for the date-time page that the code names go to the pages' stand-in through the
+        ' http_proxy that .ci/test sets.
     End Sub
 
     Private Function FreePort() As Integer
@@ -78,7 +77,6 @@ Public Class FileServers
             If Not p.HasExited Then p.Kill()
             p.WaitForExit(5000)
         Next
-        WebRequest.DefaultWebProxy = Nothing
         Directory.Delete(Work, True)
     End Sub
 End Class

@@ -476,4 +476,12 @@ Public Class onlineDateTime
 
 
 End Class
+
+''' <summary>
+''' Callers pass it where GetOnlineDateTime takes HoursToAdd, which counts only when
+''' ConvertToLocalTime is False; SQL_Format then adds the default 2 hours.
+''' </summary>
+Public Enum OnlineTimeFormats
+    SQL_Format = 2
+End Enum
 End Namespace
