@@ -61,8 +61,8 @@ Public Class SToolsTests
     Public Sub EncryptRoundTripsAndEveryGateRefusesAnotherUsagePassword()
         Assert.Equal(Database.Host, f.Enc.DecryptString(f.mySQLServerHost))
         Assert.NotEqual(Database.Host, f.mySQLServerHost)
-        Assert.Equal("", New Encrypt("USAGE_PASSWORD_PLACEHOLDER").EncryptString("gartanix"))
-        Dim refused As New mySQLServer(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, "USAGE_PASSWORD_PLACEHOLDER")
+        Assert.Equal("", New Encrypt("another password").EncryptString("gartanix"))
+        Dim refused As New mySQLServer(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, "another password")
         Assert.Null(refused.GetDataTable("SELECT 1"))
         Assert.Equal(0, refused.ExecuteSqlCommand("SELECT 1", Nothing, ""))
     End Sub
@@ -224,11 +224,11 @@ Public Class SToolsTests
     ' The stand-in of stubs/IpDatePages answers on $GNX_HOST:8123; .ci/test starts it and sets http_proxy to it.
     <Fact>
     Public Sub OnlineDateTimeReadsTheCallersIpAndTheUtcTimeFromThePages()
-        Dim onlineDT As New onlineDateTime
-        Dim ip = onlineDT.GetInternetIPAddress("http://" & Database.Host & ":8123/~timeuser/IP_Dates/ip.php")
+        Dim OnlineTime As New onlineDateTime
+        Dim ip = OnlineTime.GetInternetIPAddress("http://" & Database.Host & ":8123/~timeuser/IP_Dates/ip.php")
         Assert.True(IPAddress.IsLoopback(IPAddress.Parse(ip)), ip)
         ' The date page at the address the code names, reached through http_proxy.
-        Assert.InRange(onlineDT.GetOnlineDateTime(False, False, 0, True), Date.UtcNow.AddMinutes(-1), Date.UtcNow.AddMinutes(1))
-        Assert.InRange(onlineDT.GetOnlineDateTime(True, False, 2, True), Date.UtcNow.AddHours(2).AddMinutes(-1), Date.UtcNow.AddHours(2).AddMinutes(1))
+        Assert.InRange(OnlineTime.GetOnlineDateTime(False, False, 0, True), Date.UtcNow.AddMinutes(-1), Date.UtcNow.AddMinutes(1))
+        Assert.InRange(OnlineTime.GetOnlineDateTime(True, False, 2, True), Date.UtcNow.AddHours(2).AddMinutes(-1), Date.UtcNow.AddHours(2).AddMinutes(1))
     End Sub
 End Class

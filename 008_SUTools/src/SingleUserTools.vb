@@ -444,7 +444,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_HelpVideos` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -554,7 +554,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersEduPlanOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -640,7 +640,7 @@ Public Class SingleUserTools
             rr = ""
             sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersAthinaOptions` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+            Dim dt As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
             If dt Is Nothing = False Then
 
                 If dt.Rows.Count = 0 Then
@@ -675,7 +675,7 @@ Public Class SingleUserTools
                     'FastTrack Options
                     sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_FastTrack` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-                    Dim dt2 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+                    Dim dt2 As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
                     If dt2 Is Nothing = False Then
 
                         res = 0
@@ -708,7 +708,7 @@ Public Class SingleUserTools
                             'CrossEnotites Options
                             sql = "SELECT `ID` FROM `garnero_athina`.`tblUsersParams_General` WHERE `cboUserRealID` = '" & cboUserRealID & "'"
 
-                            Dim dt3 As DataTable = b.GetDataTable(sql, Nothing, rr, , , myConn, myTrans)
+                            Dim dt3 As DataTable = b.GetDataTable(sql, Nothing, rr, , , , myConn, myTrans)
                             If dt3 Is Nothing = False Then
 
                                 res = 0
@@ -847,7 +847,7 @@ Public Class SingleUserTools
                         'Περαιτέρω επέκταση των νέων cboProductCodesGlobalID στη βάση
                         sql = "SELECT `ID` FROM `garnero_athina`.`tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
 
-                        Dim dt As DataTable = b.GetDataTable(sql, b.GetParamArrayList("@productcode", CurUserProductCode), rm, , , myConn, myTrans)
+                        Dim dt As DataTable = b.GetDataTable(sql, b.GetParamArrayList("@productcode", CurUserProductCode), rm, , , , myConn, myTrans)
                         If dt Is Nothing = False Then
 
                             If dt.Rows.Count = 1 Then
@@ -1302,7 +1302,7 @@ Public Class SingleUserTools
 
                                             'επιχειρείται να διαγραφεί και ο κωδικός του προϊόντος που ήταν συνδεδεμένο
                                             SQL = "SELECT * FROM `tblProductCodesGlobal` WHERE `ProductCode` = @productcode"
-                                            Dim d As DataTable = myS.GetDataTable(SQL, myS.GetParamArrayList("@productcode", ProductCodeConnected), rm, , , ConnToUse, TransactionToUse)
+                                            Dim d As DataTable = myS.GetDataTable(SQL, myS.GetParamArrayList("@productcode", ProductCodeConnected), rm, , , , ConnToUse, TransactionToUse)
                                             If d IsNot Nothing Then
                                                 If d.Rows.Count = 1 Then
 

@@ -725,7 +725,7 @@ Partial Public Class StudentsOrderForm
                                 Me.SchoolAccess = False
                                 Me.SchoolAccessEnded = False
                                 ' School products need SchoolUsersEnabled in the centre's
-                                ' parameters, and an end date later than the time from onlineDT
+                                ' parameters, and an end date later than the time from onlineDateTime
                                 ' rather than the local clock. A missing parameters row counts as
                                 ' no access.
                                 If Me.StudentTypeOfStudentProduct = StudentTypes.SchoolStudent Then

@@ -773,7 +773,7 @@ Public Class mySQLServer
     ''' auto-increment ID. Returns -1 on failure and 0 when the usage check fails. NoRetry makes
     ''' one attempt only.
     ''' </summary>
-    Public Function ExecuteSqlCommand(ByVal SqlStr As String, ByVal Params As ArrayList, ByRef rm As String, Optional ByVal ReturnIDInserted As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing, Optional ByVal TimeOutSeconds As Integer = -1, Optional ByVal SuppressMsgBoxOnReturnConnection As Boolean = False, Optional ByVal NoRetry As Boolean = False) As Integer
+    Public Function ExecuteSqlCommand(ByVal SqlStr As String, Optional ByVal Params As ArrayList = Nothing, Optional ByRef rm As String = "", Optional ByVal ReturnIDInserted As Boolean = False, Optional ByVal ConnectionToUse As MySqlConnection = Nothing, Optional ByVal TransactionToUse As MySqlTransaction = Nothing, Optional ByVal TimeOutSeconds As Integer = -1, Optional ByVal SuppressMsgBoxOnReturnConnection As Boolean = False, Optional ByVal NoRetry As Boolean = False) As Integer
         'Οι παράμετροι είναι ένα array list
         'Αρχικά στα SqlStr θα δίνουμε απλώς το όνομα της παραμέτρου με το @. Για παράδειγμα:
         'select * from table where Field = @Field And OtherField = @OtherField
