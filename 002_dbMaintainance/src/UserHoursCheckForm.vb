@@ -327,6 +327,22 @@ Imports System.Threading
     End Sub
 
     ''' <summary>
+    ''' Starts the check for the students chosen in "Να γίνει έλεγχος" and CheckEndSub, which waits
+    ''' for its end.
+    ''' </summary>
+    Private Sub StartCheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        If dbm.StartUserHoursCheck(If(SingleUsernameCheck.Checked, UserNameToCheck.Text, ""), If(KentroUsernamesCheck.Checked, KodikosKentrouID.Text, ""),
+                                   If(CustomSQLStudentsCheck.Checked, StudentsSelectSQLCommand.Text, ""), AllUserNamesCheck.Checked) Then
+            StartCheck.Enabled = False
+            StopCheck.Enabled = True
+            CheckEndThread = New Thread(AddressOf CheckEndSub)
+            CheckEndThread.Start()
+        Else
+            MsgBox(dbm.GetErrorMessage, MsgBoxStyle.Exclamation)
+        End If
+    End Sub
+
+    ''' <summary>
     ''' The buttons are switched back at once. CheckEndSub sets the same states again when dbm
     ''' reports that the check has finished.
     ''' </summary>
