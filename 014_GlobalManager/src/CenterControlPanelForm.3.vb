@@ -5,7 +5,7 @@ Imports cTools
 Imports cTools.CollectionTools
 Imports frmTools
 Imports sTools
-Imports GlobalManager.GMAppObjs.GMApplication
+Imports GMAppObjs.GMApplication
 Imports GlobalManager.GMAppObjs.CGPApp
 
 
@@ -21,8 +21,6 @@ Partial Public Class CenterControlPanelForm
         CentersSelect.ValueMember = "cboCenterCode"
         If CentersSelect.Items.Count > 0 Then
             CentersSelect.SelectedIndex = 0
-            ' The code is taken before the two SQL strings below, because they concatenate
-            ' curCenterCode into their WHERE clauses.
             curCenterCode = CInt(CentersSelect.SelectedValue)
             ' With a single centre there is nothing to choose, so the selector and its label are
             ' hidden.
@@ -31,21 +29,9 @@ Partial Public Class CenterControlPanelForm
                 CenterSelect_Label.Visible = False
             End If
         Else
-            ' -1 marks "no centre linked". SetVisibleControls tests for it, and the queries are
-            ' still built with -1.
+            ' -1 marks "no centre linked". SetVisibleControls and LoadControlsValues test for it.
             curCenterCode = -1
         End If
-
-        ' Dynamic Products Query
-        DynamicProductsSqlStr = "SELECT `av`.`ID` as `avprID`, `cpt`.`ID` as `cavprID`, `av`.*, `cpt`.* FROM `garnero_athina`.`tblAvailableProducts` as `av` " & _
-                                "LEFT JOIN (SELECT * FROM `garnero_athina`.`tblGPApp_CenterParams_CustomGUI_ProductsTitles` as `cp` " & _
-                                "WHERE `cp`.`cboKodikosKentrouID` = " & curCenterCode & ") as `cpt` ON `av`.`ID` = `cpt`.`cboAvailableProductsID` " & _
-                                "WHERE `av`.`DynamicSelector` = 1 ORDER BY `av`.`ViewOrder` ASC"
-
-        ' Subscriptions Query
-        SubscriptionsDTSqlStr = "SELECT `avsb`.`ID` as `avsbID`, `cavsb`.`ID` as `cavsbID`, `avsb`.*, `cavsb`.* FROM `garnero_athina`.`tblAvailableSubscriptions` as `avsb` " & _
-                                "LEFT JOIN (SELECT * FROM `garnero_athina`.`tblGPApp_CenterParams_CustomGUI_SubscriptionsTitles` WHERE cboKodikosKentrouID = " & curCenterCode & ") as `cavsb` " & _
-                                "ON `avsb`.`ID` = `cavsb`.`cboAvailableSubscriptionsID` WHERE `avsb`.`customNameAllowed` = 1 ORDER BY `avsb`.`customViewOrder` ASC"
 
         LoadControlsValues()
 

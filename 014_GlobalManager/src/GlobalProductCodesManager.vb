@@ -34,9 +34,8 @@ Public Class GlobalProductCodesManager
 
     Dim cManager As cTools.CodesManager 'Το interface με την βάση για την διαχείριση κωδικών
     ''' <summary>
-    ''' MenuForm is late-bound. The object passed in must expose Activate,
-    ''' RefreshSubscriptionCodesOrders and OpenGartaNixPageInMembersArea, or those calls fail at run
-    ''' time.
+    ''' MenuForm is late-bound. The object passed in must expose Activate and
+    ''' RefreshSubscriptionCodesOrders, or those calls fail at run time.
     ''' </summary>
     Dim MenuForm As Object
 
@@ -674,7 +673,7 @@ Public Class GlobalProductCodesManager
                         ' cboClientID is the first administered center from the constructor, or -1
                         ' when the user administers none. The dialog is modal, so OrderPlacedOk is
                         ' read only after it closes.
-                        Dim frm As New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, Me.cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.SubscriptionCodeUpgrade, ids)
+                        Dim frm As New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, Me.cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, ids)
                         frm.ShowDialog()
                         If frm.OrderPlacedOk Then
                             MenuForm.RefreshSubscriptionCodesOrders()
@@ -719,7 +718,7 @@ Public Class GlobalProductCodesManager
     End Sub
 
     Private Sub HowToFindMyCodesLinkLabel_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles HowToFindMyCodesLinkLabel.LinkClicked
-        Me.MenuForm.OpenGartaNixPageInMembersArea(myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyCodesUrl"))
+        GMAppObjs.GMApplication.OpenGartaNixPageInMembersArea(myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyCodesUrl"))
     End Sub
 
     Private Sub ShowAllSubscriptionCodes_Click(sender As Object, e As EventArgs) Handles ShowAllSubscriptionCodes.Click

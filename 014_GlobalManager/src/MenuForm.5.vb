@@ -73,7 +73,7 @@ Partial Public Class MenuForm
             For i = 0 To Me.SubscriptionCodesList.CheckedItems.Count - 1
                 OrdersIDs(i) = CType(Me.SubscriptionCodesList.CheckedItems(i), DataRowView)("ID")
             Next
-            Dim myOrderForm As New SubscriptionCodesOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.Renew, OrdersIDs)
+            Dim myOrderForm As New SubscriptionCodesOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, OrdersIDs)
             myOrderForm.ShowDialog()
             ' Lists are reloaded only when the order form reports a placed order. A cancelled
             ' dialog leaves them as they are.
@@ -122,7 +122,7 @@ Partial Public Class MenuForm
             For i = 0 To Me.StudentsList.CheckedItems.Count - 1
                 StudentsIDs(i) = CType(Me.StudentsList.CheckedItems(i), DataRowView)("RealID")
             Next
-            Dim myOrderForm As New StudentsOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, StudentsOrderForm.StudentOrderType.Renew, StudentsIDs, GMApplication.myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), GMApplication.myApp.mylesson_ldbName)
+            Dim myOrderForm As New StudentsOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, StudentsOrderForm.StudentOrderType.RenewStudent, StudentsIDs, GMApplication.myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), GMApplication.myApp.mylesson_ldbName)
             myOrderForm.ShowDialog()
             If myOrderForm.OrderPlacedOk Then
                 Me.Cursor = Cursors.WaitCursor

@@ -72,7 +72,7 @@ Partial Public Class MenuForm
 
     Private Sub OrderSingleStudentsNew_Click(sender As Object, e As EventArgs) Handles OrderSingleStudentsNew.Click
         Dim OrderForm As OrdTools.StudentsOrderForm
-        OrderForm = New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.NewStudentOrder, Nothing, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.garnero_ldbName)
+        OrderForm = New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.NewStudent, Nothing, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.garnero_ldbName)
         OrderForm.ShowDialog()
         ' A new student order only adds a not-paid order, so only that list is reloaded, and only
         ' when the order succeeded.
@@ -96,7 +96,7 @@ Partial Public Class MenuForm
 
     Private Sub OrderSubscriptionCodeNew_Click(sender As Object, e As EventArgs) Handles OrderSubscriptionCodeNew.Click
         Dim OrderForm As OrdTools.SubscriptionCodesOrderForm
-        OrderForm = New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewSubscription, Nothing)
+        OrderForm = New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewCodes, Nothing)
         OrderForm.ShowDialog()
         If OrderForm.OrderPlacedOk Then
             ' A subscription order also changes the product codes, so that table is reloaded as

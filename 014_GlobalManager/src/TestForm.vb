@@ -34,12 +34,12 @@ Public Class TestForm
     End Sub
 
     Private Sub StudentOrder_Click(sender As Object, e As EventArgs) Handles StudentOrder.Click
-        Dim lforml As New StudentsOrderForm("", "", "", 0, StudentsOrderForm.StudentOrderType.NewOrder, Nothing, True, "mylesson_ldb")
+        Dim lforml As New StudentsOrderForm("", "", "", 0, StudentsOrderForm.StudentOrderType.NewStudent, Nothing, True, "mylesson_ldb")
         lforml.ShowDialog()
     End Sub
 
     Private Sub OrderCodeButton_Click(sender As Object, e As EventArgs) Handles OrderCodeButton.Click
-        Dim lSubscrForm As New SubscriptionCodesOrderForm("", "", "", 0, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewOrder, Nothing)
+        Dim lSubscrForm As New SubscriptionCodesOrderForm("", "", "", 0, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewCodes, Nothing)
         lSubscrForm.ShowDialog()
     End Sub
 

@@ -73,13 +73,13 @@ Public Class CustomGUIServiceOrderForm
             ' rows.
             Dim MySQLStmts() As String = {
            "SELECT * FROM `mylesson_sales`.`tblOrders` WHERE 1=0",
-           "SELECT * FROM `mylesson_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrderTypesIDs.CustomGUIService,
+           "SELECT * FROM `mylesson_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrdersTypes.CustomGUIService,
            "SELECT * FROM `mylesson_sales`.`tblOrdersCustomGUIService` WHERE 1=0",
            "SELECT * FROM `mylesson_sales`.`tblClientsPaymentsOptions` WHERE cboClientID = " & cboClientID,
            "SELECT * FROM `mylesson_athina`.`tblGPApp_CenterParams_General` WHERE cboKodikosKentrouID = " & cboClientID,
            "SELECT * FROM `mylesson_sales`.`tblCustomGUIServices`",
            "SELECT * FROM `mylesson_sales`.`tblCustomGUIServicesCostInfo`",
-           "SELECT ord.`ID` FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.JustPlaced & " AND `cboOrderTypesID` = " & OrdersTools.OrderTypesIDs.CustomGUIService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
+           "SELECT ord.`ID` FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed & " AND `cboOrderTypesID` = " & OrdersTools.OrdersTypes.CustomGUIService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
            }
             Dim TableNames() As String = {
            "tblOrders",
@@ -180,7 +180,7 @@ Public Class CustomGUIServiceOrderForm
                                         ' If everything is OK then the order can be placed.
                                         Dim OnlineDTInst As New onlineDateTime
                                         '2. Order is ok. Add one record at tblOrders and tblOrdersCustomGUIService
-                                        SqlStr = "INSERT INTO `mylesson_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrderTypesIDs.CustomGUIService & "');"
+                                        SqlStr = "INSERT INTO `mylesson_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrdersTypes.CustomGUIService & "');"
                                         ' The new order starts at OrderStatus 3, and step 4 below
                                         ' rewrites the status. NetSum is the net cost before VAT
                                         ' and FPA is the VAT rate in percent, so the total is not
@@ -195,7 +195,7 @@ Public Class CustomGUIServiceOrderForm
                                                 Dim await_OrderExecute_OK As Boolean = False
                                                 Dim await_ClientCreditbUpdate_OK As Boolean = False
                                                 ' 3. Execute order if needed.
-                                                If ExecuteLevel <> OrdersTools.OrderExecuteLevels.NoExecute Then
+                                                If ExecuteLevel <> OrdersTools.OrderExecuteLevels.DoNotExecute Then
                                                     ' The order record to execute
                                                     SqlStr = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `mylesson_sales`.`tblOrders` as ord INNER JOIN `mylesson_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & cboOrdersID
                                                     ' Rereads the order just inserted, joined with its

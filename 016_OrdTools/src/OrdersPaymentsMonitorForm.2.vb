@@ -123,23 +123,23 @@ Partial Public Class OrdersPaymentsMonitorForm
 		Dim oCenterIDsList As String = ""
 
 		If ShowNoCostOrder.Checked = True Then
-			ActiveStatuses = ActiveStatuses & OrdersPaymentsStatuses.NoCost & ","
+			ActiveStatuses = ActiveStatuses & OrdersTools.OrderStatuses.NoCostOrder & ","
 		End If
 
 		If ShowHolePaymentDoneAndConfirmed.Checked = True Then
-			ActiveStatuses = ActiveStatuses & OrdersPaymentsStatuses.HolePaymentDoneAndConfirmed & ","
+			ActiveStatuses = ActiveStatuses & OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed & ","
 		End If
 
 		If ShowHolePaymentDoneButNotConfirmed.Checked = True Then
-			ActiveStatuses = ActiveStatuses & OrdersPaymentsStatuses.HolePaymentDoneButNotConfirmed & ","
+			ActiveStatuses = ActiveStatuses & OrdersTools.OrderStatuses.HolePaymentDoneButNotConfirmed & ","
 		End If
 
 		If ShowHolePaymentPending.Checked = True Then
-			ActiveStatuses = ActiveStatuses & OrdersPaymentsStatuses.HolePaymentPending & ","
+			ActiveStatuses = ActiveStatuses & OrdersTools.OrderStatuses.HolePaymentPending & ","
 		End If
 
 		If ShowPartPaymentPending.Checked = True Then
-			ActiveStatuses = ActiveStatuses & OrdersPaymentsStatuses.PartPaymentPending & ","
+			ActiveStatuses = ActiveStatuses & OrdersTools.OrderStatuses.PartPaymentPending & ","
 		End If
 
 		' Only one checked box narrows the query. With both or neither checked, the column is not

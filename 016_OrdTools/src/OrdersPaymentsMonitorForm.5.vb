@@ -111,7 +111,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                         Dim myCodesManager As New CodesManager(ParentApp.mySQLServerHost, ParentApp.mySQLUsers, ParentApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
                         ' A code created by this order is deleted; for any other order type the
                         ' code's expiry is rolled back to its value before the order.
-                        If OrdersSubscriptionCodesRow("OrderType") = CodeOrderTypes.NewCodesCreationOrder Then
+                        If OrdersSubscriptionCodesRow("OrderType") = SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewCodes Then
                             If myCodesManager.DeleteProductCode(OrdersSubscriptionCodesRow("cboProductCodesGlobalID"), myConn, myTrans) Then
                                 ' Marks the code as gone so a later run does not try to delete it
                                 ' again.

@@ -74,15 +74,15 @@ Public Class SchoolStudentsServiceOrderForm
             ' table names. "WHERE 1=0" loads only the columns and returns no rows.
             Dim SelectArray(0 To 7) As String
             SelectArray(0) = "SELECT * FROM `garnero_sales`.`tblOrders` WHERE 1=0"
-            SelectArray(1) = "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrderTypesIDs.SchoolStudentsService
+            SelectArray(1) = "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrdersTypes.SchoolStudentsService
             SelectArray(2) = "SELECT * FROM `garnero_sales`.`tblOrdersSchoolStudentsService` WHERE 1=0"
             SelectArray(3) = "SELECT * FROM `garnero_sales`.`tblClientsPaymentsOptions` WHERE cboClientID = " & cboClientID
             SelectArray(4) = "SELECT * FROM `garnero_athina`.`tblGPApp_CenterParams_General` WHERE cboKodikosKentrouID = " & cboClientID
             SelectArray(5) = "SELECT * FROM `garnero_sales`.`tblSchoolStudentsServices`"
             SelectArray(6) = "SELECT * FROM `garnero_sales`.`tblSchoolStudentsServicesCostInfo`"
-            ' Any row here means an order of this type, past OrderPlaced and not cancelled,
+            ' Any row here means an order of this type, not cancelled and not yet confirmed,
             ' already exists for the client. That blocks both enabling and placing a new one.
-            SelectArray(7) = "SELECT ord.`ID` FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.OrderPlaced & " AND `cboOrderTypesID` = " & OrdersTools.OrderTypesIDs.SchoolStudentsService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
+            SelectArray(7) = "SELECT ord.`ID` FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed & " AND `cboOrderTypesID` = " & OrdersTools.OrdersTypes.SchoolStudentsService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
 
             Dim TableNamesArray(0 To 7) As String
             TableNamesArray(0) = "tblOrders"
@@ -199,7 +199,7 @@ Public Class SchoolStudentsServiceOrderForm
                                         ' stored in this row. The result of this call is used as
                                         ' the new order's ID by the service row and the execution
                                         ' query.
-                                        CommandText = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrderTypesIDs.SchoolStudentsService & "');"
+                                        CommandText = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrdersTypes.SchoolStudentsService & "');"
                                         Dim ReturnedID As Integer = TempmySQLServer.ExecuteSqlCommand(CommandText, TempmySQLServer.GetParamArrayList("@cboClientID", Me.cboClientID, "@NetSum", ConvertDoubleToMySqlString(Me.curSubscriptionNetCost), "@FPA", ConvertDoubleToMySqlString(Me.curClientFPA), "@CreditUsed", mySQLServer.ConvertBooleanToMySqlValueNullable(Me.IsClientCreditUsedToPay, 0, 1), "@InvoiceNeeded", mySQLServer.ConvertBooleanToMySqlValueNullable(Me.curOrderNeedsInvoice, 0, 1)), ErrMessage, True, myConn, myTrans, -1, False, False)
 
                                         If ReturnedID > 0 Then
@@ -215,10 +215,10 @@ Public Class SchoolStudentsServiceOrderForm
                                                 Dim SSSOrderStatusUpdateOK As Boolean = False
                                                 Dim SSSClientCreditUpdateOK As Boolean = False
 
-                                                ' With ExecuteLevel None the order is only recorded,
+                                                ' With ExecuteLevel DoNotExecute the order is only recorded,
                                                 ' and that counts as success for the steps that
                                                 ' follow.
-                                                If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.None Then
+                                                If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.DoNotExecute Then
                                                     CommandText = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & ReturnedID
                                                     Dim NewOrderRows As DataTable = TempmySQLServer.GetDataTable(CommandText, Nothing, ErrMessage, False, -1, False, myConn, myTrans)
                                                     If Not (NewOrderRows Is Nothing) AndAlso NewOrderRows.Rows.Count = 1 Then

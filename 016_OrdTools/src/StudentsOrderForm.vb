@@ -1885,7 +1885,7 @@ Partial Public Class StudentsOrderForm
                                                     ' together with its order type and executed inside
                                                     ' the same transaction. ExecuteLevel and
                                                     ' ValidUntilDT come from the credit check above.
-                                                    If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.NoExecute Then
+                                                    If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.DoNotExecute Then
 
                                                         DMLStr = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & NewStudentOrderStudentID
                                                         Dim CurOrderDT As Data.DataTable = tmpMySQLServ.GetDataTable(DMLStr, Nothing, mySQLTransErrStr, False, -1, False, NewMySQLConn, NewMySQLTrans)

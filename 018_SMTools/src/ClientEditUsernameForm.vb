@@ -541,14 +541,15 @@ Public Class ClientEditUsernameForm
                 ExamTestsVideoAnswersEnabled = AthinaOptionsRow("ExamTestsVideoAnswersEnabled")
             End If
             ' Policy values come first and the student's current choices follow. The policy fields
-            ' default to -1 in the no-order path.
-            Dim ExtraOptionsForm As New AthinaExtraOptionsForm(ExtraOptionsPolicyRow("ForceEduPlan"), ExtraOptionsPolicyRow("FixedCert"), ExtraOptionsPolicyRow("FixedLevel"), ExtraOptionsPolicyRow("FixedTarget"), ExtraOptionsPolicyRow("VideoLessonsEnabled"), ExtraOptionsPolicyRow("LessonsVideoAnswersEnabled"), ExtraOptionsPolicyRow("ExamTestsVideoAnswersEnabled"), ForceOptions, cert, level, target, VideoLessonsEnabled, LessonsVideoAnswersEnabled, ExamTestsVideoAnswersEnabled, userparamsDS, tblGMApp_HelpVideosBehaviors)
+            ' default to -1 in the no-order path. This form keeps no fast-track, cross-unit-test or
+            ' exam-simulation settings, so those options get code 0 (hidden) and are not read back.
+            Dim ExtraOptionsForm As New AthinaExtraOptionsForm(ExtraOptionsPolicyRow("ForceEduPlan"), ExtraOptionsPolicyRow("FixedCert"), ExtraOptionsPolicyRow("FixedLevel"), ExtraOptionsPolicyRow("FixedTarget"), ExtraOptionsPolicyRow("VideoLessonsEnabled"), ExtraOptionsPolicyRow("LessonsVideoAnswersEnabled"), ExtraOptionsPolicyRow("ExamTestsVideoAnswersEnabled"), 0, ForceOptions, cert, level, target, VideoLessonsEnabled, LessonsVideoAnswersEnabled, ExamTestsVideoAnswersEnabled, 0, 0, 0, 0, 0, userparamsDS, tblGMApp_HelpVideosBehaviors)
             ExtraOptionsForm.ShowDialog()
             ' Choices are copied only when OK was pressed. They change the in-memory rows only;
             ' nothing is written until SendChanges.
             If ExtraOptionsForm.OkButtonPressed Then
                 'grab the options and place on the corect row
-                ExtraOptionsForm.GetFormOptions(ForceOptions, cert, level, target, VideoLessonsEnabled, LessonsVideoAnswersEnabled, ExamTestsVideoAnswersEnabled)
+                ExtraOptionsForm.GetFormOptions(ForceOptions, cert, level, target, VideoLessonsEnabled, LessonsVideoAnswersEnabled, ExamTestsVideoAnswersEnabled, 0, 0, 0)
                 EduPlanOptionsRow("ForceOptions") = ForceOptions
                 EduPlanOptionsRow("CertOption") = cert
                 EduPlanOptionsRow("LevelOption") = level

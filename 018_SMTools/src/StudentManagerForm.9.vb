@@ -300,7 +300,7 @@ Partial Public Class StudentManagerForm
                     ' must hold an integer.
                     Dim StudentsID() As Integer = Array.ConvertAll(cStudentsID, Function(s) Integer.Parse(s))
 
-                    Dim ExtendStudentsForm As New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.Expired, StudentsID)
+                    Dim ExtendStudentsForm As New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.RenewStudent, StudentsID, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.mylesson_ldbName)
 
                     ExtendStudentsForm.ShowDialog()
 
