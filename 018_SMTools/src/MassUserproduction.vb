@@ -74,7 +74,7 @@ Public Class MassUserProduction
                 ' the prototype's value rather than the previous row's.
                 Name = CStr(UserCreationData("Name"))
                 SurName = CStr(UserCreationData("SurName"))
-                Phone = CStr(UserCreationData("Phone"))
+                Phone = CStr(UserCreationData("Phones"))
                 Right = True
                 For idx = Asc("A") To Asc("E")
                     If myExcel.Range(Chr(idx) & RowNumber).FormulaR1C1 <> "" Then

@@ -789,7 +789,7 @@ Public Class StudentManager
                         ' Then try to create the new one
                         If tmpcManager.CreateOnlineCode(cTools.CodesManager.CodeCreationTypes.ForStudentAuthorAndKampa, cRow.Item("cboAvailableProductsID"), cRow.Item("cboKentroID"), 0, NewExpireDate, cRow.Item("KBToDownloadAllowed"), cRow.Item("HoursLimit"), "", "", "", newCode, newCodeID) Then
                             ' Then try to create the new user. Note that his code will be the one created above
-                            If CreateUser(NewName, NewSurName, NewPhones, NewUserName, NewPassword, UserFields("Suspend"), UserFields("Finished"), UserFields("Stopped"), UserFields("DisabledReason"), UserFields("StudentMessage"), UserFields("StrictEduPath"), UserFields("StudentType"), UserFields("MaxHours"), NewExpireDate, UserFields("cboKodikosKentrou"), newCode, UserFields("SpecialCategory"), UserEnotites, newUID, newuRealID) Then
+                            If CreateUser(NewName, NewSurName, NewPhones, NewUserName, NewPassword, UserFields("Suspend"), UserFields("Finished"), UserFields("Stopped"), UserFields("DisableReason"), UserFields("StudentMessage"), UserFields("StrictEduPath"), UserFields("StudentType"), UserFields("MaxHours"), NewExpireDate, UserFields("cboKodikosKentrou"), newCode, UserFields("SpecialCategory"), UserEnotites, newUID, newuRealID) Then
                                 ' If needed, connect the new user to the desired teacher
                                 If TeacherToConnect > 0 Then
                                     If ConnectUserWithTeacher(newuRealID, TeacherToConnect) Then

@@ -200,9 +200,8 @@ Partial Public Class StudentManagerForm
     End Sub
 
     Private Sub HowToFindMyStudentsLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HowToFindMyStudentsLinkLabel.LinkClicked
-        ' MenuForm is declared As Object, so this call and myApp are resolved at run time. It
-        ' reads the help URL from the first row of tblGMApp_HelpParams.
-        MenuForm.OpenGartaNixPageInMembersArea(MenuForm.myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyStudentsUrl"))
+        ' The help URL is read from the first row of tblGMApp_HelpParams.
+        GMAppObjs.GMApplication.OpenGartaNixPageInMembersArea(GMAppObjs.GMApplication.myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyStudentsUrl"))
     End Sub
 
     Private Sub UserDisconnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserDisconnect.Click

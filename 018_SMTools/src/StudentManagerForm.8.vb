@@ -111,8 +111,8 @@ Partial Public Class StudentManagerForm
                         Dim fDlg As New StudentInstructionsNewMethodOptionsForm
                         ' The dialog starts from the user's saved defaults. Its values are read
                         ' once and used for every student.
-                        fDlg.StudentInstructionsOpenPDF.Checked = MenuForm.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionsDefaultOpenPDF")
-                        fDlg.StudentInstructionsSaveFolder.Text = MenuForm.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionDefaultSaveFolder")
+                        fDlg.StudentInstructionsOpenPDF.Checked = GMAppObjs.GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionsDefaultOpenPDF")
+                        fDlg.StudentInstructionsSaveFolder.Text = GMAppObjs.GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionDefaultSaveFolder")
                         fDlg.ShowDialog()
 
                         openPDF = fDlg.StudentInstructionsOpenPDF.Checked
@@ -132,7 +132,7 @@ Partial Public Class StudentManagerForm
                 End If
             End If
 
-            Dim studentsProgress As New ProgressForm("Παραγωγή εγγράφων οδηγιών", "Παραγωγή εγγράφων οδηγιών", StudentsGrid.SelectedRows.Count, False, "", 100, 0, True)
+            Dim studentsProgress As New frmTools.ProgressForm("Παραγωγή εγγράφων οδηγιών", "Παραγωγή εγγράφων οδηγιών", StudentsGrid.SelectedRows.Count, False, "", 100, 0, True)
             studentsProgress.Show()
             For iVar = 0 To StudentsGrid.SelectedRows.Count - 1
                 studentsProgress.IncMainProgressBar(1)
