@@ -132,7 +132,7 @@ Partial Public Class StudentManagerForm
                 End If
             End If
 
-            Dim studentsProgress As New ProgressForm("Παραγωγή εγγράφων οδηγιών", "Παραγωγή εγγράφων οδηγιών", StudentsGrid.SelectedRows.Count, False, "", 100, 0, True)
+            Dim studentsProgress As New frmTools.ProgressForm("Παραγωγή εγγράφων οδηγιών", "Παραγωγή εγγράφων οδηγιών", StudentsGrid.SelectedRows.Count, False, "", 100, 0, True)
             studentsProgress.Show()
             For iVar = 0 To StudentsGrid.SelectedRows.Count - 1
                 studentsProgress.IncMainProgressBar(1)
