@@ -1,6 +1,6 @@
 Option Explicit On
 
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports MySql.Data.MySqlClient
 Imports cTools.CodesManager
 Imports cTools.pcCreate
@@ -24,7 +24,7 @@ Public Class GlobalProductCodesManager
     ''' myServApplications reads only the user's center-access table; myServAthina reads codes,
     ''' products, sessions and orders.
     ''' </summary>
-    Dim myServApplications, myServAthina As mysTools.mySQLServer
+    Dim myServApplications, myServAthina As sTools.mySQLServer
     ''' <summary>
     ''' The restricted branches in the queries test this for non-empty.
     ''' </summary>
@@ -34,9 +34,8 @@ Public Class GlobalProductCodesManager
 
     Dim cManager As cTools.CodesManager 'Το interface με την βάση για την διαχείριση κωδικών
     ''' <summary>
-    ''' MenuForm is late-bound. The object passed in must expose Activate,
-    ''' RefreshSubscriptionCodesOrders and OpenGartaNixPageInMembersArea, or those calls fail at run
-    ''' time.
+    ''' MenuForm is late-bound. The object passed in must expose Activate and
+    ''' RefreshSubscriptionCodesOrders, or those calls fail at run time.
     ''' </summary>
     Dim MenuForm As Object
 
@@ -47,8 +46,8 @@ Public Class GlobalProductCodesManager
 
         ' Add any initialization after the InitializeComponent() call.
         'Workaround for MySql Connections using linq
-        Me.myServApplications = New mysTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.garnero_applications, False)
-        Me.myServAthina = New mysTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.garnero_athina, False)
+        Me.myServApplications = New sTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.garnero_applications, False)
+        Me.myServAthina = New sTools.mySQLServer(myAppData.mySQLServerHost, myAppData.mySQLUsers, myAppData.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.garnero_athina, False)
         Me.myApp = myAppData 'Τα δεδομένα της εφαρμογής
         Me.cManager = New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
 
@@ -436,7 +435,7 @@ Public Class GlobalProductCodesManager
         End If
 
         'Εισηγωγή των προϊόντων στο Combobox, όλων των διαθέσιμων που υποστηρίζει το Drive Controller
-        gpcTools.PopulateComboBoxFromMYSQL(Me.AvailableProducts, myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, mysTools.mySQLServer.mySQLServers.garnero_athina, SQLAvProds, "ProductName", "ID")
+        gpcTools.PopulateComboBoxFromMYSQL(Me.AvailableProducts, myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, sTools.mySQLServer.mySQLServers.garnero_athina, SQLAvProds, "ProductName", "ID")
 
         'Αποφάσεις για το κουμπί, που θα εμφανίζει όλους του ΟΛΟΥΣ τους κωδικούς στο Mode
         Me.IDKentrou.Visible = CBool(myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_CM_Params")(0)("IDKentrouSelectVisible"))
@@ -674,7 +673,7 @@ Public Class GlobalProductCodesManager
                         ' cboClientID is the first administered center from the constructor, or -1
                         ' when the user administers none. The dialog is modal, so OrderPlacedOk is
                         ' read only after it closes.
-                        Dim frm As New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, Me.cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.SubscriptionCodeUpgrade, ids)
+                        Dim frm As New OrdTools.SubscriptionCodesOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, Me.cboClientID, OrdTools.SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, ids)
                         frm.ShowDialog()
                         If frm.OrderPlacedOk Then
                             MenuForm.RefreshSubscriptionCodesOrders()
@@ -719,7 +718,7 @@ Public Class GlobalProductCodesManager
     End Sub
 
     Private Sub HowToFindMyCodesLinkLabel_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles HowToFindMyCodesLinkLabel.LinkClicked
-        Me.MenuForm.OpenGartaNixPageInMembersArea(myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyCodesUrl"))
+        GMAppObjs.GMApplication.OpenGartaNixPageInMembersArea(myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyCodesUrl"))
     End Sub
 
     Private Sub ShowAllSubscriptionCodes_Click(sender As Object, e As EventArgs) Handles ShowAllSubscriptionCodes.Click
@@ -734,7 +733,7 @@ Public Class GlobalProductCodesManager
             For i As Integer = 0 To Me.GlobalProductCodes.SelectedRows.Count - 1
                 Dim codeToCheck As Integer = Me.GlobalProductCodes.SelectedRows(i).Cells("ID").Value
                 'Φορτώνουμε στο snc το εκπαιδευτικό ιστορικό
-                Dim SessionLoader As New sessionTools.SessionViewerFrm(myServAthina, sessionTools.SessionViewerFrm.PivotIDTypes.ProductCodeGlobal, codeToCheck, myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowSearchTools"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowExtraSessionInfo"), False, myApp.garnero_ldbName)
+                Dim SessionLoader As New sessionTools.SessionViewerFrm(myServAthina, sessionTools.SessionViewerFrm.PivotIDTypes.ProductCodeGlobal, codeToCheck, myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowSearchTools"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowExtraSessionInfo"), False, myApp.mylesson_ldbName)
                 SessionLoader.Show()
             Next i
         End If

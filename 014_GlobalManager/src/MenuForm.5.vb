@@ -1,5 +1,5 @@
 Imports GMAppObjs
-Imports mysTools
+Imports sTools
 Imports MySql.Data.MySqlClient
 Imports frmTools
 Imports OrdTools
@@ -31,7 +31,7 @@ Partial Public Class MenuForm
             Dim dr() As DataRow = Me.PanelDS.Tables("tblProductCodesGlobal").Select("ID IN (" & CodesList & ")")
             If dr.Count > 0 Then
                 Dim allAllowRenewBeforeEnd As Boolean = True
-                Dim myOnlineDateTime As New onlineDT.onlineDateTime
+                Dim myOnlineDateTime As New sTools.onlineDateTime
                 Dim currDT As DateTime = Now
                 Dim firstTime As Boolean = False
                 For i = 0 To dr.Count - 1
@@ -73,7 +73,7 @@ Partial Public Class MenuForm
             For i = 0 To Me.SubscriptionCodesList.CheckedItems.Count - 1
                 OrdersIDs(i) = CType(Me.SubscriptionCodesList.CheckedItems(i), DataRowView)("ID")
             Next
-            Dim myOrderForm As New SubscriptionCodesOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.Renew, OrdersIDs)
+            Dim myOrderForm As New SubscriptionCodesOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, OrdersIDs)
             myOrderForm.ShowDialog()
             ' Lists are reloaded only when the order form reports a placed order. A cancelled
             ' dialog leaves them as they are.
@@ -122,7 +122,7 @@ Partial Public Class MenuForm
             For i = 0 To Me.StudentsList.CheckedItems.Count - 1
                 StudentsIDs(i) = CType(Me.StudentsList.CheckedItems(i), DataRowView)("RealID")
             Next
-            Dim myOrderForm As New StudentsOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, StudentsOrderForm.StudentOrderType.Renew, StudentsIDs, GMApplication.myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), GMApplication.myApp.mylesson_ldbName)
+            Dim myOrderForm As New StudentsOrderForm(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, cboClientID, StudentsOrderForm.StudentOrderType.RenewStudent, StudentsIDs, GMApplication.myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), GMApplication.myApp.mylesson_ldbName)
             myOrderForm.ShowDialog()
             If myOrderForm.OrderPlacedOk Then
                 Me.Cursor = Cursors.WaitCursor
@@ -263,7 +263,7 @@ Partial Public Class MenuForm
             ' comes from the Global server on the next line.
             Dim sqlServer As New mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.SchoolBranch, False)
             Dim sqlServerGE As New mySQLServer(GMApplication.myApp.mySQLServerHost, GMApplication.myApp.mySQLUsers, GMApplication.myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.Global, False)
-            Dim myOnlineDateTime As New onlineDT.onlineDateTime
+            Dim myOnlineDateTime As New sTools.onlineDateTime
             Dim currIPAddress As String
             Dim ProgressCounter As Integer = 0
             Dim sleepSeconds As Integer

@@ -1,11 +1,10 @@
 Imports System.Threading
-Imports mysTools.mySQLServer
+Imports sTools.mySQLServer
 Imports frmTools.GUIThreadSafeFunctions
 Imports GMAppObjs.GMApplication
-Imports generalDTTools.gDBTools
+Imports sTools.gDBTools
 Imports MySql.Data.MySqlClient
-Imports mysTools
-Imports encdec
+Imports sTools
 
 Public Class SchoolStudentsServiceOrderForm
     Inherits frmTools.BaseResizerForm
@@ -74,15 +73,15 @@ Public Class SchoolStudentsServiceOrderForm
             ' table names. "WHERE 1=0" loads only the columns and returns no rows.
             Dim SelectArray(0 To 7) As String
             SelectArray(0) = "SELECT * FROM `garnero_sales`.`tblOrders` WHERE 1=0"
-            SelectArray(1) = "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrderTypesIDs.SchoolStudentsService
+            SelectArray(1) = "SELECT * FROM `garnero_sales`.`tblOrdersTypes` WHERE ID = " & OrdersTools.OrdersTypes.SchoolStudentsService
             SelectArray(2) = "SELECT * FROM `garnero_sales`.`tblOrdersSchoolStudentsService` WHERE 1=0"
             SelectArray(3) = "SELECT * FROM `garnero_sales`.`tblClientsPaymentsOptions` WHERE cboClientID = " & cboClientID
             SelectArray(4) = "SELECT * FROM `garnero_athina`.`tblGPApp_CenterParams_General` WHERE cboKodikosKentrouID = " & cboClientID
             SelectArray(5) = "SELECT * FROM `garnero_sales`.`tblSchoolStudentsServices`"
             SelectArray(6) = "SELECT * FROM `garnero_sales`.`tblSchoolStudentsServicesCostInfo`"
-            ' Any row here means an order of this type, past OrderPlaced and not cancelled,
+            ' Any row here means an order of this type, not cancelled and not yet confirmed,
             ' already exists for the client. That blocks both enabling and placing a new one.
-            SelectArray(7) = "SELECT ord.`ID` FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.OrderPlaced & " AND `cboOrderTypesID` = " & OrdersTools.OrderTypesIDs.SchoolStudentsService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
+            SelectArray(7) = "SELECT ord.`ID` FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE `cboClientID` = " & cboClientID & " AND `OrderStatus` > " & OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed & " AND `cboOrderTypesID` = " & OrdersTools.OrdersTypes.SchoolStudentsService & " AND `OrderCancelled` = 0 ORDER BY `OrderPlacedDT` ASC"
 
             Dim TableNamesArray(0 To 7) As String
             TableNamesArray(0) = "tblOrders"
@@ -94,7 +93,7 @@ Public Class SchoolStudentsServiceOrderForm
             TableNamesArray(6) = "tblSchoolStudentsServicesCostInfo"
             TableNamesArray(7) = "curPendingOrders"
 
-            Me.myDataLoader = New mySQLDataLoader("00105105400100104<5<:04Z4<51049", OrderDS, SelectArray, TableNamesArray, mysTools.mySQLServer.mySQLServers.AthinaServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
+            Me.myDataLoader = New mySQLDataLoader("00105105400100104<5<:04Z4<51049", OrderDS, SelectArray, TableNamesArray, sTools.mySQLServer.mySQLServers.AthinaServer, Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "", False, -1, 30, False)
 
         End If
 
@@ -158,7 +157,7 @@ Public Class SchoolStudentsServiceOrderForm
                             Dim ErrMessage As String = ""
                             Dim CommandText As String = ""
 
-                            Dim TempmySQLServer As mySQLServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mysTools.mySQLServer.mySQLServers.AthinaServer, False)
+                            Dim TempmySQLServer As mySQLServer = New mySQLServer(Me.mySQLServerHost, Me.mySQLUsers, Me.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.AthinaServer, False)
 
                             ' Everything up to TransactionEnd runs on this one connection and
                             ' transaction: the order row, the service row, the execution, the
@@ -193,13 +192,13 @@ Public Class SchoolStudentsServiceOrderForm
                                     Me.WhatToDoLabel.Text = OrdersTools.GetWhatToDoAfterOrderPlacementText(OrderTypeNeedsActivationBeforeConfirm, OrderTypeCanBePaidWithCredit, False, ClientCredStrat, ClientCredDays, ClientCredSum, curOrderTotalCost, Me.CanClientPlaceOrder, Me.ExecuteLevel, Me.ValidUntilDT, Me.IsClientCreditUsedToPay, Nothing)
 
                                     If Me.CanClientPlaceOrder = True Then
-                                        Dim Dummy As onlineDT.onlineDateTime = New onlineDT.onlineDateTime
+                                        Dim Dummy As sTools.onlineDateTime = New sTools.onlineDateTime
                                         ' NetSum stores the cost before VAT and FPA stores the
                                         ' client's VAT percent, so the total with VAT is not
                                         ' stored in this row. The result of this call is used as
                                         ' the new order's ID by the service row and the execution
                                         ' query.
-                                        CommandText = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrderTypesIDs.SchoolStudentsService & "');"
+                                        CommandText = "INSERT INTO `garnero_sales`.`tblOrders` (`cboClientID`, `OrderPlacedDT`, `NetSum`, `FPA`, `OrderStatus`, `OrderExecuted`, `CreditUsed`, `InvoiceNeeded`, `InvoiceIssued`, `cboInvoicesID`, `cboOrderTypesID`) VALUES (@cboClientID, now(), @NetSum, @FPA, '3', '0', @CreditUsed, @InvoiceNeeded, '0', NULL, '" & OrdersTools.OrdersTypes.SchoolStudentsService & "');"
                                         Dim ReturnedID As Integer = TempmySQLServer.ExecuteSqlCommand(CommandText, TempmySQLServer.GetParamArrayList("@cboClientID", Me.cboClientID, "@NetSum", ConvertDoubleToMySqlString(Me.curSubscriptionNetCost), "@FPA", ConvertDoubleToMySqlString(Me.curClientFPA), "@CreditUsed", mySQLServer.ConvertBooleanToMySqlValueNullable(Me.IsClientCreditUsedToPay, 0, 1), "@InvoiceNeeded", mySQLServer.ConvertBooleanToMySqlValueNullable(Me.curOrderNeedsInvoice, 0, 1)), ErrMessage, True, myConn, myTrans, -1, False, False)
 
                                         If ReturnedID > 0 Then
@@ -215,10 +214,10 @@ Public Class SchoolStudentsServiceOrderForm
                                                 Dim SSSOrderStatusUpdateOK As Boolean = False
                                                 Dim SSSClientCreditUpdateOK As Boolean = False
 
-                                                ' With ExecuteLevel None the order is only recorded,
+                                                ' With ExecuteLevel DoNotExecute the order is only recorded,
                                                 ' and that counts as success for the steps that
                                                 ' follow.
-                                                If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.None Then
+                                                If Me.ExecuteLevel <> OrdersTools.OrderExecuteLevels.DoNotExecute Then
                                                     CommandText = "SELECT ord.`ID` as `OrderID`, ord.*, ordt.* FROM `garnero_sales`.`tblOrders` as ord INNER JOIN `garnero_sales`.`tblOrdersTypes` as ordt ON ord.`cboOrderTypesID` = ordt.`ID` WHERE ord.`ID` = " & ReturnedID
                                                     Dim NewOrderRows As DataTable = TempmySQLServer.GetDataTable(CommandText, Nothing, ErrMessage, False, -1, False, myConn, myTrans)
                                                     If Not (NewOrderRows Is Nothing) AndAlso NewOrderRows.Rows.Count = 1 Then

@@ -36,9 +36,9 @@ Partial Public Class StudentManagerForm
             '--------------------------------------------------
             'Produce New Username and Password
             'Create OnlineUser by calling CodesManager in garnero_athina(Students)
-            Dim cManager As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "YOUR_CODES_MANAGER_KEY")
+            Dim cManager As New cTools.CodesManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049")
             Dim myOnlineDateTime As New sTools.onlineDateTime
-            Dim studMan As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "YOUR_CODES_MANAGER_KEY", True)
+            Dim studMan As New StudentManager(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", True)
             Dim blnParametersOk As Boolean
             blnParametersOk = False
             'Create a DataTable to add Enotites
@@ -200,9 +200,8 @@ Partial Public Class StudentManagerForm
     End Sub
 
     Private Sub HowToFindMyStudentsLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HowToFindMyStudentsLinkLabel.LinkClicked
-        ' MenuForm is declared As Object, so this call and myApp are resolved at run time. It
-        ' reads the help URL from the first row of tblGMApp_HelpParams.
-        MenuForm.OpenGartaNixPageInMembersArea(MenuForm.myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyStudentsUrl"))
+        ' It reads the help URL from the first row of tblGMApp_HelpParams.
+        GMAppObjs.GMApplication.OpenGartaNixPageInMembersArea(GMAppObjs.GMApplication.myApp.AppDS.Tables("tblGMApp_HelpParams")(0)("HowToFindMyStudentsUrl"))
     End Sub
 
     Private Sub UserDisconnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles UserDisconnect.Click

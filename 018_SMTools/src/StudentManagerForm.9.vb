@@ -47,7 +47,7 @@ Partial Public Class StudentManagerForm
         Dim dt As DataTable
 
 
-        Dim myEB As New sTools.Encrypt("ENCRYPTION_KEY_PLACEHOLDER")
+        Dim myEB As New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
 
         Sql = "SELECT * FROM tblUsers WHERE `RealID` = " & StudentRealID
         dt = myS.GetDataTable(Sql, myS.GetParamArrayList, ErrMessage)
@@ -300,7 +300,7 @@ Partial Public Class StudentManagerForm
                     ' must hold an integer.
                     Dim StudentsID() As Integer = Array.ConvertAll(cStudentsID, Function(s) Integer.Parse(s))
 
-                    Dim ExtendStudentsForm As New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.Expired, StudentsID)
+                    Dim ExtendStudentsForm As New OrdTools.StudentsOrderForm(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, cboClientID, OrdTools.StudentsOrderForm.StudentOrderType.RenewStudent, StudentsID, myApp.AppDS.Tables("tblGMApp_Params")(0)("NewStudentOrder"), myApp.mylesson_ldbName)
 
                     ExtendStudentsForm.ShowDialog()
 
