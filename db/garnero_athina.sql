@@ -98,6 +98,8 @@ CREATE TABLE `tbl_s_SessionsParts_Platform` (
   `SecsPlatformNotActive` INT DEFAULT 0
 );
 
+-- SubmitPressed is a plain TINYINT: Session writes every column of its in-memory row back as text, and a
+-- TINYINT(1) column reads as Boolean, whose "True" MariaDB stores as 0.
 CREATE TABLE `tbl_s_SessionsParts_Question` (
   `ID` INT AUTO_INCREMENT PRIMARY KEY,
   `cboSessionsPartsID` INT DEFAULT 0,
@@ -113,7 +115,7 @@ CREATE TABLE `tbl_s_SessionsParts_Question` (
   `QuestionSessionScore` DOUBLE DEFAULT 0,
   `QuestionMaxScore` DOUBLE DEFAULT 0,
   `cboQuestionSessionScoreTypeID` INT DEFAULT 0,
-  `SubmitPressed` TINYINT(1) DEFAULT 0,
+  `SubmitPressed` TINYINT DEFAULT 0,
   `RefreshTimesPressedCount` INT DEFAULT 0,
   `AnswerVideoViewsCount` INT DEFAULT 0,
   `AnswerVideoTimeSecs` INT DEFAULT 0

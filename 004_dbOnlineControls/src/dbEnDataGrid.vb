@@ -63,7 +63,7 @@ Public Class dbEnDataGrid
         ' Initialize mySQL Server connection classes
         myServ = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", Connection, False)
         If Connection = mySQLServer.mySQLServers.Custom Then myServ.SetExternalmySQLServer(CustomConnection)
-        schemaServer = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, UsagePassword:="00105105400100104<5<:04Z4<51049")
+        schemaServer = New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, UsagePassword:="00105105400100104<5<:04Z4<51049", SetmySQLServer:=mySQLServer.mySQLServers.Schema)
 
         ' Read database schema table
         Dim sqlSchemaKomanda As String = "SELECT * FROM `tbl_Relations` WHERE cboDatabase = '" & MySqlHelper.EscapeString(If(Me.DatabaseName, "")) & "' AND cboTable = '" & MySqlHelper.EscapeString(If(Me.DataTable, "")) & "'"
