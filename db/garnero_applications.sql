@@ -13,6 +13,8 @@ CREATE TABLE `tblApplications` (
   `AppIntroMessage` TEXT,
   `AppEnabled` TINYINT(1) DEFAULT 0,
   `AppTablePrefixName` VARCHAR(255),
+  -- The tables of the signed-in user's rights, loaded by galtaNix.UserData into UserAppDS.
+  `UserTablePrefixName` VARCHAR(255),
   `UpdateStatus` TINYINT(1) DEFAULT 0,
   `UpdateWithVersion` TINYINT(1) DEFAULT 0,
   `UpdateFTPFolder` VARCHAR(255),

@@ -478,9 +478,9 @@ Public Class AppData
                                                     'The app must close in order to be updated
                                                     HasToCloseForUpdates = True
 
-                                                    Shell(AppPath & "\AppUpdateCopy.exe " & ControlChars.Quote & AppUpdatesPath & ControlChars.Quote & " " _
+                                                    Shell(IO.Path.Combine(AppPath, "AppUpdateCopy.exe") & " " & ControlChars.Quote & AppUpdatesPath & ControlChars.Quote & " " _
                                                                   & ControlChars.Quote & AppPath & ControlChars.Quote & " " _
-                                                                  & ControlChars.Quote & AppPath & "\" & AppExeName & ControlChars.Quote & " ETUJF20X " & AppRegPathKey & " " & gDBTools.GetFieldValueIfNotDBNull(AppDS.Tables(tblApplications).Rows(0), "ApplicationName", False), AppWinStyle.Hide, False, -1)
+                                                                  & ControlChars.Quote & IO.Path.Combine(AppPath, AppExeName) & ControlChars.Quote & " ETUJF20X " & AppRegPathKey & " " & gDBTools.GetFieldValueIfNotDBNull(AppDS.Tables(tblApplications).Rows(0), "ApplicationName", False), AppWinStyle.Hide, False, -1)
 
                                                 Else
                                                     MsgBox("Δεν ήταν δυνατό να βρεθεί η εφαρμογή AppUpdateCopy που θα εγκαταστήσει τις ενημερώσεις που έχουν ληφθεί. " _
@@ -553,10 +553,10 @@ Public Class AppData
 
                                         If My.Computer.FileSystem.FileExists(AppPath & "\AppUpdateCopy.exe") Then
 
-                                            Shell(ControlChars.Quote & AppPath & "\AppUpdateCopy.exe" & ControlChars.Quote & " " _
+                                            Shell(ControlChars.Quote & IO.Path.Combine(AppPath, "AppUpdateCopy.exe") & ControlChars.Quote & " " _
                                                           & ControlChars.Quote & AppUpdatesPath & ControlChars.Quote & " " _
                                                           & ControlChars.Quote & AppPath & ControlChars.Quote & " " _
-                                                          & ControlChars.Quote & AppPath & "\" & AppExeName & ControlChars.Quote & " ETUJF20X " _
+                                                          & ControlChars.Quote & IO.Path.Combine(AppPath, AppExeName) & ControlChars.Quote & " ETUJF20X " _
                                                           & AppRegPathKey & " " & AppThreadName, AppWinStyle.NormalFocus, False, -1)
 
                                             'Signals the app to close so that AppUpdateCopy can install the new files
