@@ -40,7 +40,7 @@ Public Class CodesRemoveForm
                         ' Codes shorter than five characters throw here, and the Catch below then
                         ' ends loading for every remaining product.
                         aCode = aCode.Substring(0, 5)
-                        aProduct.ProductName += " (" & aCode & " ...)"
+                        aProduct = New RegistryProduct(aProduct.ProductName & " (" & aCode & " ...)", aProduct.ProductCodeID)
                         AvPrs(i) = aProduct
                     End If
                 Next

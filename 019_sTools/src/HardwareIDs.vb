@@ -140,10 +140,10 @@ Public Class HardwareIDs
         Dim objQuery As SelectQuery
         Dim mos As ManagementObjectSearcher
         Dim mbID As String = String.Empty
-        'Εκτελούμε ένα SELECT query στο ManagementObjectSearcher από το WMI στο operating system
-        objQuery = New SelectQuery("Win32_BaseBoard")
-        mos = New ManagementObjectSearcher(objQuery)
         Try
+            'Εκτελούμε ένα SELECT query στο ManagementObjectSearcher από το WMI στο operating system
+            objQuery = New SelectQuery("Win32_BaseBoard")
+            mos = New ManagementObjectSearcher(objQuery)
             'Τρέχουμε το query και εφαρμόζουμε τα αποτελέσματα
             For Each mo In mos.Get()
                 'Ανασύρουμε την παράμετρο SerialNumber από το αποτέλεσμα

@@ -468,6 +468,7 @@ Partial Public Class Security
 
                     'new beacon code to block the license for new session until beacon conditions are met
                     CheckBeaconStatus(beaconOk, verifiedInSchool, BeaconMessage, BeaconShortMessage)
+                    IsVerifiedinSchool = verifiedInSchool
 
                     ' A failed beacon check always fails the result, but the dialog appears only
                     ' when there is a message.

@@ -88,6 +88,7 @@ Partial Public Class Security
                     ' The site check runs only after the database side has validated, so any
                     ' beacon failure overrides an otherwise good result.
                     CheckBeaconStatus(BeaconOK, BeaconUninstall, stopCode, errMsg)
+                    IsVerifiedinSchool = BeaconUninstall
 
                     If BeaconOK = False Then
                         ' The dialog appears only once per failure streak, because it is skipped

@@ -152,6 +152,7 @@ Partial Public Class Security
             ' row is never kept. If the query itself fails, CodeConcurrencyStatusReturned is left
             ' as the caller passed it.
             InternalProductCodeInfoDataRec = PCInfoDataRec
+            ProductCodeIDAssigned = If(PCInfoDataRec Is Nothing, -1, recID)
             ProductCodeData = PCInfoDataRec
 
         Catch ex As Exception
