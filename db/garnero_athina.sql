@@ -439,9 +439,10 @@ CREATE TABLE `tblPCsRecorded` (
   `Sign` TEXT
 );
 
+-- ProductCode is unique: CodesManager draws a new random code on the server's duplicate-entry error.
 CREATE TABLE `tblProductCodesGlobal` (
   `ID` INT AUTO_INCREMENT PRIMARY KEY,
-  `ProductCode` VARCHAR(255),
+  `ProductCode` VARCHAR(255) UNIQUE,
   `cboAvailableProductsID` INT DEFAULT 0,
   `cboKentroID` INT DEFAULT 0,
   `cboPCsRecordedID` INT DEFAULT 0,

@@ -9,6 +9,13 @@ Public Class CodesManager
     Public Enum CodeCreationTypes
         Random = 1
         SignleCode = 3
+        ' The codes that the orders and the student forms create, each for its purpose, all with a
+        ' random code of their own (they pass no SingleCode).
+        SubscriptionCode = Random
+        ForStudentAuthorAndKampa = Random
+        SingleCodeForSpecificProduct = Random
+        ForComboUsers = Random
+        CoursePlanStudent = Random
     End Enum
 
 #End Region
