@@ -44,6 +44,19 @@ Public Class AccServerTests
         Assert.False(File.Exists(Path.Combine(Work, "none.mdb")))
     End Sub
 
+    ' OfficeTools reads the file of the open Access project through accServer (Access2010).
+    <Fact>
+    Public Sub OfficeToolsReadsTheOpenAccessProject()
+        Dim aApp = New With {.CurrentProject = New With {.FullName = LocalDB}}
+        Dim dt As DataTable
+        ' On failure it shows a message box, which the timer closes so that the test fails.
+        Using closer As New Threading.Timer(Sub(s) Application.OpenForms.Cast(Of Form).ToList().ForEach(Sub(f) f.Invoke(New MethodInvoker(AddressOf f.Close))), Nothing, 10000, Threading.Timeout.Infinite)
+            dt = OfficeTools.AccessTools.GetDataTableFromOpenAccessDatabase(aApp, "SELECT * FROM tblCompleteAutoFillPlans WHERE ID = 3")
+        End Using
+        Assert.NotNull(dt)
+        Assert.Equal("Πλάνο Γ", Assert.Single(dt.Rows.Cast(Of DataRow))("CompleteAutoFillPlanName"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.Delete(Work, True)
     End Sub

@@ -93,9 +93,9 @@ Partial Public Module AccessTools
     ''' Access application object. Returns Nothing after a message box when the query fails.
     ''' </summary>
     Public Function GetDataTableFromOpenAccessDatabase(ByVal aApp As Object, ByVal SqlStr As String) As DataTable
-        Dim No As New accTools.accServer : Dim SourceTable As DataTable = Nothing
+        Dim No As New sTools.accServer : Dim SourceTable As DataTable = Nothing
         No.SetLocalDatabaseFullPath(aApp.CurrentProject.FullName, "")
-        No.SetdbVersion(accTools.accServer.dbVersions.Access2010)
+        No.SetdbVersion(sTools.accServer.dbVersions.Access2010)
         If No.GetLocalDataTable(SqlStr, SourceTable) = True Then
             Return SourceTable
         Else
