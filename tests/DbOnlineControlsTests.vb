@@ -26,8 +26,12 @@ Public Class DbOnlineControlsTests
         Return frm
     End Function
 
+    ' The grid takes a new load only once the thread of the previous one has ended.
     Private Shared Sub WaitLoaded(frm As Form)
-        PumpUntil(Function() Find(Of Label)(frm, "RecordCount").Text <> "Record Count" AndAlso Grid(frm).Enabled)
+        Dim LoadThread = GetType(dbEnDataGrid).GetField("LoadThread", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim Loader = Find(Of dbEnDataGrid)(frm, "EnchancedDataGrid")
+        PumpUntil(Function() Find(Of Label)(frm, "RecordCount").Text <> "Record Count" AndAlso Grid(frm).Enabled AndAlso
+                      Not CType(LoadThread.GetValue(Loader), Threading.Thread).IsAlive)
     End Sub
 
     Private Shared Function Grid(frm As Form) As DataGridView
