@@ -69,6 +69,11 @@ Public Class SingleGlobalManagerUserEditCreateRec
     ''' Loads the user with the base's ID and keeps the row in InitRec for a revert.
     ''' </summary>
     Public Overrides Function EditRecordExtraSetup() As Boolean
+        ' ID 0: the users list was loaded with no user selected, so there is nothing to edit.
+        If ID <= 0 Then
+            Hide()
+            Return False
+        End If
         Try
             Dim ErrMessage As String = ""
             Dim l_UserDT As DataTable = myServ.GetDataTable("SELECT * FROM `garnero_applications`.`tblUsers` WHERE `ID` = @ID", myServ.GetParamArrayList("@ID", ID), ErrMessage, False, -1, False, Nothing, Nothing)
