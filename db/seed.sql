@@ -81,3 +81,8 @@ INSERT INTO `garnero_sales`.`tblSchoolStudentsServices` (`ID`, `myExcelID`, `Min
 INSERT INTO `garnero_sales`.`tblSchoolStudentsServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (100, -1);
 INSERT INTO `garnero_sales`.`tblCustomGUIServices` (`ID`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `InvoiceOverride`, `myExcelID`) VALUES (1, 365, 0, 0, 0, 7);
 INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (80, -1);
+
+-- The student manager (018_SMTools): the kinds of student account (StudentType: 1 a home student, 2 a school
+-- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
+INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
+INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');

@@ -2,6 +2,8 @@ Imports galtaNix
 Imports Microsoft.Win32
 Imports SMTools
 Imports sTools
+Imports Telerik.WinControls.UI
+Imports Excel = Microsoft.Office.Interop.Excel
 
 ' The Global Manager signed in as the seeded user, as MenuForm_Load builds it (GMApplication.myApp), with
 ' client 100 of db/seed.sql as the centre the user runs (tblGMUser_CentersAdmin, read by the student
@@ -41,15 +43,17 @@ Public Class SMToolsFixture
 End Class
 
 ' The student manager's jobs, from its buttons, on the students of centre 14000 (emptied before each
-' test).
+' test), under the Greek culture of its users (dd/mm/yyyy dates).
 Public Class SMToolsTests
     Implements IClassFixture(Of SMToolsFixture), IDisposable
     Const Centre As Integer = 14000
     Private ReadOnly f As SMToolsFixture
     Private ReadOnly Manager As StudentManagerForm
+    Private ReadOnly Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
 
     Public Sub New(fixture As SMToolsFixture)
         f = fixture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
         Run("DELETE FROM tblUsers WHERE cboKodikosKentrou = " & Centre)
         Manager = New StudentManagerForm(f.App, New Form)
         Manager.Show()
@@ -59,6 +63,7 @@ Public Class SMToolsTests
         For Each Form In Application.OpenForms.Cast(Of Form)().ToList()
             Form.Close()
         Next
+        Threading.Thread.CurrentThread.CurrentCulture = Culture
     End Sub
 
     Private Sub Run(ParamArray Statements() As String)
@@ -74,9 +79,23 @@ Public Class SMToolsTests
     End Function
 
     ' A student of the centre; ExpireDate is dd/mm/yyyy text, as the code keeps it.
-    Private Sub AddStudent(UserName As String, Optional ExpireDate As String = "31/12/2030", Optional More As String = "")
-        Run("INSERT INTO tblUsers (ID, UserName, Password, Name, SurName, Phones, MaxHours, TotalHours, StartDate, ExpireDate, cboKodikosKentrou" & If(More = "", "", ", " & More.Split("="c)(0)) & ") " &
-            "VALUES (1 + (SELECT IFNULL(MAX(u.ID), 0) FROM tblUsers u), '" & UserName & "', 'pw', 'Maria', 'Papa', '2101234567', 40, 2, '01/01/2024', '" & ExpireDate & "', " & Centre & If(More = "", "", ", " & More.Split("="c)(1)) & ")")
+    ' A student of the centre with units 1001 and 1002, as CreateUser leaves it (ID = RealID); ExpireDate is
+    ' dd/mm/yyyy text, as the code keeps it. Returns the RealID.
+    Private Function AddStudent(UserName As String, Optional ExpireDate As String = "31/12/2030", Optional OtherInfo As String = "") As Integer
+        Run("INSERT INTO tblUsers (UserName, Password, Name, SurName, Phones, MaxHours, TotalHours, StartDate, ExpireDate, cboKodikosKentrou, OtherInfo, StudentClass, StudentMessage) " &
+            "VALUES ('" & UserName & "', 'pw', 'Maria', 'Papa', '2101234567', 40, 2, '01/01/2024', '" & ExpireDate & "', " & Centre & ", '" & OtherInfo & "', '', '')",
+            "UPDATE tblUsers SET ID = RealID WHERE UserName = '" & UserName & "'",
+            "INSERT INTO tblEnotitesUsers (cboUserID, cboKodikosKentrou, cboEnotitaID, Visible, `Accessible`) SELECT u.ID, " & Centre & ", e.ID, -1, -1 FROM tblUsers u, tblSMEnotites e WHERE UserName = '" & UserName & "' AND e.ID IN (1001, 1002)")
+        Return CInt(Value("SELECT RealID FROM tblUsers WHERE UserName = '" & UserName & "'"))
+    End Function
+
+    Private Function Units(RealID As Integer) As String
+        Return CStr(Value("SELECT IFNULL(GROUP_CONCAT(cboEnotitaID ORDER BY cboEnotitaID), '') FROM tblEnotitesUsers WHERE cboUserID = " & RealID & " AND cboKodikosKentrou = " & Centre))
+    End Function
+
+    ' A product code of the centre, as the student's OtherInfo names it.
+    Private Sub AddCode(Code As String)
+        Run("INSERT INTO tblProductCodesGlobal (ProductCode, cboKentroID, ExpireDate) VALUES ('" & Code & "', " & Centre & ", '2030-12-31')")
     End Sub
 
     Private Sub Click(frm As Form, Name As String)
@@ -99,6 +118,387 @@ Public Class SMToolsTests
         For Each r As DataGridViewRow In Grid().Rows
             If UserNames.Contains(CStr(r.Cells("UserName").Value)) Then r.Selected = True
         Next
+    End Sub
+
+    Private Function Opened(Of T As Form)() As T
+        Return Application.OpenForms.OfType(Of T)().Last()
+    End Function
+
+    ' Ticks or clears a unit in the student editor's tree as a click on its box does.
+    Private Sub TickUnit(Editor As Form, UnitID As Integer, Optional Checked As Boolean = True)
+        Dim Tree = Find(Of TreeView)(Editor, "EnotitesTree")
+        Dim Node = Tree.Nodes("e" & UnitID)
+        Node.Checked = Checked
+        GetType(TreeView).GetMethod("OnNodeMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Tree, {New TreeNodeMouseClickEventArgs(Node, MouseButtons.Left, 1, 0, 0)})
+    End Sub
+
+    ' The full editor, opened by CreateStudent or EditStudent, once its worker thread has loaded it.
+    Private Function Editor() As CreateEditUsernameForm
+        Dim frm = Opened(Of CreateEditUsernameForm)()
+        PumpUntil(Function() frm.ControlBox AndAlso frm.Enabled AndAlso Find(Of TreeView)(frm, "EnotitesTree").Nodes.Count > 0)
+        Return frm
+    End Function
+
+    ' J2: a student made in the full editor, with the units ticked, the signed fields and a help-video row.
+    <Fact>
+    Public Sub CreatesAStudent()
+        Click(Manager, "CreateStudent")
+        Dim frm = Editor()
+        Find(Of TextBox)(frm, "_Name").Text = "Nikos"
+        Find(Of TextBox)(frm, "SurName").Text = "Georgiou"
+        Find(Of TextBox)(frm, "Phones").Text = "2107654321"
+        Find(Of TextBox)(frm, "Username").Text = "smcreate"
+        Find(Of TextBox)(frm, "Password").Text = "secret"
+        Find(Of TextBox)(frm, "cboKodikosKentrou").Text = CStr(Centre)
+        Find(Of NumericUpDown)(frm, "MaxHours").Value = 30
+        Find(Of ComboBox)(frm, "StudentType").SelectedValue = 1
+        TickUnit(frm, 1001)
+        TickUnit(frm, 1003)
+        Click(frm, "CreateSaveUser")
+
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE UserName = 'smcreate'").Rows(0)
+        Assert.Equal("Georgiou", User("SurName"))
+        Assert.Equal(Centre, CInt(User("cboKodikosKentrou")))
+        Assert.Equal(30.0, CDbl(User("MaxHours")))
+        Assert.Equal(1, CInt(User("StudentType")))
+        Assert.Equal(Today.AddDays(365).ToString("dd/MM/yyyy"), User("ExpireDate"))
+        Assert.Equal(User("RealID"), User("ID"))
+        Assert.Equal(User("ID") & " smcreate secret", f.Enc.DecryptString(CStr(User("ID4"))))
+        Assert.Equal("1001,1003", Units(CInt(User("ID"))))
+        Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersParams_HelpVideos WHERE cboUserRealID = " & User("RealID")))
+    End Sub
+
+    ' J3: the full editor (EditStudentType 1) changes the student's fields, signs and units; a new expiry
+    ' date reaches the product code in OtherInfo.
+    <Fact>
+    Public Sub EditsAStudentInTheFullEditor()
+        AddCode("SMEDIT-CODE")
+        Dim RealID = AddStudent("smedit", OtherInfo:="SMEDIT-CODE")
+        SelectStudents("smedit")
+        Click(Manager, "EditStudent")
+        Dim frm = Editor()
+        Assert.Equal("Papa", Find(Of TextBox)(frm, "SurName").Text)
+        Find(Of TextBox)(frm, "SurName").Text = "Edited"
+        Find(Of NumericUpDown)(frm, "MaxHours").Value = 50
+        Find(Of DateTimePicker)(frm, "ExpireDate").Value = New Date(2031, 6, 30)
+        Assert.True(Find(Of TreeView)(frm, "EnotitesTree").Nodes("e1002").Checked)
+        TickUnit(frm, 1002, False)
+        TickUnit(frm, 1003)
+        Click(frm, "CreateSaveUser")
+
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
+        Assert.Equal("Edited", User("SurName"))
+        Assert.Equal("30/06/2031", User("ExpireDate"))
+        Assert.Equal("50", f.Enc.DecryptString(CStr(User("ID1"))))
+        Assert.Equal("30/06/2031", f.Enc.DecryptString(CStr(User("ID2"))))
+        Assert.Equal("1001,1003", Units(RealID))
+        Assert.Equal(New Date(2031, 6, 30), Value("SELECT ExpireDate FROM tblProductCodesGlobal WHERE ProductCode = 'SMEDIT-CODE'"))
+    End Sub
+
+    ' J4: the client editor (EditStudentType 2, for an administrator) sets the class, the message, the
+    ' state and which units are visible, and the student's platform options.
+    <Fact>
+    Public Sub EditsAStudentInTheClientEditor()
+        Dim RealID = AddStudent("smclient")
+        Dim Params = f.App.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)
+        Params("EditStudentType") = 2
+        Try
+            SelectStudents("smclient")
+            Click(Manager, "EditStudent")
+        Finally
+            Params("EditStudentType") = 1
+        End Try
+        Dim frm = Opened(Of ClientEditUsernameForm)()
+        Assert.True(frm.Visible)
+        Find(Of TextBox)(frm, "StudentClass").Text = "B2 evening"
+        Find(Of TextBox)(frm, "StudentMessage").Text = "See you on Monday"
+        Find(Of RadioButton)(frm, "Finished").Checked = True
+        Dim List = Find(Of CheckedListBox)(frm, "EnotitesVisible")
+        Assert.Equal(2, List.Items.Count)
+        List.SetItemChecked(1, False)
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(frm, "SendChanges")
+        Assert.Equal({"Η αποθήκευση έγινε με επιτυχία."}, Seen)
+
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
+        Assert.Equal("B2 evening", User("StudentClass"))
+        Assert.Equal("See you on Monday", User("StudentMessage"))
+        Assert.True(CBool(User("Finished")))
+        Assert.Equal("1001", Value("SELECT GROUP_CONCAT(cboEnotitaID) FROM tblEnotitesUsers WHERE Visible <> 0 AND cboUserID = " & RealID))
+        Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersAthinaOptions WHERE cboUserRealID = " & RealID))
+        Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersEduPlanOptions WHERE cboUserRealID = " & RealID))
+    End Sub
+
+    ' J5: the selected students go with their visits, lessons, units, options and product code.
+    <Fact>
+    Public Sub DeletesStudents()
+        AddCode("SMDEL-CODE")
+        Dim RealID = AddStudent("smdel1", OtherInfo:="SMDEL-CODE")
+        AddStudent("smdel2")
+        AddStudent("smkeep")
+        Run("INSERT INTO tblVisits (cboStudentID, cboStudentRealID, cboKodikosKentrou, VisitStart) VALUES (" & RealID & ", " & RealID & ", " & Centre & ", NOW())",
+            "INSERT INTO tblLessons (cboVisitID, cboEnotitaID) SELECT MAX(ID), 1001 FROM tblVisits WHERE cboStudentID = " & RealID,
+            "INSERT INTO tblUsersParams_HelpVideos (cboUserRealID) VALUES (" & RealID & ")")
+        SelectStudents("smdel1", "smdel2")
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "Yes", "OK")
+        Click(Manager, "DeleteStudent")
+        Assert.Equal("Οι επιλεγμένοι μαθητές διαγράφηκαν με επιτυχία.", Seen.Last())
+
+        Assert.Equal("smkeep", Value("SELECT GROUP_CONCAT(UserName) FROM tblUsers WHERE cboKodikosKentrou = " & Centre))
+        Assert.Equal("", Units(RealID))
+        Assert.Equal(0L, Value("SELECT COUNT(*) FROM tblVisits WHERE cboStudentID = " & RealID))
+        Assert.Equal(0L, Value("SELECT COUNT(*) FROM tblLessons l LEFT JOIN tblVisits v ON v.ID = l.cboVisitID WHERE v.ID IS NULL"))
+        Assert.Equal(0L, Value("SELECT COUNT(*) FROM tblUsersParams_HelpVideos WHERE cboUserRealID = " & RealID))
+        Assert.Equal(0L, Value("SELECT COUNT(*) FROM tblProductCodesGlobal WHERE ProductCode = 'SMDEL-CODE'"))
+    End Sub
+
+    ' J10: the ticked fields of the selected students, and the expiry of their product codes.
+    <Fact>
+    Public Sub MassEditsStudents()
+        AddCode("SMMASS-CODE")
+        Dim One = AddStudent("smmass1", OtherInfo:="SMMASS-CODE")
+        Dim Two = AddStudent("smmass2")
+        AddStudent("smmass3")
+        SelectStudents("smmass1", "smmass2")
+        Click(Manager, "MassEditStudents")
+        Dim frm = Opened(Of MassEditUsernames)()
+        Find(Of CheckBox)(frm, "HoursAreChanged").Checked = True
+        Find(Of NumericUpDown)(frm, "UserHours").Value = 60
+        Find(Of CheckBox)(frm, "EndDateIsChanged").Checked = True
+        Find(Of DateTimePicker)(frm, "UserEndDate").Value = New Date(2032, 1, 15)
+        Find(Of CheckBox)(frm, "CurrentStateIsChanged").Checked = True
+        Find(Of RadioButton)(frm, "UserSuspended").Checked = True
+        Find(Of CheckBox)(frm, "StudentClassChanged").Checked = True
+        Find(Of TextBox)(frm, "StudentClass").Text = "C1"
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(frm, "ApplyChanges")
+        Assert.Equal({"Όλοι οι μαθητές που επιλέξατε ενημερώθηκαν σωστά."}, Seen)
+
+        For Each User As DataRow In f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID IN (" & One & ", " & Two & ")").Rows
+            Assert.Equal(60.0, CDbl(User("MaxHours")))
+            Assert.Equal("60", f.Enc.DecryptString(CStr(User("ID1"))))
+            Assert.Equal("15/01/2032", User("ExpireDate"))
+            Assert.True(CBool(User("Suspend")))
+            Assert.Equal("C1", User("StudentClass"))
+        Next
+        Assert.Equal(40.0, Value("SELECT MaxHours FROM tblUsers WHERE UserName = 'smmass3'"))
+        Assert.Equal(New Date(2032, 1, 15), Value("SELECT ExpireDate FROM tblProductCodesGlobal WHERE ProductCode = 'SMMASS-CODE'"))
+    End Sub
+
+    ' J21: freezing keeps the days left and ends the account (and its code) today; the frozen list shows
+    ' it; unfreezing gives the days back from today. An expired account has no days to freeze.
+    <Fact>
+    Public Sub FreezesListsAndUnfreezesStudents()
+        AddCode("SMFROZEN-CODE")
+        Dim RealID = AddStudent("smfrozen", Today.AddDays(10).ToString("dd/MM/yyyy"), "SMFROZEN-CODE")
+        AddStudent("smexpired", "01/01/2020")
+        Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
+        SelectStudents("smfrozen")
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserFreeze")
+        Assert.Equal({"Οι επιλεγμένοι λογαριασμοί παγώθηκαν."}, Seen)
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
+        Assert.True(CBool(User("IsFrozen")))
+        Assert.Equal(10, CInt(User("DaysLeftWhenFrozen")))
+        Assert.Equal(Today.ToString("dd/MM/yyyy"), User("ExpireDate"))
+        Assert.Equal(Today.ToString("dd/MM/yyyy"), f.Enc.DecryptString(CStr(User("ID2"))))
+        Assert.Equal(Today, Value("SELECT ExpireDate FROM tblProductCodesGlobal WHERE ProductCode = 'SMFROZEN-CODE'"))
+
+        Click(Manager, "FrozenUsers")
+        Assert.Contains("smfrozen", Listed())
+        Assert.DoesNotContain("smexpired", Listed())
+
+        SelectStudents("smfrozen", "smexpired")
+        Seen.Clear()
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserUnFreeze")
+        Assert.Equal({"Δημιουργήθηκαν τα παρακάτω προβλήματα : " & vbCr & "smexpired : Ο λογαριασμός δεν είναι παγωμένος." & vbCr}, Seen)
+        User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
+        Assert.False(CBool(User("IsFrozen")))
+        Assert.Equal(Today.AddDays(10).ToString("dd/MM/yyyy"), User("ExpireDate"))
+        Assert.Equal(Today.AddDays(10), Value("SELECT ExpireDate FROM tblProductCodesGlobal WHERE ProductCode = 'SMFROZEN-CODE'"))
+
+        SelectStudents("smexpired")
+        Seen.Clear()
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserFreeze")
+        Assert.Equal({"Δημιουργήθηκαν τα παρακάτω προβλήματα : " & vbCr & "smexpired : Ο λογαριασμός έχει ήδη λήξει, δεν έχει μέρες για να παγώσουν." & vbCr}, Seen)
+        Assert.Equal(0, CInt(Value("SELECT IsFrozen FROM tblUsers WHERE UserName = 'smexpired'")))
+    End Sub
+
+    ' J20: the selected students' open visits are marked as ended, so they can sign in elsewhere.
+    <Fact>
+    Public Sub DisconnectsStudents()
+        Dim RealID = AddStudent("smonline")
+        Run("INSERT INTO tblVisits (cboStudentID, cboStudentRealID, cboKodikosKentrou, VisitStart, SuccessfullExit) VALUES " &
+            "(" & RealID & ", " & RealID & ", " & Centre & ", NOW(), 0), (" & RealID & ", " & RealID & ", " & Centre & ", NOW(), 1)")
+        SelectStudents("smonline")
+        AnswerMsgBox(Nothing, "Yes", "OK")
+        Click(Manager, "UserDisconnect")
+        Assert.Equal("0:1,1:0", Value("SELECT GROUP_CONCAT(SuccessfullExit, ':', ErrorExitConfirmed ORDER BY SuccessfullExit) FROM tblVisits WHERE cboStudentRealID = " & RealID))
+    End Sub
+
+    ' J18: an expired student opens the renewal order form of the user's centre, which takes the product
+    ' of the student's last order; a student still running is refused.
+    <Fact>
+    Public Sub RenewsAnExpiredStudent()
+        Dim RealID = AddStudent("smrenew", "01/01/2024")
+        AddStudent("smrunning")
+        Dim Sales = f.Server(mySQLServer.mySQLServers.garnero_sales)
+        Dim OrderID = Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (100, 4, 1, '2023-01-01')", Nothing, "", True)
+        Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
+        Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
+
+        SelectStudents("smrunning")
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserExtendAccount")
+        Assert.StartsWith("Ένας ή περισσότεροι από τους μαθητές που επιλέξατε δεν μπορούν ν' ανανεωθούν", Assert.Single(Seen))
+
+        SelectStudents("smrenew")
+        Dim Product As Object = Nothing
+        WhenShown(Of OrdTools.StudentsOrderForm)(Sub(frm)
+                                                     PumpUntil(Function() frm.Enabled)
+                                                     Product = Find(Of ListBox)(frm, "StudentProducts").SelectedValue
+                                                     frm.Close()
+                                                 End Sub)
+        Click(Manager, "UserExtendAccount")
+        Assert.Equal(1, CInt(Product))
+    End Sub
+
+    ' J17: the selected students are linked to the teacher picked in the list, once, and unlinked.
+    <Fact>
+    Public Sub AssignsATeacherToStudents()
+        Dim One = AddStudent("smteach1")
+        Dim Two = AddStudent("smteach2")
+        Dim Apps = f.Server(mySQLServer.mySQLServers.garnero_applications)
+        Apps.ExecuteSqlCommand("DELETE FROM tblGMUser_SingleStudentsSelect WHERE cboStudentRealID IN (" & One & ", " & Two & ")")
+        SelectStudents("smteach1")
+        Click(Manager, "TeacherAssign")
+        Dim frm = Opened(Of AssignTeachersToStudentsForm)()
+        Find(Of RadListControl)(frm, "RecordList").SelectedValue = 1
+        AnswerMsgBox(Nothing, "OK")
+        Click(frm, "AttachTeachers")
+        frm.StudentsID = New ArrayList From {One, Two}
+        AnswerMsgBox(Nothing, "OK")
+        Click(frm, "AttachTeachers")
+        Dim Links = Function() CStr(Apps.GetDataTable("SELECT IFNULL(GROUP_CONCAT(cboStudentRealID ORDER BY cboStudentRealID), '') FROM tblGMUser_SingleStudentsSelect WHERE cboUsersID = 1 AND Selection = 1 AND cboStudentRealID IN (" & One & ", " & Two & ")").Rows(0)(0))
+        Assert.Equal(One & "," & Two, Links())
+
+        AnswerMsgBox(Nothing, "OK")
+        Click(frm, "CancelAttachTeachers")
+        Assert.Equal("", Links())
+    End Sub
+
+    ' J8: copies of the selected student from the rows of a new Excel list, each with its own new code
+    ' of the template's product, the template's units, hours, contact and state, and linked to the teacher.
+    <Fact>
+    Public Sub MassProducesStudentsFromATemplate()
+        Run("INSERT INTO tblProductCodesGlobal (ProductCode, cboAvailableProductsID, cboKentroID, ExpireDate, KBToDownloadAllowed, HoursLimit) VALUES ('SMTEMPLATE-CODE', 100, " & Centre & ", '2030-12-31', 256000, -1)")
+        AddStudent("smtemplate", OtherInfo:="SMTEMPLATE-CODE")
+        Run("UPDATE tblUsers SET DisableReason = 'unpaid' WHERE UserName = 'smtemplate'")
+        SelectStudents("smtemplate")
+        Click(Manager, "MassProduction")
+        Dim frm = Opened(Of MassUserProduction)()
+        Click(frm, "CreateExcelPrototype")
+        Dim Sheet As Excel.Worksheet = Excel.Application.Instances.Last().ActiveSheet
+        Assert.Equal("UserName", Sheet.Range("C1").Value)
+        For Each Row In {({"2", "Eleni", "Ioannou", "smcopy1", "pw1"}), ({"3", "", "Kotsi", "smcopy2", ""})}
+            Sheet.Range("A" & Row(0)).Value = Row(1)
+            Sheet.Range("B" & Row(0)).Value = Row(2)
+            Sheet.Range("C" & Row(0)).Value = Row(3)
+            Sheet.Range("D" & Row(0)).Value = Row(4)
+        Next
+        Find(Of CheckBox)(frm, "ConnectWithTeacher").Checked = True
+        Find(Of RadListControl)(frm, "RecordList").SelectedValue = 1
+        Click(frm, "LaunchMassProduction")
+
+        Dim Copies = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE UserName LIKE 'smcopy%' ORDER BY UserName")
+        Assert.Equal(2, Copies.Rows.Count)
+        Assert.Equal({"Eleni Ioannou pw1", "Maria Kotsi "}, Copies.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & " " & r("SurName") & " " & If(r("Password") = "pw1", "pw1", "")).ToArray())
+        For Each Copy As DataRow In Copies.Rows
+            Assert.Equal(40.0, CDbl(Copy("MaxHours")))
+            Assert.Equal("2101234567", Copy("Phones"))
+            Assert.Equal("unpaid", Copy("DisableReason"))
+            Assert.Equal("1001,1002", Units(CInt(Copy("RealID"))))
+            Assert.NotEqual("SMTEMPLATE-CODE", Copy("OtherInfo"))
+            Assert.Equal(100, CInt(Value("SELECT cboAvailableProductsID FROM tblProductCodesGlobal WHERE ProductCode = '" & CStr(Copy("OtherInfo")) & "'")))
+            Assert.Equal(1L, f.Server(mySQLServer.mySQLServers.garnero_applications).GetDataTable("SELECT COUNT(*) FROM tblGMUser_SingleStudentsSelect WHERE cboUsersID = 1 AND cboStudentRealID = " & Copy("RealID")).Rows(0)(0))
+        Next
+    End Sub
+
+    ' J14: the selected student's marks go from tblPartMembersStats and every %_Grades table; another
+    ' student's stay.
+    <Fact>
+    Public Sub CleansUpAStudentsGrades()
+        Dim RealID = AddStudent("smgrades")
+        Dim Other = AddStudent("smgradesother")
+        For Each Student In {RealID, Other}
+            Run("INSERT INTO tblPartMembersStats (cboUserRealID, MarksGained) VALUES (" & Student & ", 5)",
+                "INSERT INTO tblExample_Grades (cboUserRealID) VALUES (" & Student & ")")
+        Next
+        SelectStudents("smgrades")
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "Yes", "OK")
+        Click(Manager, "CleanupGrades")
+        Assert.Equal("Οι βαθμολογίες του μαθητή διαγράφηκαν με επιτυχία.", Seen.Last())
+        For Each Table In {"tblPartMembersStats", "tblExample_Grades"}
+            Assert.Equal(CStr(Other), CStr(Value("SELECT GROUP_CONCAT(cboUserRealID) FROM " & Table & " WHERE cboUserRealID IN (" & RealID & ", " & Other & ")")))
+        Next
+    End Sub
+
+    ' J11: the grid's columns and the selected rows go to a new workbook of the Excel stand-in.
+    <Fact>
+    Public Sub ExportsTheSelectedStudentsToExcel()
+        AddStudent("smexport1")
+        AddStudent("smexport2")
+        SelectStudents("smexport2")
+        Click(Manager, "ExportStudents")
+        Dim Sheet As Excel.Worksheet = Excel.Application.Instances.Last().ActiveSheet
+        Dim Column = Grid().Columns("UserName").DisplayIndex + 1
+        Assert.Equal("UserName", Sheet.Cells(1, Column).Value)
+        Assert.Equal("smexport2", Sheet.Cells(2, Column).Value)
+        Assert.Null(Sheet.Cells(3, Column).Value)
+    End Sub
+
+    ' J6: the report of the student's visits (uTools' staff view) and the history of the sessions that
+    ' the platform recorded under the student's product code.
+    <Fact>
+    Public Sub OpensAStudentsReportAndSessionHistory()
+        AddCode("SMHIST-CODE")
+        AddStudent("smhist", OtherInfo:="SMHIST-CODE")
+        Run("UPDATE tblUsers SET SurName = 'Historidis' WHERE UserName = 'smhist'",
+            "INSERT INTO tbl_s_Sessions (cboProductCodesGlobalID, SessionStartDTUtc, SessionTotalSeconds) SELECT ID, '2024-05-01 10:00:00', 600 FROM tblProductCodesGlobal WHERE ProductCode = 'SMHIST-CODE'")
+        SelectStudents("smhist")
+        Click(Manager, "StudentReport")
+        Dim Report = Opened(Of uTools.StudentReport)()
+        Activated(Report)
+        PumpUntil(Function() Find(Of TextBox)(Report, "UserInfo").Text.Contains("Επώνυμο : Historidis"))
+
+        Click(Manager, "StudentSessionReport")
+        Dim Sessions = Find(Of DataGridView)(Opened(Of sessionTools.SessionViewerFrm)(), "SessionsGrid")
+        Assert.Equal(New Date(2024, 5, 1, 10, 0, 0), Assert.Single(Sessions.Rows.Cast(Of DataGridViewRow)()).Cells("Έναρξη (UTC)").Value)
+    End Sub
+
+    ' J7: the usage summary of the selected students: total hours and the hours of their lessons in each
+    ' unit over all visits.
+    <Fact>
+    Public Sub ReportsTheUsageOfStudents()
+        Dim RealID = AddStudent("smusage")
+        For Each Visit In {({"1001", "1800"}), ({"1001", "1800"}), ({"1002", "900"})}
+            Run("INSERT INTO tblVisits (cboStudentID, cboStudentRealID, cboKodikosKentrou, VisitStart) VALUES (" & RealID & ", " & RealID & ", " & Centre & ", NOW())",
+                "INSERT INTO tblLessons (cboVisitID, cboEnotitaID, TotalSeconds) SELECT MAX(ID), " & Visit(0) & ", " & Visit(1) & " FROM tblVisits WHERE cboStudentRealID = " & RealID)
+        Next
+        SelectStudents("smusage")
+        Click(Manager, "UserUsageReportBtn")
+        Dim Text = Find(Of RichTextBox)(Opened(Of UserUsageReport)(), "ReportText").Text
+        Assert.Contains("Papa Maria (smusage)", Text)
+        Assert.Contains("Συνολικές ώρες χρήσης της πλατφόρμας : 2", Text)
+        Assert.Contains("    Ενότητα Α : 1,00" & vbLf & "    Ενότητα Β : 0,25" & vbLf, Text)
     End Sub
 
     ' J1: the centre's students (an expired account left out while "hide disabled" is ticked, as it

@@ -185,7 +185,7 @@ Public Class MassUserProduction
         Me.TeachersListSelector.DeleteButtonVisible = False
         Me.TeachersListSelector.NewButtonVisible = False
         ' The default expiry is 365 days from today.
-        Me.ExpireDate.Text = DateAdd(DateInterval.Day, 365, Today)
+        Me.ExpireDate.Value = DateAdd(DateInterval.Day, 365, Today)
     End Sub
 
 

@@ -86,4 +86,26 @@ Partial Public Class StudentManagerForm
     End Sub
 #End Region
 
+#Region "Session history"
+    ' The platform records a student's sessions under the product code in the student's OtherInfo; one
+    ' viewer opens per selected student, with the session report settings of the user, as the codes
+    ' manager opens one per code.
+    Private Sub StudentSessionReport_Click(sender As Object, e As EventArgs) Handles StudentSessionReport.Click
+        Me.Cursor = Cursors.WaitCursor
+
+        Dim CodeDT As DataTable
+        Dim errstr As String = ""
+        For Each row As DataGridViewRow In StudentsGrid.SelectedRows
+            CodeDT = myS.GetDataTable("SELECT `ID` FROM `tblProductCodesGlobal` WHERE `ProductCode` = @ProductCode", myS.GetParamArrayList("@ProductCode", row.Cells("OtherInfo").Value & ""), errstr)
+            If CodeDT IsNot Nothing AndAlso CodeDT.Rows.Count = 1 Then
+                Dim SessionLoader As New sessionTools.SessionViewerFrm(myS, sessionTools.SessionViewerFrm.PivotIDTypes.ProductCodeGlobal, CodeDT.Rows(0)("ID"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowSearchTools"), myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("SessionReportShowExtraSessionInfo"), False, myApp.mylesson_ldbName)
+                SessionLoader.Show()
+            Else
+                MsgBox("Δεν βρέθηκε ο κωδικός προϊόντος του μαθητή " & row.Cells("UserName").Value & ", οπότε δεν υπάρχει ιστορικό. " & errstr, MsgBoxStyle.Information)
+            End If
+        Next
+        Me.Cursor = Cursors.Default
+    End Sub
+#End Region
+
 End Class

@@ -338,7 +338,7 @@ Partial Public Class StudentManagerForm
         End If
     End Sub
 
-    Private Sub StudentReport_Click(sender As Object, e As EventArgs) Handles StudentReport.Click, StudentSessionReport.Click
+    Private Sub StudentReport_Click(sender As Object, e As EventArgs) Handles StudentReport.Click
         Me.Cursor = Cursors.WaitCursor
 
         Dim i As Integer
