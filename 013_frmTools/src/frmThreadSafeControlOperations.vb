@@ -1,17 +1,20 @@
 Imports System.Windows.Forms
 Imports System.Drawing
 ''' <summary>
-''' Every setter follows the same pattern. Off the UI thread, it re-invokes itself through
-''' cForm.Invoke, which runs the call on cForm's thread and blocks the caller until it finishes. On
-''' that second pass InvokeRequired is False, so the else branch performs the change. Targets are
-''' typed Object and accessed late-bound, so a member the object lacks fails only at run time.
+''' Every setter follows the same pattern. Off the UI thread, it re-invokes itself through the
+''' target control's Invoke, which runs the call on the thread that made the control and blocks the
+''' caller until it finishes. On that second pass InvokeRequired is False, so the else branch
+''' performs the change. (Under Mono a form still in its Load event reports no InvokeRequired, so
+''' marshalling through the form would call the setter again on the calling thread without end.)
+''' Targets are typed Object and accessed late-bound, so a member the object lacks fails only at
+''' run time.
 ''' </summary>
 Public Class frmThreadSafeControlOperations
     Private cForm As Form
 
     ''' <summary>
-    ''' Only this form's thread is used for marshalling. Its handle must already exist before any
-    ''' off-thread call, because Invoke needs a created handle.
+    ''' The target controls' handles must already exist before any off-thread call, because Invoke
+    ''' needs a created handle.
     ''' </summary>
     Public Sub New(ByRef cForm As Form)
         Me.cForm = cForm
@@ -23,7 +26,7 @@ Public Class frmThreadSafeControlOperations
         ' property is set directly on the calling thread.
         If (myControl.InvokeRequired) Then
             Dim d As New SetEnabledCallback(AddressOf SetEnabled)
-            cForm.Invoke(d, myControl, enabled)
+            myControl.Invoke(d, myControl, enabled)
         Else
             myControl.Enabled = enabled
         End If
@@ -33,7 +36,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetText(ByVal myControl As Object, ByVal text As String)
         If (myControl.InvokeRequired) Then
             Dim d As New SetTextCallback(AddressOf SetText)
-            cForm.Invoke(d, myControl, text)
+            myControl.Invoke(d, myControl, text)
         Else
             myControl.text = text
         End If
@@ -47,7 +50,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetTextOfObject(ByVal myControlToCheckThread As Object, ByVal text As String, ObjectToSetText As Object)
         If (myControlToCheckThread.InvokeRequired) Then
             Dim d As New SetTextOfObjectCallback(AddressOf SetTextOfObject)
-            cForm.Invoke(d, myControlToCheckThread, text, ObjectToSetText)
+            myControlToCheckThread.Invoke(d, myControlToCheckThread, text, ObjectToSetText)
         Else
             ObjectToSetText.text = text
         End If
@@ -62,7 +65,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetValue(ByVal myControl As Object, ByVal value As Double)
         If (myControl.InvokeRequired) Then
             Dim d As New SetValueCallback(AddressOf SetValue)
-            cForm.Invoke(d, myControl, value)
+            myControl.Invoke(d, myControl, value)
         Else
             myControl.Value = value
         End If
@@ -72,7 +75,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetVisible(ByVal myControl As Object, ByVal visible As Boolean)
         If (myControl.InvokeRequired) Then
             Dim d As New SetVisibleCallback(AddressOf SetVisible)
-            cForm.Invoke(d, myControl, visible)
+            myControl.Invoke(d, myControl, visible)
         Else
             myControl.visible = visible
         End If
@@ -82,7 +85,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetForeColor(ByVal myControl As Object, ByVal forecolor As Color)
         If (myControl.InvokeRequired) Then
             Dim d As New SetForeColorCallback(AddressOf SetForeColor)
-            cForm.Invoke(d, myControl, forecolor)
+            myControl.Invoke(d, myControl, forecolor)
         Else
             myControl.ForeColor = forecolor
         End If
@@ -92,7 +95,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetForeColorOfObject(ByVal myControlToCheckThread As Object, ByVal forecolor As Color, ObjectToSetForeColor As Object)
         If (myControlToCheckThread.InvokeRequired) Then
             Dim d As New SetForeColorOfObjectCallback(AddressOf SetForeColorOfObject)
-            cForm.Invoke(d, myControlToCheckThread, forecolor, ObjectToSetForeColor)
+            myControlToCheckThread.Invoke(d, myControlToCheckThread, forecolor, ObjectToSetForeColor)
         Else
             ObjectToSetForeColor.ForeColor = forecolor
         End If
@@ -102,7 +105,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetBackColor(ByVal myControl As Object, ByVal backcolor As Color)
         If (myControl.InvokeRequired) Then
             Dim d As New SetBackColorCallback(AddressOf SetBackColor)
-            cForm.Invoke(d, myControl, backcolor)
+            myControl.Invoke(d, myControl, backcolor)
         Else
             myControl.BackColor = backcolor
         End If
@@ -111,7 +114,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetDataSource(ByVal myControl As Object, ByVal DataSource As Object)
         If (myControl.InvokeRequired) Then
             Dim d As New SetDataSourceCallback(AddressOf SetDataSource)
-            cForm.Invoke(d, myControl, DataSource)
+            myControl.Invoke(d, myControl, DataSource)
         Else
             myControl.DataSource = DataSource
         End If
@@ -121,7 +124,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetDisplayMember(ByVal myControl As Object, ByVal DisplayMember As String)
         If (myControl.InvokeRequired) Then
             Dim d As New SetDisplayMemberCallback(AddressOf SetDisplayMember)
-            cForm.Invoke(d, myControl, DisplayMember)
+            myControl.Invoke(d, myControl, DisplayMember)
         Else
             myControl.DisplayMember = DisplayMember
         End If
@@ -131,7 +134,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetValueMember(ByVal myControl As Object, ByVal ValueMember As String)
         If (myControl.InvokeRequired) Then
             Dim d As New SetValueMemberCallback(AddressOf SetValueMember)
-            cForm.Invoke(d, myControl, ValueMember)
+            myControl.Invoke(d, myControl, ValueMember)
         Else
             myControl.ValueMember = ValueMember
         End If
@@ -142,7 +145,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetTop(ByVal myControl As Object, ByVal Top As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetTopCallback(AddressOf SetTop)
-            cForm.Invoke(d, myControl, Top)
+            myControl.Invoke(d, myControl, Top)
         Else
             myControl.Top = Top
         End If
@@ -152,7 +155,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetLeft(ByVal myControl As Object, ByVal Left As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetLeftCallback(AddressOf SetLeft)
-            cForm.Invoke(d, myControl, Left)
+            myControl.Invoke(d, myControl, Left)
         Else
             myControl.Left = Left
         End If
@@ -161,7 +164,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetWidth(ByVal myControl As Object, ByVal Width As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetWidthCallback(AddressOf SetWidth)
-            cForm.Invoke(d, myControl, Width)
+            myControl.Invoke(d, myControl, Width)
         Else
             myControl.Width = Width
         End If
@@ -171,7 +174,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetHeight(ByVal myControl As Object, ByVal Height As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetHeightCallback(AddressOf SetHeight)
-            cForm.Invoke(d, myControl, Height)
+            myControl.Invoke(d, myControl, Height)
         Else
             myControl.Height = Height
         End If
@@ -181,7 +184,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetSelectedIndex(ByVal myControl As Object, ByVal SelectedIndex As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetSelectedIndexCallback(AddressOf SetSelectedIndex)
-            cForm.Invoke(d, myControl, SelectedIndex)
+            myControl.Invoke(d, myControl, SelectedIndex)
         Else
             myControl.SelectedIndex = SelectedIndex
 
@@ -192,7 +195,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetSelectedValue(ByVal myControl As Object, ByVal SelectedValue As Integer)
         If (myControl.InvokeRequired) Then
             Dim d As New SetSelectedValueCallback(AddressOf SetSelectedValue)
-            cForm.Invoke(d, myControl, SelectedValue)
+            myControl.Invoke(d, myControl, SelectedValue)
         Else
             myControl.SelectedValue = SelectedValue
 
@@ -204,7 +207,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetItemChecked(ByVal myControl As Object, ByVal Index As Integer, ByVal value As Boolean)
         If (myControl.InvokeRequired) Then
             Dim d As New SetItemCheckedCallback(AddressOf SetItemChecked)
-            cForm.Invoke(d, myControl, Index, value)
+            myControl.Invoke(d, myControl, Index, value)
         Else
             myControl.SetItemChecked(Index, value)
         End If
@@ -219,7 +222,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetMinimum(ByVal myControl As Object, ByVal Minimum As Decimal)
         If (myControl.InvokeRequired) Then
             Dim d As New SetMinimumCallback(AddressOf SetMinimum)
-            cForm.Invoke(d, myControl, Minimum)
+            myControl.Invoke(d, myControl, Minimum)
         Else
             myControl.Minimum = Minimum
         End If
@@ -229,7 +232,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetMaximum(ByVal myControl As Object, ByVal Maximum As Decimal)
         If (myControl.InvokeRequired) Then
             Dim d As New SetMaximumCallback(AddressOf SetMaximum)
-            cForm.Invoke(d, myControl, Maximum)
+            myControl.Invoke(d, myControl, Maximum)
         Else
             myControl.Maximum = Maximum
         End If
@@ -240,7 +243,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetIncrement(ByVal myControl As Object, ByVal Increment As Decimal)
         If (myControl.InvokeRequired) Then
             Dim d As New SetIncrementCallback(AddressOf SetIncrement)
-            cForm.Invoke(d, myControl, Increment)
+            myControl.Invoke(d, myControl, Increment)
         Else
             myControl.Increment = Increment
         End If
@@ -250,7 +253,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub SetChecked(ByVal myControl As Object, ByVal Checked As Boolean)
         If (myControl.InvokeRequired) Then
             Dim d As New SetCheckedCallback(AddressOf SetChecked)
-            cForm.Invoke(d, myControl, Checked)
+            myControl.Invoke(d, myControl, Checked)
         Else
             myControl.Checked = Checked
         End If
@@ -265,7 +268,7 @@ Public Class frmThreadSafeControlOperations
         Dim Handle As Object
         If (myControl.InvokeRequired) Then
             Dim d As New GetHandleCallback(AddressOf GetHandle)
-            Handle = cForm.Invoke(d, myControl)
+            Handle = myControl.Invoke(d, myControl)
             Return (CType(Handle, IntPtr))
         Else
             Handle = myControl.Handle
@@ -280,7 +283,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub CloseForm(ByVal myControl As Object)
         If (myControl.InvokeRequired) Then
             Dim d As New CloseFormCallback(AddressOf CloseForm)
-            cForm.Invoke(d, myControl)
+            myControl.Invoke(d, myControl)
         Else
             myControl.close()
         End If
@@ -293,7 +296,7 @@ Public Class frmThreadSafeControlOperations
     Public Sub RefreshControl(ByVal myControl As Object)
         If (myControl.InvokeRequired) Then
             Dim d As New RefreshCallback(AddressOf RefreshControl)
-            cForm.Invoke(d, myControl)
+            myControl.Invoke(d, myControl)
         Else
             myControl.Refresh()
         End If

@@ -228,8 +228,9 @@ Partial Public Class OrdersPaymentsMonitorForm
             End If
             Method = DiscountMethods.Percentage
         ElseIf DiscountHole.Checked Then
-            ' The filter uses the IDs joined with commas, e.g. "ID IN (12,15,20)".
-            Dim sum As Object = AllData.Tables("OrdersNotPaidInfo").Compute("SUM(NetSum)", "ID IN (" & OrdersStr & ")")
+            ' The orders shown (ShowOrders_Click) hold the sums. The filter uses the IDs joined with
+            ' commas, e.g. "ID IN (12,15,20)".
+            Dim sum As Object = CType(OrdersList.DataSource, DataTable).Compute("SUM(NetSum)", "ID IN (" & OrdersStr & ")")
             If Not ReverseDiscount.Checked Then
                 ' An amount over the whole selection is turned into a fraction of the selected
                 ' orders' summed NetSum, so it can go through the percentage method. Example: 50
@@ -261,8 +262,8 @@ Partial Public Class OrdersPaymentsMonitorForm
             ' for the per-order method.
             If ApplyDiscountToNotPaidOrders(SelectedOrders, Method, ReverseDiscount.Checked, DiscountValue) Then
                 MsgBox("Η έκπτωση τοποθετήθηκε με επιτυχία.", MsgBoxStyle.Information)
-                ' Reloading the table brings the list's sums up to date after the discount.
-                DSDataLoader.ReloadDataTable("OrdersNotPaidInfo")
+                ' Showing the orders again brings the list's sums up to date after the discount.
+                ShowOrders_Click(ShowOrders, EventArgs.Empty)
             End If
         End If
 

@@ -1609,7 +1609,9 @@ Public Module OrdersTools
                     Dim CenterParamsTable = myS.GetDataTable(mySql, Nothing, ErrMsg, False, , False, myConn, myTrans)
                     If CenterParamsTable IsNot Nothing Then
                         If CenterParamsTable.Rows.Count = 1 Then
-                            Dim enabledUntil As Date = GetFieldValueIfNotDBNull(CenterParamsTable.Rows(0), "SchoolUsersEnabledUntilDT", False)
+                            ' A centre row without this date yet (the control panel or the other service wrote it)
+                            ' has no period to extend.
+                            Dim enabledUntil As Date = If(IsDBNull(CenterParamsTable.Rows(0)("SchoolUsersEnabledUntilDT")), Date.MinValue, CenterParamsTable.Rows(0)("SchoolUsersEnabledUntilDT"))
                             ' The enabled period is never shortened; a later existing end date
                             ' wins. A start at day 0 plus 365 days against an existing day 400
                             ' keeps day 400.
@@ -1695,7 +1697,9 @@ Public Module OrdersTools
                         Dim CenterParamsCustomGUICreated As Boolean = False
 
                         If CenterParamsTable.Rows.Count = 1 Then
-                            Dim enabledUntil As Date = GetFieldValueIfNotDBNull(CenterParamsTable.Rows(0), "customGUIEnabledUntilDT", False)
+                            ' A centre row without this date yet (the control panel or the other service wrote it)
+                            ' has no period to extend.
+                            Dim enabledUntil As Date = If(IsDBNull(CenterParamsTable.Rows(0)("customGUIEnabledUntilDT")), Date.MinValue, CenterParamsTable.Rows(0)("customGUIEnabledUntilDT"))
                             If newValidUntil < enabledUntil Then
                                 newValidUntil = enabledUntil
                             End If
