@@ -278,7 +278,9 @@ CREATE TABLE `tblStudentPrepaidPackets` (
   `myExcelID` INT DEFAULT 0,
   `IsVisible` TINYINT(1) DEFAULT 0,
   `ViewOrder` INT DEFAULT 0,
-  `NetPrice` DOUBLE DEFAULT 0
+  `NetPrice` DOUBLE DEFAULT 0,
+  `PrepaidPacketName` VARCHAR(255),
+  `InvoiceOverride` INT DEFAULT 0
 );
 
 CREATE TABLE `tblStudentProducts` (
@@ -300,7 +302,9 @@ CREATE TABLE `tblStudentProducts` (
   `DaysIncreaseFactorEnabled` TINYINT(1) DEFAULT 0,
   `ProductExtraOptionsDataTable` VARCHAR(255),
   `CreditOnlyPay` TINYINT(1) DEFAULT 0,
-  `StudentType` INT DEFAULT 0
+  `StudentType` INT DEFAULT 0,
+  `StudentExtraOptionsDataTable` VARCHAR(255),
+  `InvoiceOverride` INT DEFAULT 0
 );
 
 CREATE TABLE `tblStudentProductsAthinaExtraOptions` (
@@ -366,7 +370,9 @@ CREATE TABLE `tblSubscriptionCodesProducts` (
   `FreeDurationSet` TINYINT(1) DEFAULT 0,
   `MinHours` INT DEFAULT 0,
   `HoursStep` INT DEFAULT 0,
-  `FreeHoursSet` TINYINT(1) DEFAULT 0
+  `FreeHoursSet` TINYINT(1) DEFAULT 0,
+  `SubscriptionProductName` VARCHAR(255),
+  `InvoiceOverride` INT DEFAULT 0
 );
 
 CREATE TABLE `tblSubscriptionCodesProductsCostInfoNonPrepaid` (

@@ -34,3 +34,50 @@ INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`, `Student
   (1, 0, '', 0, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 0);
 INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1, 1, 1, 1, 1);
 INSERT INTO `garnero_applications`.`tblGMUser_SalesParams` (`cboUsersID`, `FullCancelPrevilegies`) VALUES (1, 1);
+
+-- The orders (016_OrdTools): the seven order types (OrdersTools.OrdersTypes, each with the table of its
+-- details), the pay methods (OrdersTools.PayMethods: bank and client credit offered), a bank account,
+-- the sales e-mail account, the payment statuses, and one centre (client 100) with its payment options (24% VAT, invoices,
+-- placed orders wait for payment, no credit yet) and the products it can order: a home student product
+-- (one education, version and three units of the lesson database, 20 EUR per student), a prepaid one
+-- with its packet of 10 students / 200 hours, a yearly subscription code, the school-students and the
+-- custom-GUI services.
+INSERT INTO `garnero_sales`.`tblOrdersTypes` (`ID`, `OrderTitle`, `CanBeActivatedBeforeConfirm`, `CanBePaidWithCredit`, `MoreDataTable`) VALUES
+  (1, 'Πιστωτικό υπόλοιπο', 0, 0, 'tblOrdersClientCredit'), (2, 'Πακέτο προπληρωμένων μαθητών', 0, 1, 'tblOrdersStudentsPrepaidPackets'),
+  (3, 'Μαθητής από πακέτο', 1, 1, 'tblOrdersStudents'), (4, 'Μαθητής', 1, 1, 'tblOrdersStudents'),
+  (5, 'Συνδρομητικός κωδικός', 1, 1, 'tblOrdersSubscriptionCodes'), (6, 'Υπηρεσία School μαθητών', 1, 1, 'tblOrdersSchoolStudentsService'),
+  (7, 'Υπηρεσία προσαρμοσμένης εμφάνισης', 1, 1, 'tblOrdersCustomGUIService');
+INSERT INTO `garnero_sales`.`tblOrderPaymentStatues` (`OrderStatusID`, `Description`) VALUES
+  (0, 'Χωρίς κόστος'), (1, 'Πληρώθηκε και επιβεβαιώθηκε'), (2, 'Πληρώθηκε, αναμένει επιβεβαίωση'), (3, 'Αναμένει πληρωμή'), (4, 'Αναμένει υπόλοιπο πληρωμής');
+INSERT INTO `garnero_sales`.`tblPayMethods` (`ID`, `PayMethodName`, `IsAvailable`, `MoreDataTable`, `IsDirectPayment`) VALUES
+  (1, 'Κατάθεση σε τραπεζικό λογαριασμό', 1, 'tblPaymentsBank', 0), (2, 'Ταχυδρομική επιταγή', 0, 'tblPaymentsPostal', 0),
+  (3, 'PayPal', 0, '', 1), (4, 'Πιστωτική κάρτα', 0, '', 1), (5, 'Πιστωτικό υπόλοιπο', 1, '', 1);
+INSERT INTO `garnero_sales`.`tblAccounts` (`ID`, `AccountName`, `IBAN`, `myExcelName`, `IsBankAccount`, `IsVisibleToClient`) VALUES
+  (1, 'Τράπεζα', 'GR0000000000000000000000000', 'ΤΡΑΠΕΖΑ', 1, 1);
+UPDATE `garnero_applications`.`tblGMApp_SalesParams` SET `SalesEmailUsername` = 'sales@gartanix.test', `SalesEmailDisplayName` = 'GartaNix',
+  `SalesEmailPasswordEncrypted` = '', `SendOrdersToEmail` = 'orders@gartanix.test' WHERE `cboAppID` = 1;
+-- The centre's title is kept encrypted with the program's Encrypt (it reads 'Frontistirio Dokimis').
+INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (100, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
+INSERT INTO `garnero_sales`.`tblClientsPaymentsOptions` (`cboClientID`, `CreditStrategyOnOrderPlacement`, `CreditDaysOnOrderPlacement`, `CreditSum`, `NoInvoiceClient`, `FPA`, `CreditStrategyOnOrderPayment`, `CreditDaysOnOrderPayment`) VALUES
+  (100, 1, 0, 0, 0, 24, 0, 0);
+INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`, `RealID`) VALUES (1, 'Ενότητα Α', 1, 1001), (2, 'Ενότητα Β', 2, 1002), (3, 'Ενότητα Γ', 3, 1003);
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductPlatform`, `IsProductVisible`) VALUES (100, 'Αγγλικά B2', 'Home', 1);
+INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (100, 'Ετήσια συνδρομή', 5);
+INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (100, 100, 1);
+INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `myExcelID`, `ViewOrder`, `IsVisible`, `PrepaidProduct`, `MinHours`, `HoursStep`, `FreeHoursSet`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `ProductExtraOptionsDataTable`, `StudentExtraOptionsDataTable`, `CreditOnlyPay`, `StudentType`, `ReturnHoursLeftAfterExpire`) VALUES
+  (1, 'Μαθητής Home', 3, 1, 1, 0, 20, 10, 0, 365, 0, 0, '', '', 0, 1, 0), (2, 'Μαθητής Home από πακέτο', 4, 2, 1, 1, 20, 0, 0, 365, 0, 0, '', '', 0, 1, 0);
+INSERT INTO `garnero_sales`.`tblStudentProductsCostInfoNonPrepaid` (`cboStudentProductsID`, `CostPerStudent`, `CostPerHour`, `CostPerDay`, `CostPerHourPerDay`) VALUES (1, 20, -1, -1, -1);
+INSERT INTO `garnero_sales`.`tblEducations` (`ID`, `EduName`) VALUES (1, 'Αγγλικά');
+INSERT INTO `garnero_sales`.`tblVersions` (`ID`, `VersionName`) VALUES (1, 'B2');
+INSERT INTO `garnero_sales`.`tblStudentProductsEducations` (`ID`, `cboStudentProductsID`, `cboEducationsID`) VALUES (1, 1, 1), (2, 2, 1);
+INSERT INTO `garnero_sales`.`tblStudentProductsEducationsVersions` (`ID`, `cboStudentProductsEducationsID`, `cboEducationsVersionsID`, `cboAvailableProductsID`) VALUES (1, 1, 1, 100), (2, 2, 1, 100);
+INSERT INTO `garnero_sales`.`tblStudentProductsEducationsVersionsEnotites` (`cboStudentProductsEducationsVersionsID`, `cboEnotitaRealID`) VALUES (1, 1001), (1, 1002), (1, 1003), (2, 1001), (2, 1002), (2, 1003);
+INSERT INTO `garnero_sales`.`tblStudentPrepaidPackets` (`cboStudentProductsID`, `TotalUsers`, `TotalHours`, `TotalDuration`, `myExcelID`, `IsVisible`, `ViewOrder`, `NetPrice`, `PrepaidPacketName`) VALUES
+  (2, 10, 200, 365, 2, 1, 1, 300, '10 μαθητές / 200 ώρες');
+INSERT INTO `garnero_sales`.`tblSubscriptionCodesProducts` (`ID`, `cboAvailableSubscriptionsID`, `SubscriptionProductName`, `AllowRenewBeforeEnd`, `IsVisible`, `ViewOrder`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `MinHours`, `HoursStep`, `FreeHoursSet`) VALUES
+  (1, 100, 'Ετήσια συνδρομή', 1, 1, 1, 365, 0, 0, -1, 0, 0);
+INSERT INTO `garnero_sales`.`tblSubscriptionCodesProductsCostInfoNonPrepaid` (`cboSubscriptionCodesProductsID`, `CostPerCode`, `CostPerDay`, `CostPerHour`, `CostPerDayPerHour`) VALUES (1, 50, -1, -1, -1);
+INSERT INTO `garnero_sales`.`tblSchoolStudentsServices` (`ID`, `myExcelID`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `InvoiceOverride`) VALUES (1, 6, 365, 0, 0, 0);
+INSERT INTO `garnero_sales`.`tblSchoolStudentsServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (100, -1);
+INSERT INTO `garnero_sales`.`tblCustomGUIServices` (`ID`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `InvoiceOverride`, `myExcelID`) VALUES (1, 365, 0, 0, 0, 7);
+INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (80, -1);
