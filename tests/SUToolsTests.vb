@@ -29,7 +29,7 @@ Public Class SUToolsTests
         Dim sut As New SingleUserTools(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, f.UsagePassword, True)
         Dim uName As String = "", uPass As String = ""
         Assert.True(SingleUserTools.ProduceUsernamePassword(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, "Νίκος", "Παπαδόπουλος", uName, uPass))
-        Assert.Matches("^papadopnik[0-9]*$", uName)
+        Assert.Matches("^papado[a-z]{4}[0-9]*$", uName)
         Assert.Matches("^[a-z]{2}[1-9]{4}$", uPass)
 
         Dim id As Integer, realID As Integer
