@@ -282,7 +282,7 @@ Public Class OrdToolsTests
         Using frm As New OrdersPaymentsMonitorForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, f.App)
             frm.Show()
             Dim types = Find(Of CheckedListBox)(frm, "OrdersTypesToInclude")
-            PumpUntil(Function() types.CheckedItems.Count = 7)
+            PumpUntil(Function() types.Items.Count > 0 AndAlso types.CheckedItems.Count = types.Items.Count)
             Find(Of CheckBox)(frm, "CentersFilterOn").Checked = True
             Find(Of TextBox)(frm, "CentersToInclude").Text = CStr(Client)
             Click(frm, "ShowOrders")
