@@ -677,6 +677,7 @@ CREATE TABLE `tblUsersParams_HelpVideos` (
   `FirstTimesExamTestHelpVideoCount` INT DEFAULT 0
 );
 
+-- Guess: ExcludedFromTotalHours marks the old sessions that dbMaintainance's hours check leaves out of a student's hours (UserHoursCheckForm's "Ενημέρωση Session που δεν περιλαμβάνονται").
 CREATE TABLE `tblVisits` (
   `ID` INT AUTO_INCREMENT PRIMARY KEY,
   `cboStudentRealID` INT DEFAULT 0,
@@ -702,5 +703,6 @@ CREATE TABLE `tblVisits` (
   `TotalSeconds` INT DEFAULT 0,
   `VisitInfo` TEXT,
   `ErrorExitConfirmed` TINYINT(1) DEFAULT 0,
-  `Sign` TEXT
+  `Sign` TEXT,
+  `ExcludedFromTotalHours` TINYINT(1) DEFAULT 0
 );

@@ -40,8 +40,6 @@ Public Class dbMaintainance
 
     ' Η τεχνολογία Global Monitor ξεκίνησε στις 18/8/2012
     Private Const GlobalMonitorStartDate As String = "2012-08-18"
-    ' Two stored and calculated hours that differ by less than this (36 seconds) count as the same.
-    Private Const HoursTolerance As Double = 0.01
     Private Const LessonFields As String = "l.`ID`, l.`cboVisitID`, l.`cboKodikosKentrou`, l.`cboEnotitaID`, l.`cboSubCategoryID`, l.`StartDateTime`, l.`EndDateTime`, l.`TotalSeconds`, l.`Info`"
     Private Const VisitFields As String = "`ID`, `cboStudentID`, `cboKodikosKentrou`, `VisitStart`, `VisitEnd`, `TotalHours`, `TotalSeconds`, `SuccessfullExit`"
 
@@ -161,22 +159,22 @@ Public Class dbMaintainance
         Return GetCheckTable("SELECT " & LessonFields & " FROM `tblLessons` AS l LEFT JOIN `tblSMSubCategories` AS s ON s.`ID` = l.`cboSubCategoryID` WHERE s.`ID` IS NULL", Nothing, ResultTable)
     End Function
 
+    ' Οι ώρες συγκρίνονται με 4 δεκαδικά, όσα κρατά και ο υπολογισμός
     Public Function GetStudentsWithHoursDiff(ByRef ResultTable As DataTable) As Integer
-        Return GetCheckTable("SELECT `ID`, `RealID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `TotalHoursCalc`, (`TotalHours` - `TotalHoursCalc`) AS `HoursDiff` FROM `tblUsers` WHERE ABS(`TotalHours` - `TotalHoursCalc`) > @Tolerance",
-                             myS.GetParamArrayList("@Tolerance", sTools.mySQLServer.ConvertDoubleToMySqlString(HoursTolerance)), ResultTable)
+        Return GetCheckTable("SELECT `ID`, `RealID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `TotalHoursCalc`, (`TotalHours` - `TotalHoursCalc`) AS `HoursDiff` FROM `tblUsers` WHERE ROUND(`TotalHours`, 4) <> ROUND(`TotalHoursCalc`, 4)",
+                             Nothing, ResultTable)
     End Function
 
     ''' <summary>
-    ''' Recalculates TotalHoursCalc, as the sum of the TotalHours of the student's sessions that are
-    ''' not excluded, only for the students whose TotalHours differs from it. Returns the students
-    ''' updated, or -1.
+    ''' Recalculates TotalHoursCalc, as the sum of the TotalHours of the student's sessions that the
+    ''' hours check has not excluded, only for the students whose TotalHours differs from it. Returns
+    ''' the students updated, or -1.
     ''' </summary>
     Public Function UpdateStudentsWithHoursDiffTotalHoursCalc() As Integer
         Dim rm As String = ""
         Dim rowsAffected As Integer = myS.ExecuteSqlCommand("UPDATE `tblUsers` AS u SET u.`TotalHoursCalc` = ROUND((SELECT IFNULL(SUM(v.`TotalHours`), 0) FROM `tblVisits` AS v " &
                                                             "WHERE v.`cboStudentID` = u.`ID` AND v.`cboKodikosKentrou` = u.`cboKodikosKentrou` AND v.`ExcludedFromTotalHours` = 0), 4) " &
-                                                            "WHERE ABS(u.`TotalHours` - u.`TotalHoursCalc`) > @Tolerance",
-                                                            myS.GetParamArrayList("@Tolerance", sTools.mySQLServer.ConvertDoubleToMySqlString(HoursTolerance)), rm)
+                                                            "WHERE ROUND(u.`TotalHours`, 4) <> ROUND(u.`TotalHoursCalc`, 4)", Nothing, rm)
         If rowsAffected < 0 Then
             ErrorMessage = "UpdateStudentsWithHoursDiffTotalHoursCalc : " & If(rm <> "", rm, myS.ErrorMessage)
             Return -1
@@ -238,40 +236,36 @@ Public Class dbMaintainance
 #Region "Auto fill"
 
     ''' <summary>
-    ''' Gives the student every unit of the plan (table tblCompleteAutoFillPlansEnotites of the local
-    ''' database) that the student does not have yet in tblEnotitesUsers, signed the way
-    ''' SUTools.SingleUserTools signs them.
+    ''' Fills the student's units (tblEnotitesUsers) from the plan, its row of tblCompleteAutoFillPlans
+    ''' in the local database: every column of the plan that tblEnotitesUsers also has (such as
+    ''' Visible, Accessible, UsePlan, cboEduPlanID, Complete) is written into each unit of the student.
     ''' </summary>
     Public Function CompleteAutoFillStudent(ByVal UserName As String, ByVal CompleteAutoFillPlanID As Integer, ByVal LocalDB As sTools.accServer) As Boolean
         Dim rm As String = ""
         Try
-            Dim UserDT As DataTable = myS.GetDataTable("SELECT `ID`, `RealID`, `cboKodikosKentrou` FROM `tblUsers` WHERE `UserName` = @username", myS.GetParamArrayList("@username", UserName), rm)
-            If UserDT Is Nothing OrElse UserDT.Rows.Count <> 1 Then
-                ErrorMessage = "CompleteAutoFillStudent : Δεν βρέθηκε το username " & UserName & ". " & rm
-                Return False
-            End If
             Dim PlanDT As DataTable = Nothing
-            If LocalDB.GetLocalDataTable("SELECT * FROM tblCompleteAutoFillPlansEnotites WHERE cboCompleteAutoFillPlanID = " & CompleteAutoFillPlanID, PlanDT) = False Then
-                ErrorMessage = "CompleteAutoFillStudent : " & LocalDB.GetErrorMessage
+            If LocalDB.GetLocalDataTable("SELECT * FROM tblCompleteAutoFillPlans WHERE ID = " & CompleteAutoFillPlanID, PlanDT) = False OrElse PlanDT.Rows.Count <> 1 Then
+                ErrorMessage = "CompleteAutoFillStudent : Δεν βρέθηκε το πλάνο " & CompleteAutoFillPlanID & ". " & LocalDB.GetErrorMessage
                 Return False
             End If
-            Dim UserID As String = CStr(UserDT.Rows(0)("ID"))
-            Dim KK As String = CStr(UserDT.Rows(0)("cboKodikosKentrou"))
-            For Each PlanRow As DataRow In PlanDT.Rows
-                Dim EnotitaID As String = CStr(PlanRow("cboEnotitaID"))
-                If myS.ExecuteSqlCommand("INSERT INTO `tblEnotitesUsers` (`cboEnotitaID`, `cboUserRealID`, `cboUserID`, `cboKodikosKentrou`, `Sign`, `ID2`, `Visible`, `Accessible`, `UsePlan`, `cboEduPlanID`, `Complete`, `Certified`, `Bought`, `ActivatedBefore`, `WebAccessible`, `HomeAccessible`) " &
-                                      "SELECT @cboEnotitaID, @cboUserRealID, @cboUserID, @cboKodikosKentrou, @Sign, @id2, @Visible, @Accessible, @UsePlan, @cboEduPlanID, 0, 0, 0, 0, -1, -1 FROM DUAL " &
-                                      "WHERE NOT EXISTS (SELECT `cboEnotitaID` FROM `tblEnotitesUsers` WHERE `cboEnotitaID` = @cboEnotitaID AND `cboUserID` = @cboUserID AND `cboKodikosKentrou` = @cboKodikosKentrou)",
-                                      myS.GetParamArrayList("@cboEnotitaID", EnotitaID, "@cboUserRealID", CStr(UserDT.Rows(0)("RealID")), "@cboUserID", UserID, "@cboKodikosKentrou", KK,
-                                                            "@Sign", Enc.EncryptString(EnotitaID & " " & UserID & " " & KK), "@id2", Enc.EncryptString(CStr(0)),
-                                                            "@Visible", sTools.mySQLServer.ConvertBooleanToMySqlValue(CBool(PlanRow("Visible")), -1),
-                                                            "@Accessible", sTools.mySQLServer.ConvertBooleanToMySqlValue(CBool(PlanRow("Accessible")), -1),
-                                                            "@UsePlan", sTools.mySQLServer.ConvertBooleanToMySqlValue(CBool(PlanRow("UsePlan")), -1),
-                                                            "@cboEduPlanID", CStr(PlanRow("cboEduPlanID"))), rm) < 0 Then
-                    ErrorMessage = "CompleteAutoFillStudent (" & UserName & ") : " & rm
-                    Return False
+            Dim UnitsDT As DataTable = myS.GetDataTable("SELECT * FROM `tblEnotitesUsers` WHERE 1 = 0", Nothing, rm)
+            If UnitsDT Is Nothing Then
+                ErrorMessage = "CompleteAutoFillStudent : " & rm
+                Return False
+            End If
+            Dim Params As ArrayList = myS.GetParamArrayList("@username", UserName)
+            Dim SetStr As String = ""
+            For Each c As DataColumn In PlanDT.Columns
+                If c.ColumnName <> "ID" AndAlso UnitsDT.Columns.Contains(c.ColumnName) Then
+                    SetStr &= If(SetStr = "", "", ", ") & "e.`" & c.ColumnName & "` = @p" & Params.Count
+                    Params.Add(New sTools.mySQLServer.SqlParam With {.ParamName = "@p" & Params.Count, .ParamValue = CStr(PlanDT.Rows(0)(c))})
                 End If
             Next
+            If myS.ExecuteSqlCommand("UPDATE `tblEnotitesUsers` AS e INNER JOIN `tblUsers` AS u ON (e.`cboUserID` = u.`ID` AND e.`cboKodikosKentrou` = u.`cboKodikosKentrou`) " &
+                                     "SET " & SetStr & " WHERE u.`UserName` = @username", Params, rm) < 0 Then
+                ErrorMessage = "CompleteAutoFillStudent (" & UserName & ") : " & rm
+                Return False
+            End If
             Return True
         Catch ex As Exception
             ErrorMessage = "CompleteAutoFillStudent : " & ex.Message
@@ -379,7 +373,7 @@ Public Class dbMaintainance
     ''' <summary>
     ''' Starts the hours check on its own thread for all students, else the student with UserName,
     ''' else the students of the centre KodikosKentrouID, else the students StudentsSelectSQL returns
-    ''' (tblUsers rows). At the end the report opens as an HTML file.
+    ''' (tblUsers rows). At the end the report shows in a MsgBoxRich.
     ''' </summary>
     Public Function StartUserHoursCheck(ByVal UserName As String, ByVal KodikosKentrouID As String, ByVal StudentsSelectSQL As String, ByVal AllStudents As Boolean) As Boolean
         If Not AllStudents AndAlso UserName = "" AndAlso KodikosKentrouID = "" AndAlso StudentsSelectSQL = "" Then
@@ -394,7 +388,7 @@ Public Class dbMaintainance
             CheckFinished = False
             StopCheckSignal = False
         End SyncLock
-        Dim SelectStr As String = "SELECT `ID`, `RealID`, `UserName`, `cboKodikosKentrou`, `TotalHours` FROM `tblUsers`"
+        Dim SelectStr As String = "SELECT `ID`, `UserName`, `cboKodikosKentrou`, `TotalHours` FROM `tblUsers`"
         CheckStudentsParams = Nothing
         If AllStudents Then
             CheckStudentsSQL = SelectStr & " ORDER BY `UserName`"
@@ -408,14 +402,13 @@ Public Class dbMaintainance
             CheckStudentsSQL = StudentsSelectSQL
         End If
         Dim CheckThread As New Thread(AddressOf UserHoursCheckThread)
+        CheckThread.SetApartmentState(ApartmentState.STA)
         CheckThread.Start()
         Return True
     End Function
 
     Private Sub UserHoursCheckThread()
         Dim Report As New System.Text.StringBuilder
-        Report.Append("<html><head><meta charset=""utf-8""><title>Έλεγχος των ωρών εκπαίδευσης</title></head><body style=""font-family:Calibri"">")
-        Report.Append("<h2>Έλεγχος των ωρών εκπαίδευσης " & Now.ToString & "</h2>")
         Try
             Dim rm As String = ""
             Dim StudentsDT As DataTable = myS.GetDataTable(CheckStudentsSQL, CheckStudentsParams, rm)
@@ -424,21 +417,15 @@ Public Class dbMaintainance
                 Report.Append("<p style=""color:red"">" & Net.WebUtility.HtmlEncode(ErrorMessage) & "</p>")
             Else
                 For Each Student As DataRow In StudentsDT.Rows
-                    SyncLock Me
-                        If StopCheckSignal Then Exit For
-                    End SyncLock
+                    If StopCheckSignal Then
+                        Report.Append("<p><b>Ο έλεγχος διακόπηκε.</b></p>")
+                        Exit For
+                    End If
                     CheckStudentHours(Student, Report)
                 Next
-                If StopCheckSignal Then Report.Append("<p><b>Ο έλεγχος διακόπηκε.</b></p>")
             End If
-            Report.Append("</body></html>")
-            Dim ReportFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "UserHoursCheck_" & Now.ToString("yyyyMMdd_HHmmss") & ".html")
-            IO.File.WriteAllText(ReportFile, Report.ToString, System.Text.Encoding.UTF8)
-            Try
-                Process.Start(ReportFile)
-            Catch ex As Exception
-                ErrorMessage = "Η αναφορά αποθηκεύτηκε στο " & ReportFile & " αλλά δεν άνοιξε : " & ex.Message
-            End Try
+            Dim ReportBox As New frmTools.MsgBoxRich("<html><body>" & Report.ToString & "</body></html>", "Έλεγχος των ωρών εκπαίδευσης " & Now.ToString, frmTools.MsgBoxRich.IconsToShow.Information)
+            ReportBox.ShowDialog()
         Catch ex As Exception
             ErrorMessage = "UserHoursCheck : " & ex.Message
         End Try
@@ -448,8 +435,9 @@ Public Class dbMaintainance
     End Sub
 
     ''' <summary>
-    ''' Recalculates one student's hours from the sessions and edu objects, updates them per the
-    ''' preferences and appends the student's part of the report.
+    ''' Recalculates one student's hours from the sessions and their edu objects, updates them per
+    ''' the preferences and appends the student's part of the report. Sessions marked
+    ''' ExcludedFromTotalHours are not counted.
     ''' </summary>
     Private Sub CheckStudentHours(ByVal Student As DataRow, ByVal Report As System.Text.StringBuilder)
         Dim rm As String = ""
@@ -459,12 +447,12 @@ Public Class dbMaintainance
         Dim StoredHours As Double = CDbl(Student("TotalHours"))
 
         'Sessions της παλιάς τεχνολογίας που δεν πρέπει να μετρήσουν: χωρίς εκπαιδευτικά αντικείμενα,
-        'με πολλές ώρες (λήψη υλικού) ή με ώρες που δεν συμφωνούν με τα δευτερόλεπτα
+        'με ώρες περισσότερες από όσες μπορεί να έχει ένα session (λήψη υλικού) ή με ώρες που δεν συμφωνούν με τα δευτερόλεπτα
         If PrefUpdateExcludedSessions Then
             myS.ExecuteSqlCommand("UPDATE `tblVisits` AS v SET v.`ExcludedFromTotalHours` = 1 WHERE v.`cboStudentID` = @userid AND v.`cboKodikosKentrou` = @kk " &
                                   "AND (v.`VisitStart` < @GMStart OR v.`eduObjects` > 0) AND (NOT EXISTS (SELECT l.`ID` FROM `tblLessons` AS l WHERE l.`cboVisitID` = v.`ID`) " &
-                                  "OR v.`TotalHours` > @DownloadHours OR ROUND(v.`TotalHours` * 3600) <> v.`TotalSeconds`)",
-                                  myS.GetParamArrayList("@userid", UserID, "@kk", KK, "@GMStart", GlobalMonitorStartDate, "@DownloadHours", "10"), rm)
+                                  "OR v.`TotalHours` > 20 OR ROUND(v.`TotalHours` * 3600) <> v.`TotalSeconds`)",
+                                  myS.GetParamArrayList("@userid", UserID, "@kk", KK, "@GMStart", GlobalMonitorStartDate), rm)
             If rm <> "" Then Report.Append("<p style=""color:red"">" & Net.WebUtility.HtmlEncode(UserName & " : " & rm) & "</p>")
         End If
 
@@ -489,7 +477,7 @@ Public Class dbMaintainance
             Dim FinalHours As Double = SessionHours
             Dim VisitStart As DateTime = CDate(s("VisitStart"))
             Dim VisitEnd As DateTime = CDate(s("VisitEnd"))
-            Dim IsOld As Boolean = (VisitStart < #8/18/2012#) OrElse CInt(s("eduObjects")) > 0
+            Dim IsOld As Boolean = (VisitStart < CDate(GlobalMonitorStartDate)) OrElse CInt(s("eduObjects")) > 0
             Dim SessionLessons() As DataRow = LessonsDT.Select("cboVisitID = " & CStr(s("ID")), "ID ASC")
             If PrefSessionCheck = SessionCheckOptions.All OrElse CInt(s("SuccessfullExit")) = 0 Then
                 Dim CalcStart As DateTime = VisitStart
@@ -543,7 +531,7 @@ Public Class dbMaintainance
         NewHours = Math.Round(NewHours, 4)
 
         Dim HoursDiff As Double = NewHours - StoredHours
-        Dim HoursSame As Boolean = Math.Abs(HoursDiff) < HoursTolerance
+        Dim HoursSame As Boolean = Math.Round(StoredHours, 4) = NewHours
         Dim DoUpdate As Boolean = False
         If Not HoursSame AndAlso Not (PrefDoNotUpdateIfHoursLess AndAlso NewHours < StoredHours) Then
             Dim Question As String = "Ο μαθητής " & UserName & " έχει " & StoredHours.ToString("0.####") & " ώρες και υπολογίστηκαν " & NewHours.ToString("0.####") & ". Να γίνει ενημέρωση;"
@@ -561,7 +549,7 @@ Public Class dbMaintainance
         Dim UpdateResult As String = ""
         If DoUpdate Then
             If myS.ExecuteSqlCommand("UPDATE `tblUsers` SET `TotalHours` = @totalhours, `ID3` = @id3 WHERE `ID` = @userid AND `cboKodikosKentrou` = @kk LIMIT 1",
-                                     myS.GetParamArrayList("@totalhours", sTools.mySQLServer.ConvertDoubleToMySqlString(NewHours), "@id3", Enc.EncryptString(NewHours.ToString),
+                                     myS.GetParamArrayList("@totalhours", sTools.mySQLServer.ConvertDoubleToMySqlString(NewHours), "@id3", Enc.EncryptString(CStr(NewHours)),
                                                            "@userid", UserID, "@kk", KK), rm) = 1 Then
                 UpdateResult = ", ενημερώθηκε"
             Else
