@@ -77,7 +77,9 @@ Public Class StudentManager
     End Function
 
     ' Checks if the student(s) is(are) expired and can be renewed
-    Public Shared Function AreAllStudentsExpiredAndCanBeRenewed(StudentsRealIDsStr As String, UsersListDT As DataTable) As Boolean
+    ' With the new order method (NewStudentOrder) a renewal of a student still running waits behind
+    ' the active order (OrdersTools.ExecuteSingleStudentOrder), so the student need not be expired.
+    Public Shared Function AreAllStudentsExpiredAndCanBeRenewed(StudentsRealIDsStr As String, UsersListDT As DataTable, Optional NewStudentOrder As Boolean = False) As Boolean
         AreAllStudentsExpiredAndCanBeRenewed = False
         Try
             Dim uRows() As DataRow
@@ -87,7 +89,7 @@ Public Class StudentManager
                 Dim onDT As New sTools.onlineDateTime
                 Dim onlineDateTime As DateTime = onDT.GetOnlineDateTime(True, True, 2, False)
                 For j = 0 To uRows.Count - 1
-                    If Not (uRows(j)("ExpireDateDT") <= onlineDateTime OrElse uRows(j)("TotalHours") >= uRows(j)("MaxHours") - 0.6) Then
+                    If Not (NewStudentOrder OrElse uRows(j)("ExpireDateDT") <= onlineDateTime OrElse uRows(j)("TotalHours") >= uRows(j)("MaxHours") - 0.6) Then
                         ExpiredForRenewal = False
                         Exit For
                     End If
