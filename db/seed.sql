@@ -81,3 +81,34 @@ INSERT INTO `garnero_sales`.`tblSchoolStudentsServices` (`ID`, `myExcelID`, `Min
 INSERT INTO `garnero_sales`.`tblSchoolStudentsServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (100, -1);
 INSERT INTO `garnero_sales`.`tblCustomGUIServices` (`ID`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `InvoiceOverride`, `myExcelID`) VALUES (1, 365, 0, 0, 0, 7);
 INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `CostPerDay`) VALUES (80, -1);
+-- dbMaintainance (002), centre 200. Students: 9001 over its hours limit and with hours past any bound; 9002
+-- with hours and no session; 9003 whose hours the hours check recalculates (a Global Monitor session of
+-- 1.5 hours by its lessons, an old one of 1 hour, an old one without lessons); 9004 a home student whose
+-- prepaid order (product 3, which returns the hours left) expired; 9005 left logged in.
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `MaxHoursLimit`, `TotalHoursCalc`, `ID6`) VALUES
+  (9001, 1, 'maint_over', 200, 600, 10, 0, ''), (9002, 2, 'maint_novisits', 200, 5, 10, 5, ''), (9003, 3, 'maint_hours', 200, 9, 50, 9, ''),
+  (9004, 4, 'maint_home', 200, 1.5, 10, 1.5, ''), (9005, 5, 'maint_left', 200, 1, 10, 1, '');
+INSERT INTO `garnero_athina`.`tblVisits` (`ID`, `cboStudentRealID`, `cboStudentID`, `cboKodikosKentrou`, `VisitStart`, `VisitEnd`, `TotalHours`, `TotalSeconds`, `eduObjects`, `SuccessfullExit`) VALUES
+  (901, 9001, 1, 200, '2011-01-01 10:00', '2020-01-01 01:00', 25, 100, 0, -1), (902, 9001, 1, 200, '2020-01-01 10:00', '2020-01-01 11:00', 1, 3600, 2, -1),
+  (903, 9003, 3, 200, '2020-02-01 10:00', '2020-02-01 12:00', 2, 7200, 0, 0), (904, 9003, 3, 200, '2020-02-02 10:00', '2020-02-02 11:00', 1, 3600, 1, -1),
+  (905, 9003, 3, 200, '2020-02-03 10:00', '2020-02-03 13:00', 3, 10800, 1, -1), (906, 9004, 4, 200, '2020-01-05 10:00', '2020-01-05 11:30', 1.5, 5400, 0, -1),
+  (907, 9005, 5, 200, '2020-03-01 09:00', '2020-03-01 10:00', 1, 3600, 0, 0);
+INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1, 'Ενότητα Α');
+INSERT INTO `garnero_athina`.`tblSMSubCategories` (`ID`, `SubCategoryName`) VALUES (1, 'Υποκατηγορία Α');
+-- A lesson of no session, unit or subcategory, dated before the Global Monitor, with negative seconds; one of
+-- zero seconds from yesterday; the lessons of the hours check's sessions.
+INSERT INTO `garnero_athina`.`tblLessons` (`cboVisitID`, `cboKodikosKentrou`, `cboEnotitaID`, `cboSubCategoryID`, `StartDateTime`, `EndDateTime`, `TotalSeconds`) VALUES
+  (999999, 200, 999, 999, '2011-01-01 10:00', '2011-01-01 10:10', -5),
+  (902, 200, 1, 1, DATE_SUB(NOW(), INTERVAL 1 DAY), DATE_SUB(NOW(), INTERVAL 1 DAY), 0),
+  (903, 200, 1, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
+  (904, 200, 1, 1, '2020-02-02 10:00', '2020-02-02 11:00', 3600);
+INSERT INTO `garnero_athina`.`tblConcurrentUserNames` (`UserName`, `LastActivityDateTime`) VALUES ('maint_left', '2020-03-01 10:00');
+-- A grade row of a student who no longer exists, and one of student 9001.
+INSERT INTO `garnero_athina`.`tblExample_Grades` (`cboUserRealID`) VALUES (999999), (9001);
+INSERT INTO `garnero_athina`.`tblGM_SpecialQueries` (`ID`, `Title`, `Description`, `SqlStr`, `sqGroup`) VALUES
+  (1, 'Μαθητές κέντρου', 'Οι μαθητές ενός κέντρου', 'SELECT `UserName` FROM `tblUsers` WHERE `cboKodikosKentrou` = 100', 'Μαθητές');
+INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `ReturnHoursLeftAfterExpire`, `PrepaidProduct`, `IsVisible`) VALUES (3, 'Μαθητής Home με επιστροφή ωρών', 1, 1, 0);
+INSERT INTO `garnero_sales`.`tblClientsStudentPrepaidPackets` (`ID`, `HoursLeft`, `cboStudentProductsID`, `cboClientID`) VALUES (900, 50, 3, 200);
+INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderActivatedDT`, `cboOrderTypesID`, `OrderExecuted`) VALUES (900, 200, '2020-01-01 00:00', 3, 1);
+INSERT INTO `garnero_sales`.`tblOrdersStudents` (`ID`, `cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `cboClientsStudentPrepaidPacketsID`, `sUsername`) VALUES
+  (900, 900, 3, 9004, 10, 30, 900, 'maint_home');

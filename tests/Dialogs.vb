@@ -37,7 +37,7 @@ Public Module Dialogs
             End Sub)
     End Sub
 
-    Private Function MessageText(f As Form) As String
+    Public Function MessageText(f As Form) As String
         Dim Field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return If(Field Is Nothing, f.Text, CStr(Field.GetValue(f)))
     End Function

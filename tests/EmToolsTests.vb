@@ -7,18 +7,33 @@ Imports emTools
 Public Class MailServer
     Implements IDisposable
 
-    Public ReadOnly Host As String = If(Environment.GetEnvironmentVariable("GNX_HOST"), "127.0.0.1")
+    Public ReadOnly Host As String
     Public ReadOnly Port As Integer
     Public ReadOnly Work As String = Path.Combine(Path.GetTempPath(), "gnx-mail-" & Guid.NewGuid().ToString("N"))
     Private ReadOnly Server As Process
 
     Public Sub New()
+        Me.New(If(Environment.GetEnvironmentVariable("GNX_HOST"), "127.0.0.1"), 0, False)
+    End Sub
+
+    ' On Host:Port (0: a free port); with StartTls, tests/SmtpStartTls.py with a new self-signed certificate.
+    Friend Sub New(Host As String, Port As Integer, StartTls As Boolean)
+        Me.Host = Host
         Directory.CreateDirectory(Work)
-        Dim l As New TcpListener(IPAddress.Parse(Host), 0)
-        l.Start()
-        Port = CType(l.LocalEndpoint, IPEndPoint).Port
-        l.Stop()
+        If Port = 0 Then
+            Dim l As New TcpListener(IPAddress.Parse(Host), 0)
+            l.Start()
+            Port = CType(l.LocalEndpoint, IPEndPoint).Port
+            l.Stop()
+        End If
+        Me.Port = Port
         Dim psi As New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l " & Host & ":" & Port & " -c aiosmtpd.handlers.Mailbox " & Path.Combine(Work, "mail")) With {.UseShellExecute = False}
+        If StartTls Then
+            Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=" & Host & " -keyout key.pem -out cert.pem") With {
+                          .UseShellExecute = False, .WorkingDirectory = Work, .RedirectStandardError = True}).WaitForExit()
+            psi.Arguments = """" & Path.Combine(BinDir, "..", "tests", "SmtpStartTls.py") & """ " & Host & " " & Port & " " & Path.Combine(Work, "mail") & " " &
+                            Path.Combine(Work, "cert.pem") & " " & Path.Combine(Work, "key.pem")
+        End If
         Server = Process.Start(psi)
         Dim sw = Stopwatch.StartNew()
         Do
