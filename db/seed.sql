@@ -112,3 +112,8 @@ INSERT INTO `garnero_sales`.`tblClientsStudentPrepaidPackets` (`ID`, `HoursLeft`
 INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderActivatedDT`, `cboOrderTypesID`, `OrderExecuted`) VALUES (900, 200, '2020-01-01 00:00', 3, 1);
 INSERT INTO `garnero_sales`.`tblOrdersStudents` (`ID`, `cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `cboClientsStudentPrepaidPacketsID`, `sUsername`) VALUES
   (900, 900, 3, 9004, 10, 30, 900, 'maint_home');
+
+-- The student manager (018_SMTools): the kinds of student account (StudentType: 1 a home student, 2 a school
+-- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
+INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
+INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');
