@@ -93,15 +93,14 @@ INSERT INTO `garnero_athina`.`tblVisits` (`ID`, `cboStudentRealID`, `cboStudentI
   (903, 9003, 3, 200, '2020-02-01 10:00', '2020-02-01 12:00', 2, 7200, 0, 0), (904, 9003, 3, 200, '2020-02-02 10:00', '2020-02-02 11:00', 1, 3600, 1, -1),
   (905, 9003, 3, 200, '2020-02-03 10:00', '2020-02-03 13:00', 3, 10800, 1, -1), (906, 9004, 4, 200, '2020-01-05 10:00', '2020-01-05 11:30', 1.5, 5400, 0, -1),
   (907, 9005, 5, 200, '2020-03-01 09:00', '2020-03-01 10:00', 1, 3600, 0, 0);
-INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1, 'Ενότητα Α');
 INSERT INTO `garnero_athina`.`tblSMSubCategories` (`ID`, `SubCategoryName`) VALUES (1, 'Υποκατηγορία Α');
--- A lesson of no session, unit or subcategory, dated before the Global Monitor, with negative seconds; one of
--- zero seconds from yesterday; the lessons of the hours check's sessions.
+-- A lesson of no unit or subcategory, dated before the Global Monitor, with negative seconds; one of zero
+-- seconds from yesterday; the lessons of the hours check's sessions (unit 1001 is the student manager's, below).
 INSERT INTO `garnero_athina`.`tblLessons` (`cboVisitID`, `cboKodikosKentrou`, `cboEnotitaID`, `cboSubCategoryID`, `StartDateTime`, `EndDateTime`, `TotalSeconds`) VALUES
-  (999999, 200, 999, 999, '2011-01-01 10:00', '2011-01-01 10:10', -5),
-  (902, 200, 1, 1, DATE_SUB(NOW(), INTERVAL 1 DAY), DATE_SUB(NOW(), INTERVAL 1 DAY), 0),
-  (903, 200, 1, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
-  (904, 200, 1, 1, '2020-02-02 10:00', '2020-02-02 11:00', 3600);
+  (901, 200, 999, 999, '2011-01-01 10:00', '2011-01-01 10:10', -5),
+  (902, 200, 1001, 1, DATE_SUB(NOW(), INTERVAL 1 DAY), DATE_SUB(NOW(), INTERVAL 1 DAY), 0),
+  (903, 200, 1001, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1001, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
+  (904, 200, 1001, 1, '2020-02-02 10:00', '2020-02-02 11:00', 3600);
 INSERT INTO `garnero_athina`.`tblConcurrentUserNames` (`UserName`, `LastActivityDateTime`) VALUES ('maint_left', '2020-03-01 10:00');
 -- A grade row of a student who no longer exists, and one of student 9001.
 INSERT INTO `garnero_athina`.`tblExample_Grades` (`cboUserRealID`) VALUES (999999), (9001);

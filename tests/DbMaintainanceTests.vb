@@ -52,16 +52,21 @@ Public Class DbMaintainanceTests
         Return Closing(Function(w) w.GetType().Name = "MessageBoxForm", AddressOf MessageText, Seen)
     End Function
 
-    ' The records check: each of its counts finds the seeded faults (red where one is worth
-    ' attention), TotalHoursCalc is recalculated between the two hours-difference counts, and a
-    ' check's "Εμφάνιση" shows its rows.
+    ' The records check: each of its counts finds the seeded faults and a lesson of no session
+    ' (red where one is worth attention), TotalHoursCalc is recalculated between the two
+    ' hours-difference counts, and a check's "Εμφάνιση" shows its rows.
     <Fact>
     Public Sub RecordsCheckCountsTheSeededFaults()
         Dim frm = Open(Of RecordsDataCheckForm)("RecordsDataCheck")
         Dim Seen As New List(Of String)
-        Using ClosingMsgBoxes(Seen)
-            Find(Of Button)(frm, "StartCheck").PerformClick()
-        End Using
+        Athina.ExecuteSqlCommand("INSERT INTO `tblLessons` (`cboVisitID`, `cboKodikosKentrou`, `StartDateTime`, `EndDateTime`) VALUES (999999, 200, NOW(), NOW())")
+        Try
+            Using ClosingMsgBoxes(Seen)
+                Find(Of Button)(frm, "StartCheck").PerformClick()
+            End Using
+        Finally
+            Athina.ExecuteSqlCommand("DELETE FROM `tblLessons` WHERE `cboVisitID` = 999999")
+        End Try
         Assert.Empty(Seen)
         For Each Check In {"stExceededMaxHours", "stTotalHoursInvalid", "StudentsWithTotalHoursWithoutVisits", "SessionsInvalidVisitStartEnd", "SessionsInvalidTotalHours",
                            "SessionsInvalidTotalHoursTotalSecondsDiff", "LessonsWithoutSessions", "LessonsInvalidStartEndDateTime", "LessonsInvalidTotalSeconds",
@@ -200,12 +205,16 @@ Public Class DbMaintainanceTests
     <Fact>
     Public Sub CheckStudentsLeftLoggedInLogsOutAStudentWhoseVisitWasLeftOpen()
         Athina.ExecuteSqlCommand("INSERT INTO `tblConcurrentUserNames` (`UserName`, `LastActivityDateTime`) VALUES ('maint_hours', NOW())")
-        Dim dbm As New dbMaintainance.dbMaintainance("", f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords)
-        Dim Message As String = Nothing
-        Assert.True(dbm.CheckStudentsLeftLoggedIn(660, True, Message), Message)
-        Dim Concurrent = "SELECT COUNT(*) FROM `tblConcurrentUserNames` WHERE `UserName` = "
-        Assert.Equal(0L, Value(Athina, Concurrent & "'maint_left'"))
-        Assert.Equal(1L, Value(Athina, Concurrent & "'maint_hours'"))
+        Try
+            Dim dbm As New dbMaintainance.dbMaintainance("", f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords)
+            Dim Message As String = Nothing
+            Assert.True(dbm.CheckStudentsLeftLoggedIn(660, True, Message), Message)
+            Dim Concurrent = "SELECT COUNT(*) FROM `tblConcurrentUserNames` WHERE `UserName` = "
+            Assert.Equal(0L, Value(Athina, Concurrent & "'maint_left'"))
+            Assert.Equal(1L, Value(Athina, Concurrent & "'maint_hours'"))
+        Finally
+            Athina.ExecuteSqlCommand("DELETE FROM `tblConcurrentUserNames` WHERE `UserName` = 'maint_hours'")
+        End Try
         Assert.Equal("5 200 maint_left Logged Out", f.Enc.DecryptString(CStr(Value(Athina, "SELECT `ID6` FROM `tblUsers` WHERE `RealID` = 9005"))))
     End Sub
 
