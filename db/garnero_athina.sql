@@ -277,6 +277,16 @@ CREATE TABLE `tblExample_Grades` (
   `cboUserRealID` INT DEFAULT 0
 );
 
+-- Example name, a guess: the platform keeps a completed activity's details in the table that its
+-- tblPartMembersStats row names in PartMembersExtendedStatsTableName; SMTools' StudentActivitiesToCorrect
+-- reads the student's answer (text, or the file name of a recording) there, by the statistics row's ID.
+CREATE TABLE `tblExample_ExtendedStats` (
+  `ID` INT AUTO_INCREMENT PRIMARY KEY,
+  `cboUserRealID` INT DEFAULT 0,
+  `cboPartMembersStatsID` INT DEFAULT 0,
+  `StudentsAnswer` TEXT
+);
+
 CREATE TABLE `tblGM_Beacon` (
   `ID` INT AUTO_INCREMENT PRIMARY KEY,
   `cboCenterCode` INT DEFAULT 0,

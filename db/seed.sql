@@ -86,3 +86,6 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
 INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
 INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');
+-- The units of product 100 (as its order rows list them), which the student editor's product-code choice matches.
+INSERT INTO `garnero_athina`.`tblProductsGeneralSetupParams` (`cboAvailableProductsID`, `ParamName`, `ParamValue`) VALUES
+  (100, 'ProductEnotitesCount', '3'), (100, 'ProductEnotites1', '1001'), (100, 'ProductEnotites2', '1002'), (100, 'ProductEnotites3', '1003');

@@ -1,44 +1,17 @@
-Imports galtaNix
-Imports Microsoft.Win32
+Imports System.Data.Odbc
 Imports SMTools
 Imports sTools
 Imports Telerik.WinControls.UI
 Imports Excel = Microsoft.Office.Interop.Excel
 
-' The Global Manager signed in as the seeded user, as MenuForm_Load builds it (GMApplication.myApp), with
-' client 100 of db/seed.sql as the centre the user runs (tblGMUser_CentersAdmin, read by the student
-' manager's constructor).
+' The Global Manager signed in as OrdTools' tests sign in, with client 100 of db/seed.sql as the centre
+' the user runs (tblGMUser_CentersAdmin, which the student manager's constructor reads).
 Public Class SMToolsFixture
-    Inherits SToolsFixture
-    Implements IDisposable
-
-    Const AppRegPathKey As String = "Software\GartaNix\1"
-    ReadOnly AppPath As String = Path.Combine(Path.GetTempPath(), "gnx-app-" & Guid.NewGuid().ToString("N"))
-    Public ReadOnly App As AppData
+    Inherits OrdToolsFixture
     Public ReadOnly Athina As mySQLServer = Server(mySQLServer.mySQLServers.garnero_athina)
 
     Public Sub New()
-        Directory.CreateDirectory(AppPath)
-        File.WriteAllText(Path.Combine(AppPath, "conn_gm.db"), File.ReadAllText(Path.Combine(BinDir, "conn_gm.db")).Replace("127.0.0.1", Database.Host))
-        Using k = Registry.CurrentUser.CreateSubKey(AppRegPathKey)
-            k.SetValue("AppPath", AppPath)
-            k.SetValue("LocalMYSQLConn", "gartanix")
-            k.SetValue("VersionInstalled", "/GlobalManager/0.0.0.0")
-        End Using
-        WhenShown(Of LogInForm)(Sub(frm)
-                                    frm.Controls.Find("Username", True)(0).Text = "gmadmin"
-                                    frm.Controls.Find("Password", True)(0).Text = "gmadmin"
-                                    CType(frm.Controls.Find("EnterButton", True)(0), Button).PerformClick()
-                                End Sub)
-        App = New AppData(UsersApps.ApplicationsGlobal, "conn_gm.db", True, UsagePassword, "0.0.0.0")
-        If Not App.ApplicationInitOk Then Throw New Exception(App.ErrorMessage)
         App.UserLoggedIn.UserAppDS.Tables("tblGMUser_CentersAdmin").Rows.Add()("cboCenterCode") = 100
-        GMAppObjs.GMApplication.myApp = App
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Registry.CurrentUser.DeleteSubKeyTree(AppRegPathKey, False)
-        Directory.Delete(AppPath, True)
     End Sub
 End Class
 
@@ -78,7 +51,6 @@ Public Class SMToolsTests
         Return f.Athina.GetDataTable(Sql).Rows(0)(0)
     End Function
 
-    ' A student of the centre; ExpireDate is dd/mm/yyyy text, as the code keeps it.
     ' A student of the centre with units 1001 and 1002, as CreateUser leaves it (ID = RealID); ExpireDate is
     ' dd/mm/yyyy text, as the code keeps it. Returns the RealID.
     Private Function AddStudent(UserName As String, Optional ExpireDate As String = "31/12/2030", Optional OtherInfo As String = "") As Integer
@@ -139,7 +111,8 @@ Public Class SMToolsTests
         Return frm
     End Function
 
-    ' J2: a student made in the full editor, with the units ticked, the signed fields and a help-video row.
+    ' J2: a student made in the full editor, with the units ticked, the signed fields, a help-video row and
+    ' a demo product code of the product chosen among those holding the units.
     <Fact>
     Public Sub CreatesAStudent()
         Click(Manager, "CreateStudent")
@@ -154,7 +127,17 @@ Public Class SMToolsTests
         Find(Of ComboBox)(frm, "StudentType").SelectedValue = 1
         TickUnit(frm, 1001)
         TickUnit(frm, 1003)
+        Find(Of CheckBox)(frm, "CreateProductCode").Checked = True
+        Find(Of RadioButton)(frm, "DefaultDemoParams").Checked = True
+        Dim Products As String() = Nothing
+        WhenShown(Of SelectProductWithEnotitaForm)(Sub(Choice)
+                                                       Dim List = Find(Of ListBox)(Choice, "ProductsList")
+                                                       Products = List.Items.Cast(Of DataRowView)().Select(Function(r) CStr(r("ProductName"))).ToArray()
+                                                       List.SelectedValue = 100
+                                                       Click(Choice, "OkButton")
+                                                   End Sub)
         Click(frm, "CreateSaveUser")
+        Assert.Contains("Αγγλικά B2", Products)
 
         Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE UserName = 'smcreate'").Rows(0)
         Assert.Equal("Georgiou", User("SurName"))
@@ -166,6 +149,10 @@ Public Class SMToolsTests
         Assert.Equal(User("ID") & " smcreate secret", f.Enc.DecryptString(CStr(User("ID4"))))
         Assert.Equal("1001,1003", Units(CInt(User("ID"))))
         Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersParams_HelpVideos WHERE cboUserRealID = " & User("RealID")))
+        Dim Code = f.Athina.GetDataTable("SELECT * FROM tblProductCodesGlobal WHERE ProductCode = '" & CStr(User("OtherInfo")) & "'").Rows(0)
+        Assert.Equal(100, CInt(Code("cboAvailableProductsID")))
+        Assert.Equal(Centre, CInt(Code("cboKentroID")))
+        Assert.Equal(Today.AddDays(15), Code("ExpireDate"))
     End Sub
 
     ' J3: the full editor (EditStudentType 1) changes the student's fields, signs and units; a new expiry
@@ -348,9 +335,8 @@ Public Class SMToolsTests
     Public Sub RenewsAnExpiredStudent()
         Dim RealID = AddStudent("smrenew", "01/01/2024")
         AddStudent("smrunning")
-        Dim Sales = f.Server(mySQLServer.mySQLServers.garnero_sales)
-        Dim OrderID = Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (100, 4, 1, '2023-01-01')", Nothing, "", True)
-        Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
+        Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
+        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
 
         SelectStudents("smrunning")
@@ -501,18 +487,78 @@ Public Class SMToolsTests
         Assert.Contains("    Ενότητα Α : 1,00" & vbLf & "    Ενότητα Β : 0,25" & vbLf, Text)
     End Sub
 
+    ' J13: the student's finished activities that wait for marks; the one chosen opens in the grading
+    ' form of its kind (a text written after reading, with the student's answer) and, once marked,
+    ' leaves the list.
+    <Fact>
+    Public Sub CorrectsAStudentsActivity()
+        Dim RealID = AddStudent("smcorrect")
+        Dim Work = Path.Combine(Path.GetTempPath(), "gnx-smc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Work)
+        f.App.EssentialsPath = Work
+        Using conn As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};Database=" & Path.Combine(Work, "lsDB.mdb"))
+            conn.Open()
+            For Each Statement In {"CREATE TABLE tblReadAndThenWrite (ID INTEGER PRIMARY KEY, MaxMarks INTEGER)", "INSERT INTO tblReadAndThenWrite VALUES (7, 10)"}
+                Using cmd As New OdbcCommand(Statement, conn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Run("INSERT INTO tblPartMembersStats (cboUserRealID, ActivityPartMembersTableName, cboActivityPartMembersTableID, PartMembersExtendedStatsTableName, MaxMarks, IsComplete, ReviewState, DateTimeCompleted) " &
+            "VALUES (" & RealID & ", 'tblReadAndThenWrite', 7, 'tblExample_ExtendedStats', 10, 1, 0, NOW())",
+            "INSERT INTO tblExample_ExtendedStats (cboUserRealID, cboPartMembersStatsID, StudentsAnswer) SELECT " & RealID & ", MAX(ID), 'My town is small.' FROM tblPartMembersStats WHERE cboUserRealID = " & RealID)
+        SelectStudents("smcorrect")
+        Dim Answer As String = Nothing, Left As Integer = -1
+        WhenShown(Of StudentActivitiesToCorrect)(Sub(List)
+                                                     WhenShown(Of c_ReadAndThenWrite)(Sub(frm)
+                                                                                          Answer = Find(Of Control)(frm, "StudentAnswerControl").Text
+                                                                                          Find(Of NumericUpDown)(frm, "MarksGiven").Value = 8
+                                                                                          Click(frm, "SubmitButton")
+                                                                                          frm.Close()
+                                                                                      End Sub)
+                                                     Click(List, "CorrectButton")
+                                                     Left = Find(Of DataGridView)(List, "ActivitiesGrid").Rows.Count
+                                                     List.Close()
+                                                 End Sub)
+        Click(Manager, "CorrectTasks")
+        Directory.Delete(Work, True)
+        Assert.Equal("My town is small.", Answer)
+        Assert.Equal(0, Left)
+        Assert.Equal("8 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
+    End Sub
+
     ' J1: the centre's students (an expired account left out while "hide disabled" is ticked, as it
-    ' opens), then all of them, a search over all students and the whole list.
+    ' opens), then all of them; those absent for days, those active lately, those online now and those
+    ' created lately; a search over all students and the whole list.
     <Fact>
     Public Sub ListsAndSearchesStudents()
         AddStudent("smlist1")
         AddStudent("smlist2", "01/01/2020")
+        Dim Online = AddStudent("smlist3")
+        Run("UPDATE tblUsers SET FirstSyncDate = DATE_SUB(NOW(), INTERVAL 2 DAY) WHERE UserName = 'smlist1'",
+            "UPDATE tblUsers SET FirstSyncDate = DATE_SUB(NOW(), INTERVAL 100 DAY) WHERE UserName IN ('smlist2', 'smlist3')",
+            "INSERT INTO tblVisits (cboStudentID, cboKodikosKentrou, VisitStart, VisitEnd) SELECT ID, cboKodikosKentrou, DATE_SUB(NOW(), INTERVAL 20 DAY), DATE_SUB(NOW(), INTERVAL 20 DAY) FROM tblUsers WHERE UserName = 'smlist1'",
+            "INSERT INTO tblVisits (cboStudentID, cboKodikosKentrou, VisitStart, VisitEnd) VALUES (" & Online & ", " & Centre & ", NOW(), NOW())",
+            "DELETE FROM tblConcurrentUserNames WHERE UserName LIKE 'smlist%'",
+            "INSERT INTO tblConcurrentUserNames (UserName, LastActivityDateTime) VALUES ('smlist3', NOW())")
         Find(Of TextBox)(Manager, "Kentro").Text = CStr(Centre)
         Click(Manager, "StudentsOfKentro")
-        Assert.Equal({"smlist1"}, Listed())
+        Assert.Equal({"smlist1", "smlist3"}, Listed())
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
         Click(Manager, "StudentsOfKentro")
-        Assert.Equal({"smlist1", "smlist2"}, Listed())
+        Assert.Equal({"smlist1", "smlist2", "smlist3"}, Listed())
+
+        Find(Of NumericUpDown)(Manager, "InActiveDaysLimit").Value = 10
+        Click(Manager, "StudentsInActive")
+        Assert.Equal({"smlist1"}, Listed())
+        Find(Of NumericUpDown)(Manager, "ActiveDaysLimit").Value = 5
+        Click(Manager, "StudentsActive")
+        Assert.Equal({"smlist3"}, Listed())
+        Click(Manager, "StudentsOnline")
+        Assert.Equal({"smlist3"}, Listed())
+        Find(Of NumericUpDown)(Manager, "LastCreatedDaysLimit").Value = 7
+        Click(Manager, "StudentsLastCreated")
+        Assert.Equal({"smlist1"}, Listed())
 
         Find(Of TextBox)(Manager, "Kentro").Text = ""
         Find(Of TextBox)(Manager, "UsernameFilter").Text = "smlist2"
