@@ -183,7 +183,8 @@ Public Class SMToolsTests
     End Sub
 
     ' J4: the client editor (EditStudentType 2, for an administrator) sets the class, the message, the
-    ' state and which units are visible, and the student's platform options.
+    ' state and which units are visible, and the student's platform options chosen in OrdTools'
+    ' extra-options form.
     <Fact>
     Public Sub EditsAStudentInTheClientEditor()
         Dim RealID = AddStudent("smclient")
@@ -203,6 +204,14 @@ Public Class SMToolsTests
         Dim List = Find(Of CheckedListBox)(frm, "EnotitesVisible")
         Assert.Equal(2, List.Items.Count)
         List.SetItemChecked(1, False)
+        ' It opens after its notes that the certificates, levels and targets are its built-in ones.
+        AnswerMsgBox(Nothing, "OK", "OK", "OK")
+        WhenShown(Function(Options) TypeOf Options Is OrdTools.AthinaExtraOptionsForm AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(m) m.GetType().Name = "MessageBoxForm"),
+                  Sub(Options)
+                      Find(Of CheckBox)(Options, "VideoLessonsEnabled").Checked = False
+                      Click(Options, "OkButton")
+                  End Sub)
+        Click(frm, "AthinaExtraOptionsButton")
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK")
         Click(frm, "SendChanges")
@@ -213,7 +222,7 @@ Public Class SMToolsTests
         Assert.Equal("See you on Monday", User("StudentMessage"))
         Assert.True(CBool(User("Finished")))
         Assert.Equal("1001", Value("SELECT GROUP_CONCAT(cboEnotitaID) FROM tblEnotitesUsers WHERE Visible <> 0 AND cboUserID = " & RealID))
-        Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersAthinaOptions WHERE cboUserRealID = " & RealID))
+        Assert.Equal("0 1", Value("SELECT CONCAT(VideoLessonsEnabled <> 0, ' ', LessonsVideoAnswersEnabled <> 0) FROM tblUsersAthinaOptions WHERE cboUserRealID = " & RealID))
         Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersEduPlanOptions WHERE cboUserRealID = " & RealID))
     End Sub
 
@@ -525,6 +534,40 @@ Public Class SMToolsTests
         Assert.Equal("My town is small.", Answer)
         Assert.Equal(0, Left)
         Assert.Equal("8 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
+    End Sub
+
+    ' J16: the selected students' signatures are written anew from their rows: expiry, hours, password
+    ' and the signed-out state.
+    <Fact>
+    Public Sub ReSignsStudents()
+        Dim RealID = AddStudent("smsign")
+        AddStudent("smunsigned")
+        SelectStudents("smsign")
+        Click(Manager, "MassUserSign")
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
+        Assert.Equal("31/12/2030", f.Enc.DecryptString(CStr(User("ID2"))))
+        Assert.Equal("40", f.Enc.DecryptString(CStr(User("ID5"))))
+        Assert.Equal(RealID & " smsign pw", f.Enc.DecryptString(CStr(User("ID4"))))
+        Assert.Equal(RealID & " " & Centre & " smsign Logged Out", f.Enc.DecryptString(CStr(User("ID6"))))
+        Assert.Equal(RealID & " smsign", f.Enc.DecryptString(CStr(User("Sign"))))
+        Assert.Equal("", CStr(Value("SELECT IFNULL(Sign, '') FROM tblUsers WHERE UserName = 'smunsigned'")))
+    End Sub
+
+    ' J19: the account-type change looks up each student's last order; it is made only for the flex
+    ' Cert products, so another product's student is left as it is, and a student without orders is told so.
+    <Fact>
+    Public Sub RefusesToModifyTheAccountOfOtherProducts()
+        Dim RealID = AddStudent("smmodify")
+        AddStudent("smnoorder")
+        Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
+        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
+        SelectStudents("smmodify", "smnoorder")
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserModifyAccount")
+        Dim Text = Assert.Single(Seen)
+        Assert.Contains("Student Real ID : " & RealID & vbCrLf & "Αυτή η διαδικασία έχει υλοποιηθεί μόνο για τους μαθητές των ευπαθών ή κανονικών ομάδων για το flex Cert", Text)
+        Assert.Contains("Δεν βρέθηκαν εγγραφές στις παραγγελίες γι' αυτόν τον μαθητή.", Text)
     End Sub
 
     ' J1: the centre's students (an expired account left out while "hide disabled" is ticked, as it

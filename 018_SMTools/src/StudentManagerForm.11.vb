@@ -159,7 +159,7 @@ Partial Public Class StudentManagerForm
                     ' written to CompletionText and the loop continues with the next.
                     If Me.myS.TransactionStart(myConn, myTrans, curError) Then
                         'Get Students Products and Enotites 
-                        strSQL = "SELECT *  FROM `tblOrdersStudents` as `os` INNER JOIN `tblOrders` as `o` ON `o`.`ID` = `os`.`cboOrdersID` LEFT JOIN `tblPaymentsOrders` as `po` ON `o`.`ID` = `po`.`cboOrdersID` LEFT JOIN `tblPayments` as `p` ON `p`.`ID` = `po`.`cboPaymentsID` WHERE `cboUserRealID` = " & intStudentRealIDs(i) & " ORDER BY `o`.`ID` DESC LIMIT 1"
+                        strSQL = "SELECT *  FROM `garnero_sales`.`tblOrdersStudents` as `os` INNER JOIN `garnero_sales`.`tblOrders` as `o` ON `o`.`ID` = `os`.`cboOrdersID` LEFT JOIN `garnero_sales`.`tblPaymentsOrders` as `po` ON `o`.`ID` = `po`.`cboOrdersID` LEFT JOIN `garnero_sales`.`tblPayments` as `p` ON `p`.`ID` = `po`.`cboPaymentsID` WHERE `cboUserRealID` = " & intStudentRealIDs(i) & " ORDER BY `o`.`ID` DESC LIMIT 1"
                         dt = Me.myS.GetDataTable(strSQL, Nothing, curError, False, -1, False, myConn, myTrans)
                         If dt IsNot Nothing Then
                             If dt.Rows.Count = 1 Then
