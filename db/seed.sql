@@ -86,3 +86,31 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
 INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
 INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');
+
+-- A centre administrator of the Global Manager (username centreadmin, password centreadmin) who runs
+-- centre 100: the orders, student and code managers and the centre's control panel, and the beacon
+-- (which runs for an administrator user, for the centres of tblGMUser_CenterCodesSelect) that also
+-- loads the news feed. Centre 100's dashboard: two unpaid credit orders (100 and 50 EUR net, 24% VAT),
+-- one awaiting payment confirmation, one confirmed an hour ago, a subscription code that expires in ten
+-- days and a home student who expired two days ago, each with the confirmed order of a year ago that
+-- made it. Dates are relative to the time the seed is loaded.
+INSERT INTO `garnero_applications`.`tblUsers` (`ID`, `LastName`, `FirstName`, `Username`, `Password`) VALUES (1400, 'Δοκιμής', 'Διαχειριστής κέντρου', 'centreadmin', 'centreadmin');
+INSERT INTO `garnero_applications`.`tblUsersApps` (`cboUsersID`, `cboAppID`) VALUES (1400, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `AccessToAllCodes`, `BeaconActive`, `IsAdminUser`, `ClientOrdersVisible`, `SalesPromotionManagerVisible`, `CodesManagerVisible`, `StudentManagerVisible`, `ProductsVisible`, `StatsVisible`, `ServerMonitorVisible`, `dbMaintainanceVisible`, `EduPlansCalcVisible`, `UsersManagerVisible`, `CCPVisible`, `SalesDepartmentVisible`, `NewsManagementVisible`, `AccessToAllStudents`) VALUES
+  (1400, 0, 1, 1, 1, 0, 1, 1, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0);
+INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
+INSERT INTO `garnero_applications`.`tblGMUser_CenterCodesSelect` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
+INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`, `PaidInTotalDT`, `OrderExecuted`) VALUES
+  (1400, 100, 3, NOW() - INTERVAL 2 DAY, 1, 100, 24, 1, NULL, 0), (1401, 100, 3, NOW() - INTERVAL 1 DAY, 1, 50, 24, 1, NULL, 0),
+  (1402, 100, 2, NOW() - INTERVAL 1 DAY, 1, 30, 24, 1, NULL, 0), (1403, 100, 1, NOW() - INTERVAL 3 HOUR, 1, 20, 24, 1, NOW() - INTERVAL 1 HOUR, 1),
+  (1404, 100, 1, NOW() - INTERVAL 1 YEAR, 1, 20, 24, 4, NOW() - INTERVAL 1 YEAR, 1), (1405, 100, 1, NOW() - INTERVAL 1 YEAR, 1, 50, 24, 5, NOW() - INTERVAL 1 YEAR, 1);
+INSERT INTO `garnero_sales`.`tblOrdersClientCredit` (`cboOrdersID`, `CreditToAdd`) VALUES (1400, 100), (1401, 50), (1402, 30), (1403, 20);
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `Password`, `Name`, `SurName`, `TotalHours`, `MaxHours`, `ExpireDate`, `cboKodikosKentrou`, `HomeStudent`, `StudentType`) VALUES
+  (1400, 1400, 'papadopoulosg', 'pass1400', 'Γιώργος', 'Παπαδόπουλος', 5, 20, DATE_FORMAT(NOW() - INTERVAL 2 DAY, '%d/%m/%Y'), 100, 1, 1);
+INSERT INTO `garnero_sales`.`tblOrdersStudents` (`cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `sUsername`, `sSurName`, `sName`, `OrderType`, `ActiveOrder`, `cboStudentProductsEducationsID`, `cboStudentProductsEducationsVersionsID`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `cboAvailableProductsID`, `ExpireDTOfAccount`) VALUES
+  (1404, 1, 1400, 20, 365, 'papadopoulosg', 'Παπαδόπουλος', 'Γιώργος', 1, 1, 1, 1, 1, '1001,1002,1003', '1001,1002,1003', 100, NOW() - INTERVAL 2 DAY);
+INSERT INTO `garnero_athina`.`tblProductCodesGlobal` (`ID`, `ProductCode`, `cboAvailableProductsID`, `cboKentroID`, `CreationDate`, `ExpireDate`, `HoursLimit`) VALUES
+  (1400, 'K100AA-140000-SUBSCR', 100, 100, CURDATE() - INTERVAL 355 DAY, CURDATE() + INTERVAL 10 DAY, -1);
+INSERT INTO `garnero_athina`.`tblProductCodesSubscriptions` (`cboAvailableSubscriptionsID`, `cboProductCodesGlobalID`) VALUES (100, 1400);
+INSERT INTO `garnero_sales`.`tblOrdersSubscriptionCodes` (`cboOrdersID`, `cboProductCodesGlobalID`, `cboAvailableSubscriptionsID`, `Duration`, `OrderType`, `cboAvailableProductsID`, `HoursLimit`) VALUES
+  (1405, 1400, 100, 365, 1, 100, -1);
