@@ -86,3 +86,12 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
 INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
 INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');
+
+-- The Global Manager's centre control panel (014 CenterControlPanelForm): a centre administrator (username
+-- ccpadmin, password ccpadmin) of centre 1500, with the panel's rights and no beacon.
+INSERT INTO `garnero_applications`.`tblUsers` (`ID`, `LastName`, `FirstName`, `Username`, `Password`) VALUES (1500, 'Κέντρου', 'Διαχειριστής', 'ccpadmin', 'ccpadmin');
+INSERT INTO `garnero_applications`.`tblUsersApps` (`cboUsersID`, `cboAppID`) VALUES (1500, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `CCPVisible`) VALUES (1500, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1500, 1, 1, 1, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`) VALUES (1500);
+INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1500, 1500);

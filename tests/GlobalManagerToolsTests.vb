@@ -1,0 +1,156 @@
+Imports sTools
+Imports Telerik.WinControls.UI
+Imports Word = Microsoft.Office.Interop.Word
+
+' The Global Manager's toolbar tools, each opened from MenuForm as the user clicks it, with one result
+' of each on the form or in the database. Rows a test adds are removed after it.
+<Collection("GlobalManager")>
+Public Class GlobalManagerToolsTests
+    Implements IClassFixture(Of SToolsFixture), IDisposable
+    Private ReadOnly f As SToolsFixture
+    Private ReadOnly Cleanup As New List(Of Action)
+
+    Public Sub New(fixture As SToolsFixture)
+        f = fixture
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        CloseAll()
+        For Each Undo In Cleanup
+            Undo()
+        Next
+    End Sub
+
+    ' Runs Sql on the database, and Undo after the test.
+    Private Sub Add(Db As mySQLServer.mySQLServers, Sql As String, Undo As String)
+        Dim Serv = f.Server(Db)
+        Cleanup.Add(Sub() Serv.ExecuteSqlCommand(Undo, Nothing, ""))
+        Dim ErrMsg As String = ""
+        Serv.ExecuteSqlCommand(Sql, Nothing, ErrMsg)
+        Assert.True(ErrMsg = "", ErrMsg)
+    End Sub
+
+    Private Shared Function ClickTool(Menu As Form, Item As String) As Form
+        Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
+        Find(Of ToolStrip)(Menu, "GlobalMenu").Items(Item).PerformClick()
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form)().Last(Function(frm) Not Before.Contains(frm))
+    End Function
+
+    Private Shared Function Click(Parent As Form, Name As String) As Form
+        Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
+        Find(Of Button)(Parent, Name).PerformClick()
+        Application.DoEvents()
+        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) Not Before.Contains(frm))
+    End Function
+
+    Private Shared Function Column(Grid As DataGridView, Name As String) As String()
+        Return Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Name).Value)).ToArray()
+    End Function
+
+    ' Maintenance → records check: a student with negative hours is listed among the invalid totals.
+    <Fact>
+    Public Sub MaintenanceRecordsCheckListsAStudentWithInvalidHours()
+        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO tblUsers (UserName, cboKodikosKentrou, TotalHours, MaxHours) VALUES ('gm_negative', 1501, -2, 10)", "DELETE FROM tblUsers WHERE UserName = 'gm_negative'")
+        Dim Menu = SignIn("gmadmin", "gmadmin")
+        Dim Check = Click(ClickTool(Menu, "m_dbMaintainance_Button"), "RecordsDataCheck")
+        Click(Check, "StartCheck")
+        Dim Listed As String() = Nothing
+        WhenShown(Of dbMaintainance.GridDisplayForm)(Sub(frm)
+                                                          Listed = Column(Find(Of DataGridView)(frm, "myGrid"), "UserName")
+                                                          frm.Close()
+                                                      End Sub)
+        Click(Check, "stTotalHoursInvalid_Button")
+        Assert.Contains("gm_negative", Listed)
+    End Sub
+
+    <Fact>
+    Public Sub UsersManagerListsTheSeededUsers()
+        Dim Manager = ClickTool(SignIn("gmadmin", "gmadmin"), "m_UsersManager")
+        Dim Listed = CType(Find(Of RadListControl)(Manager, "RecordList").DataSource, DataTable).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("DisplayName")))
+        Assert.Contains("Διαχειριστής Global Manager(gmadmin)", Listed)
+        Assert.Contains("Κέντρου Διαχειριστής(ccpadmin)", Listed)
+    End Sub
+
+    <Fact>
+    Public Sub StudentManagerListsTheStudentsOfACentre()
+        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO tblUsers (UserName, cboKodikosKentrou, TotalHours, MaxHours, StartDate, ExpireDate) VALUES ('gm_student', 1502, 0, 10, '01/01/2024', '31/12/2030')", "DELETE FROM tblUsers WHERE UserName = 'gm_student'")
+        Dim Manager = ClickTool(SignIn("gmadmin", "gmadmin"), "m_StudentManager")
+        Find(Of TextBox)(Manager, "Kentro").Text = "1502"
+        Click(Manager, "StudentsOfKentro")
+        Assert.Equal({"gm_student"}, Column(Find(Of DataGridView)(Manager, "StudentsGrid"), "UserName"))
+    End Sub
+
+    ' The calculator's hours of a unit: lessons and (weighted by level) exercises of the certification
+    ' and level, whole hours plus one; a unit with neither gets one hour. The report goes to Word.
+    <Fact>
+    Public Sub EduPlansCalcCountsTheHoursOfEachUnitAndReportsThemInWord()
+        Add(mySQLServer.mySQLServers.mylessons_ldb,
+            "INSERT INTO tblEnotites (ID, Name, ViewOrder) VALUES (806, 'Word', 1), (820, 'Excel', 2);" &
+            "INSERT INTO tblLessons (ID, cboEnotitaID, VideoTime) VALUES (1500, 806, 5400000); INSERT INTO tblLessonsCerts (cboLessonID, cboCertID) VALUES (1500, 1);" &
+            "INSERT INTO tblLessonsStudentLevels (cboLessonID, cboStudentLevelID) VALUES (1500, 1);" &
+            "INSERT INTO tblSubCategories (ID, Enotita) VALUES (1500, 806); INSERT INTO tblTests (ID, cboSubCategoryID) VALUES (1500, 1500);" &
+            "INSERT INTO tblQuestions (ID, customID, cboTestID, VideoTime) VALUES (1500, 1500, 1500, 1800000); INSERT INTO tblQuestionsCerts (cboqCustomID, cboCertID) VALUES (1500, 1);" &
+            "INSERT INTO tblQuestionsStudentLevels (cboqCustomID, cboStudentLevelID) VALUES (1500, 1)",
+            "DELETE FROM tblEnotites WHERE ID IN (806, 820); DELETE FROM tblLessons WHERE ID = 1500; DELETE FROM tblLessonsCerts WHERE cboLessonID = 1500;" &
+            "DELETE FROM tblLessonsStudentLevels WHERE cboLessonID = 1500; DELETE FROM tblSubCategories WHERE ID = 1500; DELETE FROM tblTests WHERE ID = 1500;" &
+            "DELETE FROM tblQuestions WHERE ID = 1500; DELETE FROM tblQuestionsCerts WHERE cboqCustomID = 1500; DELETE FROM tblQuestionsStudentLevels WHERE cboqCustomID = 1500")
+        Dim Calc = ClickTool(SignIn("gmadmin", "gmadmin"), "m_EduPlansCalc")
+        Find(Of ComboBox)(Calc, "Cert").SelectedIndex = 0
+        Click(Calc, "CalcButton")
+        ' 1.5 h of lessons, 0.5 h of exercises and 0.75 h more for the beginner: 2.75 h, so 3 hours.
+        Assert.Equal("3 ώρες", Find(Of Label)(Calc, "EnotitaHours_806").Text)
+        Assert.Equal("1 ώρες", Find(Of Label)(Calc, "EnotitaHours_820").Text)
+        Assert.Equal("4 ώρες", Find(Of Label)(Calc, "MinHoursCalced").Text)
+        Find(Of TextBox)(Calc, "StudentName").Text = "Maria"
+        Click(Calc, "ReportButton")
+        Dim Doc = Word.Application.Instances.Last().ActiveDocument
+        Assert.Contains("Σύνολο ωρών πλάνου : 4", Doc.Range().Text)
+        Assert.Equal(2, Doc.Tables(1).Rows.Count)
+        Assert.Equal("Word", Doc.Tables(1).Cell(1, 1).Range.Text)
+        Assert.Equal("3 ώρες", Doc.Tables(1).Cell(1, 4).Range.Text)
+    End Sub
+
+    ' The centre's administrator changes a setting, saves, and sees it when the panel opens again.
+    <Fact>
+    Public Sub CentreControlPanelSavesTheCentresSettingsAndLoadsThemAgain()
+        Dim Menu = SignIn("ccpadmin", "ccpadmin")
+        Dim Panel = ClickTool(Menu, "m_CenterControlPanel")
+        Dim ForceEduPlan = Find(Of CheckBox)(Panel, "ForceEduPlan")
+        Assert.True(Find(Of Button)(Panel, "SaveChanges").Visible)
+        Assert.False(ForceEduPlan.Checked)
+        ForceEduPlan.Checked = True
+        Click(Panel, "SaveChanges")
+        Panel.Close()
+        Assert.Equal(True, f.Server(mySQLServer.mySQLServers.garnero_athina).GetDataTable("SELECT ForceEduPlan FROM tblGPApp_CenterParams_General WHERE cboKodikosKentrouID = 1500").Rows(0)(0))
+        Panel = ClickTool(Menu, "m_CenterControlPanel")
+        Assert.True(Find(Of CheckBox)(Panel, "ForceEduPlan").Checked)
+    End Sub
+
+    <Fact>
+    Public Sub SalesPromotionShowsTheSchools()
+        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO tblSchools (ID, Name) VALUES (1500, 'Γυμνάσιο Δοκιμής')", "DELETE FROM tblSchools WHERE ID = 1500")
+        Dim Promotion = ClickTool(SignIn("gmadmin", "gmadmin"), "m_SalesPromotionManager")
+        Dim Shown As String() = Nothing
+        WhenShown(Of dbOnlineControls.dbEnDataGridForm)(Sub(frm)
+                                                             PumpUntil(Function() Find(Of DataGridView)(frm, "myDataGridView").Rows.Count > 0)
+                                                             Shown = Column(Find(Of DataGridView)(frm, "myDataGridView"), "Name")
+                                                             frm.Close()
+                                                         End Sub)
+        Click(Promotion, "SchoolsList")
+        Assert.Contains("Γυμνάσιο Δοκιμής", Shown)
+    End Sub
+
+    <Fact>
+    Public Sub SalesDepartmentListsTheOrdersOfACentre()
+        Add(mySQLServer.mySQLServers.garnero_sales, "INSERT INTO tblOrders (ID, cboClientID, OrderStatus, OrderPlacedDT, NetSum, cboOrderTypesID) VALUES (1500, 1503, 3, NOW(), 40, 1)", "DELETE FROM tblOrders WHERE ID = 1500")
+        Dim Monitor = ClickTool(SignIn("gmadmin", "gmadmin"), "m_SalesDepartment")
+        Dim Types = Find(Of CheckedListBox)(Monitor, "OrdersTypesToInclude")
+        PumpUntil(Function() Types.Items.Count > 0 AndAlso Types.CheckedItems.Count = Types.Items.Count)
+        Find(Of CheckBox)(Monitor, "CentersFilterOn").Checked = True
+        Find(Of TextBox)(Monitor, "CentersToInclude").Text = "1503"
+        Click(Monitor, "ShowOrders")
+        Dim Orders = Find(Of ListBox)(Monitor, "OrdersList").Items.Cast(Of DataRowView)()
+        Assert.Equal({1500}, Orders.Select(Function(r) CInt(r("ID"))).ToArray())
+    End Sub
+End Class
