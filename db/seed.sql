@@ -147,3 +147,12 @@ INSERT INTO `garnero_athina`.`tblProductCodesGlobal` (`ID`, `ProductCode`, `cboA
 INSERT INTO `garnero_athina`.`tblProductCodesSubscriptions` (`cboAvailableSubscriptionsID`, `cboProductCodesGlobalID`) VALUES (100, 1400);
 INSERT INTO `garnero_sales`.`tblOrdersSubscriptionCodes` (`cboOrdersID`, `cboProductCodesGlobalID`, `cboAvailableSubscriptionsID`, `Duration`, `OrderType`, `cboAvailableProductsID`, `HoursLimit`) VALUES
   (1405, 1400, 100, 365, 1, 100, -1);
+
+-- The Global Manager's centre control panel (014 CenterControlPanelForm): a centre administrator (username
+-- ccpadmin, password ccpadmin) of centre 1500, with the panel's rights and no beacon.
+INSERT INTO `garnero_applications`.`tblUsers` (`ID`, `LastName`, `FirstName`, `Username`, `Password`) VALUES (1500, 'Κέντρου', 'Διαχειριστής', 'ccpadmin', 'ccpadmin');
+INSERT INTO `garnero_applications`.`tblUsersApps` (`cboUsersID`, `cboAppID`) VALUES (1500, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `CCPVisible`) VALUES (1500, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1500, 1, 1, 1, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`) VALUES (1500);
+INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1500, 1500);
