@@ -570,6 +570,45 @@ Public Class SMToolsTests
         Assert.Contains("Δεν βρέθηκαν εγγραφές στις παραγγελίες γι' αυτόν τον μαθητή.", Text)
     End Sub
 
+    ' J15: with the new method on, the instructions template (fetched from the remote path that
+    ' tblGMAPP_Params names, here a local folder) is filled in for each selected student and saved as a
+    ' PDF in the folder chosen in the options dialog.
+    <Fact>
+    Public Sub WritesTheStudentsInstructions()
+        AddStudent("smpdf")
+        Dim Work = Path.Combine(Path.GetTempPath(), "gnx-smc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(Work, "remote"))
+        Directory.CreateDirectory(Path.Combine(Work, "out"))
+        File.WriteAllText(Path.Combine(Work, "remote", "Instructions.docx"), "User <<UserName>> password <<Password>> until <<ExpireDate>>" & vbCr)
+        Run("DELETE FROM tblGPApp_CenterParams_General WHERE cboKodikosKentrouID = 100",
+            "INSERT INTO tblGPApp_CenterParams_General (cboKodikosKentrouID, customGUIEnabled, customGUIEnabledUntilDT) VALUES (100, 0, NOW())")
+        Dim AppParams = f.App.AppDS.Tables("tblGMAPP_Params")(0)
+        Dim SMParams = f.App.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)
+        Dim Saved = {AppParams("InstructionsDocumentName"), AppParams("InstructionsDocumentRemotePath"), SMParams("StudentInstrutionsNewMethodEnabled"), SMParams("StudentInstructionsNewMethodEnabledByUser"), f.App.EssentialsPath}
+        f.App.EssentialsPath = Work
+        AppParams("InstructionsDocumentName") = "Instructions<cc>.docx"
+        AppParams("InstructionsDocumentRemotePath") = New Uri(Path.Combine(Work, "remote")).AbsoluteUri
+        SMParams("StudentInstrutionsNewMethodEnabled") = True
+        SMParams("StudentInstructionsNewMethodEnabledByUser") = True
+        Try
+            WhenShown(Of StudentInstructionsNewMethodOptionsForm)(Sub(Options)
+                                                                      Find(Of TextBox)(Options, "StudentInstructionsSaveFolder").Text = Path.Combine(Work, "out")
+                                                                      Find(Of CheckBox)(Options, "StudentInstructionsOpenPDF").Checked = False
+                                                                      Click(Options, "Button1")
+                                                                  End Sub)
+            SelectStudents("smpdf")
+            Click(Manager, "StudentInstructionsPDF")
+            Assert.StartsWith("User smpdf password pw until 31/12/2030", File.ReadAllText(Path.Combine(Work, "out", "Papa Maria - smpdf.pdf")))
+        Finally
+            AppParams("InstructionsDocumentName") = Saved(0)
+            AppParams("InstructionsDocumentRemotePath") = Saved(1)
+            SMParams("StudentInstrutionsNewMethodEnabled") = Saved(2)
+            SMParams("StudentInstructionsNewMethodEnabledByUser") = Saved(3)
+            f.App.EssentialsPath = CStr(Saved(4))
+            Directory.Delete(Work, True)
+        End Try
+    End Sub
+
     ' J1: the centre's students (an expired account left out while "hide disabled" is ticked, as it
     ' opens), then all of them; those absent for days, those active lately, those online now and those
     ' created lately; a search over all students and the whole list.
