@@ -45,7 +45,14 @@ Public Module GlobalManagerStart
     End Function
 
     ' Closes what the test left open, MenuForm last, so that the next test starts a new one.
+    ' A centre's dashboard loads on its own thread, whose end MenuForm's closing waits for while that
+    ' thread still sets MenuForm's controls: MenuForm closes once it has loaded, as a user sees it.
     Public Sub CloseAll()
+        Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each Menu In Application.OpenForms.OfType(Of GlobalManager.MenuForm)().ToList()
+            Dim Loader = GetType(GlobalManager.MenuForm).GetField("_PanelDSDataLoadeder", Flags).GetValue(Menu)
+            If Loader IsNot Nothing Then PumpUntil(Function() Not CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread).IsAlive, 60)
+        Next
         For Each f In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             f.Close()
         Next

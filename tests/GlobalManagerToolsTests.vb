@@ -44,8 +44,6 @@ Public Class GlobalManagerToolsTests
         Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(frm) Not Before.Contains(frm))
     End Function
 
-    Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-
     Private Shared Function Column(Grid As DataGridView, Name As String) As String()
         Return Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(Name).Value)).ToArray()
     End Function
@@ -117,9 +115,6 @@ Public Class GlobalManagerToolsTests
     <Fact>
     Public Sub CentreControlPanelSavesTheCentresSettingsAndLoadsThemAgain()
         Dim Menu = SignIn("ccpadmin", "ccpadmin")
-        ' The centre's dashboard loads on its own thread; MenuForm closes only once it has loaded.
-        Dim Loader = GetType(GlobalManager.MenuForm).GetField("_PanelDSDataLoadeder", Flags).GetValue(Menu)
-        PumpUntil(Function() Not CType(GetType(mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread).IsAlive)
         Dim Panel = ClickTool(Menu, "m_CenterControlPanel")
         Dim ForceEduPlan = Find(Of CheckBox)(Panel, "ForceEduPlan")
         Assert.True(Find(Of Button)(Panel, "SaveChanges").Visible)
