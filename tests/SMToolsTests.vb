@@ -426,6 +426,40 @@ Public Class SMToolsTests
         Next
     End Sub
 
+    ' J9: the flex accounts typed into the sheet that the student manager opens: a demo (a B1 and a B2
+    ' code, ten units) and a three-month B1 (one code, the five B1 units), each marked "ok" in column F.
+    <Fact>
+    Public Sub MassProducesFlexStudentsFromAnExcelList()
+        Dim Sheet As Excel.Worksheet = Nothing
+        WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
+            Sub(Box)
+                Sheet = Excel.Application.Instances.Last().ActiveSheet
+                For Each Row In {({"2", "Eleni", "Flexi", "2101111111", "flexDemoB1B2"}), ({"3", "Nikos", "Flexou", "", "flexB1-3m"})}
+                    Sheet.Range("A" & Row(0)).Value = Row(1)
+                    Sheet.Range("B" & Row(0)).Value = Row(2)
+                    Sheet.Range("C" & Row(0)).Value = Row(3)
+                    Sheet.Range("D" & Row(0)).Value = CStr(Centre)
+                    Sheet.Range("E" & Row(0)).Value = Row(4)
+                Next
+                AnswerMsgBox(Nothing, "OK")
+                Box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
+            End Sub)
+        Try
+            Click(Manager, "CustomMassUserProduction")
+            Assert.Equal({"ok", "ok", "Όλοι οι λογαριασμοί δημιουργήθηκαν με επιτυχία"}, {Sheet.Range("F2").Text, Sheet.Range("F3").Text, Sheet.Range("F5").Text})
+            Dim Made = f.Athina.GetDataTable("SELECT * FROM garnero_athina.tblUsers WHERE cboKodikosKentrou = " & Centre & " ORDER BY Name")
+            Assert.Equal({"Eleni Flexi 2101111111 flexDemoB1B2", "Nikos Flexou  flexB1-3m"}, Made.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & " " & r("SurName") & " " & r("Phones") & " " & r("SpecialCategory")).ToArray())
+            Assert.Equal("1101,1102,1103,1104,1105,1151,1152,1153,1154,1155", Units(CInt(Made.Rows(0)("RealID"))))
+            Assert.Equal("1151,1152,1153,1154,1155", Units(CInt(Made.Rows(1)("RealID"))))
+            Assert.Equal("56,61,61", CStr(Value("SELECT GROUP_CONCAT(cboAvailableProductsID ORDER BY cboAvailableProductsID) FROM tblProductCodesGlobal WHERE cboAvailableProductsID IN (56, 61) AND cboKentroID = " & Centre)))
+        Finally
+            Run("DELETE FROM tblEnotitesUsers WHERE cboKodikosKentrou = " & Centre,
+                "DELETE FROM tblUsersParams_HelpVideos WHERE cboUserRealID IN (SELECT RealID FROM tblUsers WHERE cboKodikosKentrou = " & Centre & ")",
+                "DELETE FROM tblUsers WHERE cboKodikosKentrou = " & Centre,
+                "DELETE FROM tblProductCodesGlobal WHERE cboKentroID = " & Centre)
+        End Try
+    End Sub
+
     ' J14: the selected student's marks go from tblPartMembersStats and every %_Grades table; another
     ' student's stay.
     <Fact>
@@ -534,6 +568,45 @@ Public Class SMToolsTests
         Assert.Equal("My town is small.", Answer)
         Assert.Equal(0, Left)
         Assert.Equal("8 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
+    End Sub
+
+    ' J12: the selected student's grade book, with the units named in the platform's local database
+    ' beside the manager's essentials; another student's marks count nowhere.
+    <Fact>
+    Public Sub OpensTheSelectedStudentsGradeBook()
+        Dim RealID = AddStudent("smbook")
+        Dim Other = AddStudent("smbookother")
+        Dim Work = Path.Combine(Path.GetTempPath(), "gnx-smc-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Work)
+        Dim Essentials = f.App.EssentialsPath
+        f.App.EssentialsPath = Work
+        Using conn As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};Database=" & Path.Combine(Work, "lsDB.mdb"))
+            conn.Open()
+            For Each Statement In {"CREATE TABLE tblEnotites (ID INTEGER PRIMARY KEY, Name TEXT)", "INSERT INTO tblEnotites VALUES (1001, 'Word')",
+                                   "CREATE TABLE tblLessons (cboEnotitaID INTEGER, ViewOrder INTEGER)", "CREATE TABLE tblTests (cboSubCategoryID INTEGER, ViewOrder INTEGER)", "CREATE TABLE tblQuestions (cboTestID INTEGER, ViewOrder INTEGER)",
+                                   "CREATE TABLE tblQuestionsActions (ID INTEGER)", "CREATE TABLE tblActions (ID INTEGER)"}
+                Using cmd As New OdbcCommand(Statement, conn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        For Each Stat In {RealID & ", 3", Other & ", 1"}
+            Run("INSERT INTO tblPartMembersStats (cboUserRealID, MarksGained, cboEnotitaID, cboLessonID, cboTestSetID, cboQuestionsCustomID, cboActivityTableID, ActivityTableName, IsComplete, ReviewState, MaxMarks) VALUES (" & Stat & ", 1001, 1, 1, 1, 1, 'tblUnits', 1, 1, 5)")
+        Next
+        Dim Units As String() = Nothing
+        WhenShown(Of uTools.StudentGradeBook)(Sub(Book)
+                                                  Units = Find(Of TreeView)(Book, "EduTree").Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text).ToArray()
+                                                  Book.Close()
+                                              End Sub)
+        Try
+            SelectStudents("smbook")
+            Click(Manager, "GradesBook")
+            Assert.Equal({"Word > 60% [ 3 / 5 ]"}, Units)
+        Finally
+            f.App.EssentialsPath = Essentials
+            Directory.Delete(Work, True)
+            Run("DELETE FROM tblPartMembersStats WHERE cboUserRealID IN (" & RealID & ", " & Other & ")")
+        End Try
     End Sub
 
     ' J16: the selected students' signatures are written anew from their rows: expiry, hours, password
