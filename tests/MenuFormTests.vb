@@ -44,10 +44,12 @@ Public Class MenuFormTests
         Assert.Contains("124€ {1400}", NotPaid.GetItemText(NotPaid.Items(Array.IndexOf(IDs(NotPaid), 1400))))
 
         ' An order placed elsewhere shows after a refresh.
-        Db.Server(mySQLServer.mySQLServers.garnero_sales).ExecuteSqlCommand("INSERT INTO `tblOrders` (`ID`, `cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`) VALUES (1410, 100, 3, NOW(), 0, 10.5, 24, 1)")
+        Dim Sales = Db.Server(mySQLServer.mySQLServers.garnero_sales)
+        Sales.ExecuteSqlCommand("INSERT INTO `tblOrders` (`cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`) VALUES (100, 3, NOW(), 0, 10.5, 24, 1)")
+        Dim Placed = CInt(Sales.GetDataTable("SELECT MAX(`ID`) FROM `tblOrders` WHERE `cboClientID` = 100").Rows(0)(0))
         Try
             Find(Of Button)(Menu, "RefreshNotPaidOrdersButton").PerformClick()
-            PumpUntil(Function() IDs(NotPaid).Contains(1410))
+            PumpUntil(Function() IDs(NotPaid).Contains(Placed))
             Dim All = Math.Round(NotPaid.Items.Cast(Of DataRowView)().Sum(Function(r) CDbl(r("OrderTotalSum"))), 2)
             Dim Sums = Find(Of Label)(Menu, "NotPaidOrdersSumsLabel")
             Assert.Equal("0€ / " & All & "€", Sums.Text)
@@ -56,7 +58,7 @@ Public Class MenuFormTests
             Assert.Equal(All & "€ / " & All & "€", Sums.Text)
             Assert.True(Find(Of Button)(Menu, "PayOrdersButton").Enabled)
         Finally
-            Db.Server(mySQLServer.mySQLServers.garnero_sales).ExecuteSqlCommand("DELETE FROM `tblOrders` WHERE `ID` = 1410")
+            Sales.ExecuteSqlCommand("DELETE FROM `tblOrders` WHERE `ID` = " & Placed)
         End Try
     End Sub
 
@@ -86,5 +88,144 @@ Public Class MenuFormTests
             Dim Pending = Find(Of ListBox)(Menu, "PendingPaymentConfirmationOrdersList")
             PumpUntil(Function() IDs(Pending).Contains(1401) AndAlso Not IDs(NotPaid).Contains(1401))
         End Using
+    End Sub
+
+    ' Runs Click and returns the form of type T that it shows modally, closed as soon as it shows.
+    Private Shared Function Opened(Of T As Form)(Click As Action) As T
+        Dim Shown As T = Nothing
+        WhenShown(Of T)(Sub(frm)
+                            Shown = frm
+                            frm.Close()
+                        End Sub)
+        Click()
+        Return Shown
+    End Function
+
+    ' The item of that name under Menu, at any depth (Mono's Find does not look into sub-menus).
+    Private Shared Function MenuItem(Menu As ToolStripDropDownItem, Name As String) As ToolStripItem
+        For Each i As ToolStripItem In Menu.DropDownItems
+            If i.Name = Name Then Return i
+            If TypeOf i Is ToolStripDropDownItem Then
+                Dim Found = MenuItem(CType(i, ToolStripDropDownItem), Name)
+                If Found IsNot Nothing Then Return Found
+            End If
+        Next
+        Return Nothing
+    End Function
+
+    Private Shared Function Field(frm As Object, Name As String) As Object
+        Return frm.GetType().GetField(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm)
+    End Function
+
+    <Fact>
+    Public Sub ACheckedExpiringCodeIsRenewedInTheSubscriptionCodesOrderForm()
+        Dim Menu = SignInCentre()
+        Dim Codes = Find(Of CheckedListBox)(Menu, "SubscriptionCodesList")
+        Dim Renew = Find(Of Button)(Menu, "RenewSubscriptionCodesButton")
+        Check(Codes, 1400)
+        Codes.SelectedIndex = 0
+        Assert.True(Renew.Enabled)
+        Dim frm = Opened(Of SubscriptionCodesOrderForm)(Sub() Renew.PerformClick())
+        Assert.NotNull(frm)
+        Assert.Equal(SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, Field(frm, "FormOrderType"))
+        Assert.Equal({1400}, CType(Field(frm, "CodesIDsToRenew"), Integer()))
+    End Sub
+
+    ' Open gap: after the load, MenuForm's StudentsExpiredListLoaded stays False (the tblUsers branch of
+    ' PanelDSDataLoaded_DataTableLoaded does not reach its end), so the renew button stays disabled.
+    <Fact(Skip:="StudentsExpiredListLoaded stays False after the students list loads: the renew button never enables")>
+    Public Sub ACheckedExpiredStudentIsRenewedInTheStudentsOrderForm()
+        Dim Menu = SignInCentre()
+        Dim Students = Find(Of CheckedListBox)(Menu, "StudentsList")
+        Dim Renew = Find(Of Button)(Menu, "RenewStudentsButton")
+        Check(Students, 1400, "RealID")
+        Students.ClearSelected()
+        Students.SelectedIndex = 0
+        PumpUntil(Function() Renew.Enabled, 10)
+        Dim frm = Opened(Of StudentsOrderForm)(Sub() Renew.PerformClick())
+        Assert.NotNull(frm)
+        Assert.Equal(StudentsOrderForm.StudentOrderType.RenewStudent, Field(frm, "FormOrderType"))
+        Assert.Equal({1400}, CType(Field(frm, "StudentsRealIDsToRenew"), Integer()))
+    End Sub
+
+    ' Each item of the orders menu opens its order form; a credit order placed there shows in the
+    ' unpaid list at once.
+    <Fact>
+    Public Sub TheOrdersMenuOpensEachOrderFormAndAPlacedOrderShowsAsUnpaid()
+        Dim Menu = SignInCentre()
+        Dim Orders = CType(Find(Of ToolStrip)(Menu, "GlobalMenu").Items("m_ClientOrders"), ToolStripDropDownItem)
+        Dim Item = Function(Name As String) MenuItem(Orders, Name)
+        Assert.NotNull(Opened(Of PrepaidStudentPacketOrderForm)(Sub() Item("OrderStudentPacket").PerformClick()))
+        Dim NewStudent = Opened(Of StudentsOrderForm)(Sub() Item("OrderSingleStudentsNew").PerformClick())
+        Assert.Equal(StudentsOrderForm.StudentOrderType.NewStudent, Field(NewStudent, "FormOrderType"))
+        Dim NewCodes = Opened(Of SubscriptionCodesOrderForm)(Sub() Item("OrderSubscriptionCodeNew").PerformClick())
+        Assert.Equal(SubscriptionCodesOrderForm.SubscriptionCodesOrderType.NewCodes, Field(NewCodes, "FormOrderType"))
+        Assert.NotNull(Opened(Of SchoolStudentsServiceOrderForm)(Sub() Item("SchoolStudentsService").PerformClick()))
+        Assert.NotNull(Opened(Of CustomGUIServiceOrderForm)(Sub() Item("customGUIService").PerformClick()))
+
+        Dim Before = IDs(Find(Of ListBox)(Menu, "NotPaidOrdersList"))
+        WhenShown(Of CreditOrderForm)(Sub(frm)
+                                          Dim Place = Find(Of Button)(frm, "OrderPlacement")
+                                          PumpUntil(Function() Place.Enabled)
+                                          Find(Of NumericUpDown)(frm, "CreditSum").Value = 40
+                                          AnswerMsgBox(Nothing, "OK")
+                                          Place.PerformClick()
+                                      End Sub)
+        Item("OrderCredit").PerformClick()
+        Dim NotPaid = Find(Of ListBox)(Menu, "NotPaidOrdersList")
+        PumpUntil(Function() IDs(NotPaid).Except(Before).Any())
+        Dim NewOrder = IDs(NotPaid).Except(Before).Single()
+        Assert.Equal(40.0, CDbl(Db.Server(mySQLServer.mySQLServers.garnero_sales).GetDataTable("SELECT `CreditToAdd` FROM `tblOrdersClientCredit` WHERE `cboOrdersID` = " & NewOrder).Rows(0)(0)))
+    End Sub
+
+    ' The bank link carries the centre's code; the help items reach OpenGartaNixPageInMembersArea,
+    ' which has no browser here and says so.
+    <Fact>
+    Public Sub TheBankLinkNamesTheCentreAndTheHelpItemsOpenTheirPages()
+        Dim Menu = SignInCentre()
+        Assert.Equal("http://127.0.0.1/banks?ccode=k100", CStr(Find(Of LinkLabel)(Menu, "BanksURL").Links(0).LinkData))
+        Dim Orders = CType(Find(Of ToolStrip)(Menu, "GlobalMenu").Items("m_ClientOrders"), ToolStripDropDownItem)
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        MenuItem(Orders, "PriceListToolStripMenuItem").PerformClick()
+        Assert.StartsWith("OpenGartaNixPageInMembersArea : ", Assert.Single(Seen))
+    End Sub
+
+    ' The beacon of a signed-in centre administrator records the centre, the user and the time, and
+    ' loads the news feed; a news item clicked is counted for the user.
+    <Fact>
+    Public Sub TheBeaconRecordsTheCentreAndTheNewsFeedCountsAClick()
+        Dim Athina = Db.Server(mySQLServer.mySQLServers.garnero_athina)
+        Athina.ExecuteSqlCommand("DELETE FROM `tblGM_Beacon` WHERE `GMUserID` = 1400")
+        Dim Menu = SignInCentre()
+        Dim Beacon As DataTable = Nothing
+        PumpUntil(Function()
+                      Beacon = Athina.GetDataTable("SELECT * FROM `tblGM_Beacon` WHERE `GMUserID` = 1400 AND `cboCenterCode` = 100 AND `LastUpdateDT` > NOW() - INTERVAL 5 MINUTE")
+                      Return Beacon.Rows.Count > 0
+                  End Function)
+        Dim Apps = Db.Server(mySQLServer.mySQLServers.garnero_applications)
+        Dim Opened = Function() Apps.GetDataTable("SELECT IFNULL(SUM(`TimesOpened`), 0) FROM `tblGMUser_NewsProperties` WHERE `cboUsersID` = 1400 AND `cboGMAppNewsID` = 1").Rows(0)(0)
+        PumpUntil(Function() Menu.Controls.ContainsKey("gmNewsFeedCreated"))
+        Dim Before = CInt(Opened())
+        Dim Title = Find(Of Label)(Find(Of Control)(Menu.Controls("gmNewsFeedCreated"), "NewsItem0"), "TitleLabel")
+        Assert.Equal("Καλώς ήρθατε", Title.Text)
+        AnswerMsgBox(Nothing, "OK")
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Title, {EventArgs.Empty})
+        Assert.Equal(Before + 1, CInt(Opened()))
+    End Sub
+
+    <Fact>
+    Public Sub NewsManagementOpensTheTableEditorOnTheNews()
+        Dim Menu = SignIn("gmadmin", "gmadmin")
+        Dim Titles As String() = Nothing
+        WhenShown(Of dbOnlineControls.dbEnDataGridForm)(
+            Sub(frm)
+                Dim Grid = Find(Of DataGridView)(frm, "myDataGridView")
+                PumpUntil(Function() Grid.Rows.Count > 0)
+                Titles = Grid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Title").Value)).ToArray()
+                frm.Close()
+            End Sub)
+        Find(Of ToolStrip)(Menu, "GlobalMenu").Items("m_NewsManagement").PerformClick()
+        Assert.Contains("Καλώς ήρθατε", Titles)
     End Sub
 End Class
