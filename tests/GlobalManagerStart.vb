@@ -45,16 +45,28 @@ Public Module GlobalManagerStart
     End Function
 
     ' Closes what the test left open, MenuForm last, so that the next test starts a new one.
-    ' A centre's dashboard loads on its own thread, whose end MenuForm's closing waits for while that
-    ' thread still sets MenuForm's controls: MenuForm closes once it has loaded, as a user sees it.
-    Public Sub CloseAll()
+    ' A centre's dashboard loads on its own thread, which sets MenuForm's lists and their loaded flags;
+    ' this waits for its end.
+    Public Sub WaitForDashboard(Menu As GlobalManager.MenuForm)
         Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        For Each Menu In Application.OpenForms.OfType(Of GlobalManager.MenuForm)().ToList()
-            Dim Loader = GetType(GlobalManager.MenuForm).GetField("_PanelDSDataLoadeder", Flags).GetValue(Menu)
-            If Loader IsNot Nothing Then PumpUntil(Function() Not CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread).IsAlive, 60)
+        Dim Loader = GetType(GlobalManager.MenuForm).GetField("_PanelDSDataLoadeder", Flags).GetValue(Menu)
+        If Loader IsNot Nothing Then PumpUntil(Function() Not CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread).IsAlive, 60)
+    End Sub
+
+    ' MenuForm's closing waits for the dashboard's thread while that thread still sets MenuForm's
+    ' controls: MenuForm closes once it has loaded, as a user sees it.
+    ' The beacon's worker ends within a second of MenuForm's closing, which it waits for too.
+    Public Sub CloseAll()
+        Dim Menus = Application.OpenForms.OfType(Of GlobalManager.MenuForm)().ToList()
+        For Each Menu In Menus
+            WaitForDashboard(Menu)
         Next
         For Each f In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             f.Close()
+        Next
+        For Each Menu In Menus
+            Dim Beacon = CType(GetType(GlobalManager.MenuForm).GetField("_BeaconWorker", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Menu), ComponentModel.BackgroundWorker)
+            PumpUntil(Function() Not Beacon.IsBusy)
         Next
         Application.DoEvents()
     End Sub

@@ -19,6 +19,7 @@ Public Class MenuFormTests
             Dim l = Find(Of ListBox)(Menu, List)
             PumpUntil(Function() l.Items.Count > 0)
         Next
+        WaitForDashboard(Menu)
         Return Menu
     End Function
 
@@ -95,6 +96,8 @@ Public Class MenuFormTests
         Dim Shown As T = Nothing
         WhenShown(Of T)(Sub(frm)
                             Shown = frm
+                            ' The order forms load on their own threads and are enabled once loaded.
+                            PumpUntil(Function() frm.Enabled)
                             frm.Close()
                         End Sub)
         Click()
@@ -133,7 +136,7 @@ Public Class MenuFormTests
 
     ' Open gap: after the load, MenuForm's StudentsExpiredListLoaded stays False (the tblUsers branch of
     ' PanelDSDataLoaded_DataTableLoaded does not reach its end), so the renew button stays disabled.
-    <Fact(Skip:="StudentsExpiredListLoaded stays False after the students list loads: the renew button never enables")>
+    <Fact>
     Public Sub ACheckedExpiredStudentIsRenewedInTheStudentsOrderForm()
         Dim Menu = SignInCentre()
         Dim Students = Find(Of CheckedListBox)(Menu, "StudentsList")
