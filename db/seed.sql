@@ -86,3 +86,15 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
 INSERT INTO `garnero_athina`.`tblUserAccessTypes` (`ID`, `AccessType`) VALUES (1, 'Home μαθητής'), (2, 'School μαθητής');
 INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Ενότητα Α'), (1002, 'Ενότητα Β'), (1003, 'Ενότητα Γ');
+
+-- The product codes' jobs of the Global Manager (GlobalProductCodesManager, AvailableProductsManager, StatisticsCenter,
+-- RecordingForm): a centre (1600, the same title as 100), a second product (1600) that the yearly subscription 1600 offers beside
+-- product 100 (the restricted edit switches between them), a recorded PC and a student of the centre.
+INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (1600, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductPlatform`, `IsProductVisible`) VALUES (1600, 'Αγγλικά C1', 'School', 1);
+INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (1600, 'Ετήσια συνδρομή School', 5);
+INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (1600, 100, 1), (1600, 1600, 2);
+INSERT INTO `garnero_athina`.`tblPCsRecorded` (`ID`, `PCName`) VALUES (1600, 'PC-1600');
+INSERT INTO `garnero_athina`.`tblUsers` (`ID`, `UserName`, `cboKodikosKentrou`, `ID6`) VALUES (1600, 'student1600', 1600, '');
+INSERT INTO `garnero_sales`.`tblClientsPaymentsOptions` (`cboClientID`, `CreditStrategyOnOrderPlacement`, `CreditDaysOnOrderPlacement`, `CreditSum`, `NoInvoiceClient`, `FPA`, `CreditStrategyOnOrderPayment`, `CreditDaysOnOrderPayment`) VALUES
+  (1600, 1, 0, 0, 0, 24, 0, 0);

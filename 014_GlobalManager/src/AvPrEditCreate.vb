@@ -579,6 +579,14 @@ Public Class AvPrEditCreate
 
     End Sub
 
+    Private Sub CheckSign_Click(sender As Object, e As EventArgs) Handles CheckSign.Click
+        If gpcTools.sT.IsAvailableProductsRecordSignOk(AvPrEditID) Then
+            MsgBox("Η ψηφιακή υπογραφή του προϊόντος είναι έγκυρη.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Η ψηφιακή υπογραφή του προϊόντος δεν είναι έγκυρη.", MsgBoxStyle.Critical)
+        End If
+    End Sub
+
     Private Sub CopySetupParams_Click(sender As Object, e As EventArgs) Handles CopySetupParams.Click
 
         Dim pmtr As ProductMultiSelector

@@ -67,7 +67,7 @@ Public Class StatisticsCenter
         ' only the two newest snapshots are shown.
         Dim SqlStr = "SELECT sl.Moment, slp.cboServerLoadID, slp.ParamName, slp.ParamValue FROM `tblServerLoad` as sl LEFT JOIN `tblServerLoadParams` as slp ON sl.`ID` = slp.`cboServerLoadID` ORDER BY `cboServerLoadID` DESC, slp.`ID` ASC LIMIT 10"
 
-        Dim cn As MySqlConnection
+        Dim cn As MySqlConnection = myServer.ReturnConnection()
         Dim da As New MySqlDataAdapter(SqlStr, cn)
         Dim ldt As New DataTable
         da.Fill(ldt)

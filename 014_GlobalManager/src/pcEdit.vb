@@ -50,8 +50,8 @@ Public Class pcEdit
                     MsgBox("Σφάλμα στην εύρεση του ονόματος του υπολογιστή : " & myErrorReport, MsgBoxStyle.Exclamation)
                     PCName.Text = "Σφάλμα στην εύρεση του ονόματος του υπολογιστή"
                 End If
-                CreationDate.DataBindings.Add("Text", pcDataTable, "CreationDate")
-                ExpireDate.DataBindings.Add("Text", pcDataTable, "ExpireDate")
+                CreationDate.DataBindings.Add("Value", pcDataTable, "CreationDate")
+                ExpireDate.DataBindings.Add("Value", pcDataTable, "ExpireDate")
                 Suspended.DataBindings.Add("Checked", pcDataTable, "Suspended")
                 KBToDownloadAllowed.DataBindings.Add("Value", pcDataTable, "KBToDownloadAllowed")
                 ' HoursLimit ranges from -1 to 5000 in steps of 10. KBToDownloadAllowed ranges
@@ -116,6 +116,14 @@ Public Class pcEdit
             MsgBox("Δεν ήταν δυνατό να γίνει η ενημέρωση του κωδικού, δημιουργήθηκε το παρακάτω σφάλμα : " & ex.Message)
         End Try
 
+    End Sub
+
+    Private Sub SignCheck_Click(sender As Object, e As EventArgs) Handles SignCheck.Click
+        If gpcTools.sT.IsGlobalProductCodeRecordSignOk(pcID) Then
+            MsgBox("Η ψηφιακή υπογραφή του κωδικού είναι έγκυρη.", MsgBoxStyle.Information)
+        Else
+            MsgBox("Η ψηφιακή υπογραφή του κωδικού δεν είναι έγκυρη.", MsgBoxStyle.Critical)
+        End If
     End Sub
 
     Public Sub New(ByVal gpcmOwner As GlobalProductCodesManager)
