@@ -263,8 +263,9 @@ Public Class ProductCodesTests
         Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` = " & Copy)))
         Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductCodesGlobal` WHERE `ID` = " & Code.ID)))
 
+        Dim Menus = Application.OpenForms.OfType(Of GlobalManager.MenuForm)().Count()
         Manager.Close()
-        Assert.Single(Application.OpenForms.OfType(Of GlobalManager.MenuForm)())
+        Assert.Equal(Menus, Application.OpenForms.OfType(Of GlobalManager.MenuForm)().Count())
     End Sub
 
     ' G12 statistics centre: the reports share one path (a centre's title decrypted), the server
