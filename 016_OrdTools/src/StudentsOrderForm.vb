@@ -354,9 +354,10 @@ Partial Public Class StudentsOrderForm
                 End If
 
                 ' Renewals stay disabled until DSDataLoader_AllDataLoaded has prefilled the
-                ' choices and re-enables the form.
+                ' choices and re-enables the form; when the data loaded before the form did, the
+                ' prefill runs again on the lists bound above.
                 If FormOrderType = StudentOrderType.RenewStudent AndAlso Me.StudentsRealIDsToRenew.Count > 0 Then
-                    Me.Enabled = False
+                    If AllDataLoadedDone Then DSDataLoader_AllDataLoaded() Else Me.Enabled = False
                 End If
 
 
@@ -1371,9 +1372,11 @@ Partial Public Class StudentsOrderForm
 
         End If
 
+        AllDataLoadedDone = True
         myResizer.ThreadSafeControls.SetEnabled(Me, True)
 
     End Sub
+    Private AllDataLoadedDone As Boolean
 
     ''' <summary>
     ''' Runs as each table finishes loading.
