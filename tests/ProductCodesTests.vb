@@ -237,10 +237,22 @@ Public Class ProductCodesTests
         Return sec.IsRecordSignOk("tblProductsGeneralSetupParams", ID, {"ID", "cboAvailableProductsID", "ParamName", "ParamValue", "IsEncrypted"})
     End Function
 
-    ' G11 copy and delete: the copy of a product carries its signed parameters; deleting it takes its
-    ' codes and parameters with it; closing the manager brings the program's MenuForm back.
+    ' G11 copy and delete: the copy of a product is signed and carries its signed parameters; deleting
+    ' it takes its codes and parameters with it; closing the manager brings the program's MenuForm
+    ' back. Signs of Greek text hold under the Greek culture of the program's users (Encrypt's Asc and
+    ' Chr use its ANSI code page, 1253).
     <Fact>
     Public Sub CopiesAProductWithItsParametersAndDeletesTheCopy()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
+        Try
+            CopyAndDeleteAProduct()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
+    Private Sub CopyAndDeleteAProduct()
         Dim Product = srv.ExecuteSqlCommand("INSERT INTO `tblAvailableProducts` (`ProductName`, `ProductType`, `ProductPlatform`) VALUES ('Ισπανικά', '', 'Home')", Nothing, "", True)
         sec.SignAvailableProductsRecord(Product)
         sec.SignGeneralSetupParamsRecord(srv.ExecuteSqlCommand("INSERT INTO `tblProductsGeneralSetupParams` (`cboAvailableProductsID`, `ParamName`, `ParamValue`) VALUES (" & Product & ", 'Level', 'A1')", Nothing, "", True))
@@ -252,6 +264,7 @@ Public Class ProductCodesTests
         Click(Manager, "ProduceCopyButton")
         Dim Copy = CInt(Value("SELECT MAX(`ID`) FROM `tblAvailableProducts`"))
         Assert.Equal("Ισπανικά [Αντίγραφο " & Copy & " ]", Value("SELECT `ProductName` FROM `tblAvailableProducts` WHERE `ID` = " & Copy))
+        Assert.True(sec.IsAvailableProductsRecordSignOk(Copy))
         Assert.True(ParamSignOk(CInt(Value("SELECT `ID` FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` = " & Copy))))
         Dim Code = NewCode(Copy, Today.AddYears(1))
 
