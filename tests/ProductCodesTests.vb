@@ -281,6 +281,57 @@ Public Class ProductCodesTests
         Assert.Equal(Menus, Application.OpenForms.OfType(Of GlobalManager.MenuForm)().Count())
     End Sub
 
+    ' G11 create: a product made in the editor is signed, and so is the encrypted parameter made for
+    ' it; the parameter copied to another product through ProductMultiSelector is signed too.
+    <Fact>
+    Public Sub CreatesAProductWithAnEncryptedParameterAndCopiesIt()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
+        Dim Target = srv.ExecuteSqlCommand("INSERT INTO `tblAvailableProducts` (`ProductName`, `ProductType`, `ProductPlatform`) VALUES ('Ιταλικά', '', 'Home')", Nothing, "", True)
+        Dim Product = 0
+        Try
+            sec.SignAvailableProductsRecord(Target)
+            Dim Manager = Open(Of GlobalManager.AvailableProductsManager)("m_ProductSetupParams")
+            Click(Manager, "CreateAvPr")
+            Dim Editor = Application.OpenForms.OfType(Of GlobalManager.AvPrEditCreate)().Last()
+            Find(Of TextBox)(Editor, "ProductName").Text = "Γαλλικά"
+            Find(Of TextBox)(Editor, "ProductPlatform").Text = "Home"
+            Find(Of TextBox)(Editor, "ViewOrderTextBox").Text = "0"
+            Dim Seen As New List(Of String)
+            AnswerMsgBox(Seen, "OK")
+            Click(Editor, "SubmitCreateProduct")
+            Product = Editor.AvPrEditID
+            Assert.True(Product > 0, String.Join("|", Seen))
+            Click(Editor, "CreateSetupParam")
+            Find(Of TextBox)(Editor, "ParamName").Text = "Κλειδί"
+            Find(Of TextBox)(Editor, "ParamValue").Text = "Μυστικό"
+            Find(Of CheckBox)(Editor, "IsEncrypted").Checked = True
+            AnswerMsgBox(Seen, "OK")
+            Click(Editor, "SubmitCreateParam")
+            SelectRows(Find(Of DataGridView)(Editor, "SetupParamsGrid"), {Editor.curSetupParamEditID})
+            WhenShown(Of GlobalManager.ProductMultiSelector)(
+                Sub(s)
+                    Dim List = Find(Of ListBox)(s, "ProductsList")
+                    List.SetSelected(List.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("ID")) = Target), True)
+                    Click(s, "OkButton")
+                End Sub)
+            Click(Editor, "CopySetupParams")
+
+            Assert.Equal("Γαλλικά", Value("SELECT `ProductName` FROM `tblAvailableProducts` WHERE `ID` = " & Product))
+            Assert.True(sec.IsAvailableProductsRecordSignOk(Product))
+            For Each p In {Product, Target}
+                Dim ID = CInt(Value("SELECT `ID` FROM `tblProductsGeneralSetupParams` WHERE `ParamName` = 'Κλειδί' AND `IsEncrypted` = 1 AND `ParamValue` <> 'Μυστικό' AND `cboAvailableProductsID` = " & p))
+                Assert.True(ParamSignOk(ID))
+            Next
+            Editor.Close()
+            Manager.Close()
+        Finally
+            srv.ExecuteSqlCommand("DELETE FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` IN (" & Target & ", " & Product & ")", Nothing, "")
+            srv.ExecuteSqlCommand("DELETE FROM `tblAvailableProducts` WHERE `ID` IN (" & Target & ", " & Product & ")", Nothing, "")
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
     ' G12 statistics centre: the reports share one path (a centre's title decrypted), the server
     ' load report pivots the recorded parameters; the grid exports to Excel.
     <Fact>
