@@ -45,21 +45,29 @@ Public Module GlobalManagerStart
     End Function
 
     ' Closes what the test left open, MenuForm last, so that the next test starts a new one.
-    ' A centre's dashboard loads on its own thread, which sets MenuForm's lists and their loaded flags;
-    ' this waits for its end.
-    Public Sub WaitForDashboard(Menu As GlobalManager.MenuForm)
+    ' A form's data loaders (MenuForm's dashboard, the order forms) load on their own threads, which
+    ' set the form's controls; this waits for their end.
+    Public Sub WaitForLoaders(Form As Form)
         Const Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim Loader = GetType(GlobalManager.MenuForm).GetField("_PanelDSDataLoadeder", Flags).GetValue(Menu)
-        If Loader IsNot Nothing Then PumpUntil(Function() Not CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread).IsAlive, 60)
+        For Each Field In Form.GetType().GetFields(Flags).Where(Function(fi) fi.FieldType Is GetType(sTools.mySQLDataLoader))
+            Dim Loader = Field.GetValue(Form)
+            If Loader Is Nothing Then Continue For
+            Dim Thread = CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread)
+            If Thread IsNot Nothing Then PumpUntil(Function() Not Thread.IsAlive, 60)
+        Next
     End Sub
 
-    ' MenuForm's closing waits for the dashboard's thread while that thread still sets MenuForm's
-    ' controls: MenuForm closes once it has loaded, as a user sees it.
+    Public Sub WaitForDashboard(Menu As GlobalManager.MenuForm)
+        WaitForLoaders(Menu)
+    End Sub
+
+    ' A form's closing waits for its loader's thread while that thread still sets the form's
+    ' controls: the forms close once they have loaded, as a user sees them.
     ' The beacon's worker ends within a second of MenuForm's closing, which it waits for too.
     Public Sub CloseAll()
         Dim Menus = Application.OpenForms.OfType(Of GlobalManager.MenuForm)().ToList()
-        For Each Menu In Menus
-            WaitForDashboard(Menu)
+        For Each f In Application.OpenForms.Cast(Of Form)().ToList()
+            WaitForLoaders(f)
         Next
         For Each f In Application.OpenForms.Cast(Of Form)().Reverse().ToList()
             f.Close()

@@ -98,6 +98,7 @@ Public Class MenuFormTests
                             Shown = frm
                             ' The order forms load on their own threads and are enabled once loaded.
                             PumpUntil(Function() frm.Enabled)
+                            WaitForLoaders(frm)
                             frm.Close()
                         End Sub)
         Click()

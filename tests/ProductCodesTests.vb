@@ -224,6 +224,7 @@ Public Class ProductCodesTests
         Dim Order As OrdTools.SubscriptionCodesOrderForm = Nothing
         WhenShown(Of OrdTools.SubscriptionCodesOrderForm)(Sub(o)
                                                               Order = o
+                                                              WaitForLoaders(o)
                                                               o.Close()
                                                           End Sub)
         Click(frm, "RenewSubscriptionCodes")
