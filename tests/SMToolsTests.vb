@@ -205,8 +205,9 @@ Public Class SMToolsTests
         Assert.Equal(2, List.Items.Count)
         List.SetItemChecked(1, False)
         ' It opens after its notes that the certificates, levels and targets are its built-in ones.
-        AnswerMsgBox(Nothing, "OK", "OK", "OK")
-        WhenShown(Function(Options) TypeOf Options Is OrdTools.AthinaExtraOptionsForm AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(m) m.GetType().Name = "MessageBoxForm"),
+        Dim Notes As New List(Of String)
+        AnswerMsgBox(Notes, "OK", "OK", "OK")
+        WhenShown(Function(Options) TypeOf Options Is OrdTools.AthinaExtraOptionsForm AndAlso Notes.Count = 3 AndAlso Not Application.OpenForms.Cast(Of Form)().Any(Function(m) m.GetType().Name = "MessageBoxForm"),
                   Sub(Options)
                       Find(Of CheckBox)(Options, "VideoLessonsEnabled").Checked = False
                       Click(Options, "OkButton")
