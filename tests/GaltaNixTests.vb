@@ -14,16 +14,7 @@ Public Class GaltaNixTests
 
     Public Sub New()
         Database.EnsureLoaded()
-        Directory.CreateDirectory(AppPath)
-        File.WriteAllText(Path.Combine(AppPath, "conn_gm.db"), File.ReadAllText(Path.Combine(BinDir, "conn_gm.db")).Replace("127.0.0.1", Database.Host))
-        Registry.CurrentUser.DeleteSubKeyTree(AppRegPathKey, False)
-        Using k = Registry.CurrentUser.CreateSubKey(AppRegPathKey)
-            k.SetValue("AppPath", AppPath)
-            k.SetValue("LocalMYSQLConn", "gartanix")
-            k.SetValue("VersionInstalled", "/GlobalManager/0.0.0.0")
-            k.SetValue("EssentialsPath", Path.Combine(AppPath, "Essentials"))
-            k.SetValue("DataPath", Path.Combine(AppPath, "Data"))
-        End Using
+        WriteSettings(AppPath)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -9,7 +9,9 @@ Public Module GlobalManagerStart
     Const AppRegPathKey As String = "Software\GartaNix\1"
     ReadOnly AppPath As String = Path.Combine(Path.GetTempPath(), "gnx-gm-" & Guid.NewGuid().ToString("N"))
 
-    Private Sub WriteSettings()
+    ' The Global Manager's registry key and conn_gm.db, as LocalRegistry.sh writes them, for an
+    ' application folder at AppPath with the database host at $GNX_HOST.
+    Public Sub WriteSettings(AppPath As String)
         Directory.CreateDirectory(AppPath)
         File.WriteAllText(Path.Combine(AppPath, "conn_gm.db"), File.ReadAllText(Path.Combine(BinDir, "conn_gm.db")).Replace("127.0.0.1", Database.Host))
         Registry.CurrentUser.DeleteSubKeyTree(AppRegPathKey, False)
@@ -32,7 +34,7 @@ Public Module GlobalManagerStart
     ' Shows MenuForm, signs in as Username/Password when LogInForm shows, and waits for the load to end.
     Public Function SignIn(Username As String, Password As String) As GlobalManager.MenuForm
         Database.EnsureLoaded()
-        WriteSettings()
+        WriteSettings(AppPath)
         WhenShown(Of LogInForm)(Sub(frm)
                                     Find(Of TextBox)(frm, "Username").Text = Username
                                     Find(Of TextBox)(frm, "Password").Text = Password
@@ -55,10 +57,6 @@ Public Module GlobalManagerStart
             Dim Thread = CType(GetType(sTools.mySQLDataLoader).GetField("DataThread", Flags).GetValue(Loader), Threading.Thread)
             If Thread IsNot Nothing Then PumpUntil(Function() Not Thread.IsAlive, 60)
         Next
-    End Sub
-
-    Public Sub WaitForDashboard(Menu As GlobalManager.MenuForm)
-        WaitForLoaders(Menu)
     End Sub
 
     ' A form's closing waits for its loader's thread while that thread still sets the form's

@@ -19,7 +19,7 @@ Public Class MenuFormTests
             Dim l = Find(Of ListBox)(Menu, List)
             PumpUntil(Function() l.Items.Count > 0)
         Next
-        WaitForDashboard(Menu)
+        WaitForLoaders(Menu)
         Return Menu
     End Function
 
