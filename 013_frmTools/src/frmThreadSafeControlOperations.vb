@@ -10,14 +10,12 @@ Imports System.Drawing
 ''' run time.
 ''' </summary>
 Public Class frmThreadSafeControlOperations
-    Private cForm As Form
 
     ''' <summary>
     ''' The target controls' handles must already exist before any off-thread call, because Invoke
     ''' needs a created handle.
     ''' </summary>
     Public Sub New(ByRef cForm As Form)
-        Me.cForm = cForm
     End Sub
 
     Delegate Sub SetEnabledCallback(ByVal myControl As Object, ByVal enabled As Boolean)
