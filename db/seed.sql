@@ -102,6 +102,8 @@ INSERT INTO `garnero_athina`.`tblLessons` (`cboVisitID`, `cboKodikosKentrou`, `c
   (903, 200, 1001, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1001, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
   (904, 200, 1001, 1, '2020-02-02 10:00', '2020-02-02 11:00', 3600);
 INSERT INTO `garnero_athina`.`tblConcurrentUserNames` (`UserName`, `LastActivityDateTime`) VALUES ('maint_left', '2020-03-01 10:00');
+-- The units of 9002 that the auto-fill fills from a plan.
+INSERT INTO `garnero_athina`.`tblEnotitesUsers` (`cboUserID`, `cboKodikosKentrou`, `cboEnotitaID`, `cboUserRealID`) VALUES (2, 200, 1001, 9002), (2, 200, 1002, 9002);
 -- A grade row of a student who no longer exists, and one of student 9001.
 INSERT INTO `garnero_athina`.`tblExample_Grades` (`cboUserRealID`) VALUES (999999), (9001);
 INSERT INTO `garnero_athina`.`tblGM_SpecialQueries` (`ID`, `Title`, `Description`, `SqlStr`, `sqGroup`) VALUES

@@ -179,20 +179,54 @@ Public Class DbMaintainanceTests
         Assert.Equal({"Δεν βρέθηκαν εγγραφές που να περιέχουν υπολογισμένες ώρες που δεν έχουν επιστραφεί."}, Seen.ToArray())
     End Sub
 
+    ' The auto-fill on the plan database at its designer path, \\fileserver.example\Share\Βάση Ερωτήσεων\…
+    ' (the folder that .ci/run makes here): the plan picked by name gives each unit of the student the
+    ' values of its columns that tblEnotitesUsers has.
+    <Fact>
+    Public Sub AutoFillGivesAStudentsUnitsThePlansValues()
+        Dim Built = Path.Combine(Path.GetTempPath(), "gnx-plans-" & Guid.NewGuid().ToString("N") & ".mdb")
+        Using conn As New Odbc.OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};Database=" & Built)
+            conn.Open()
+            For Each Statement In {"CREATE TABLE tblCompleteAutoFillPlans (ID INTEGER PRIMARY KEY, CompleteAutoFillPlanName TEXT, Visible INTEGER, UsePlan INTEGER, cboEduPlanID INTEGER, MaxHours INTEGER)",
+                                   "INSERT INTO tblCompleteAutoFillPlans VALUES (1, 'Πλήρες', -1, -1, 7, 20), (2, 'Βασικό', -1, 0, 0, 5)"}
+                Using cmd As New Odbc.OdbcCommand(Statement, conn)
+                    cmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Dim Plans = "/fileserver.example/Share/Βάση Ερωτήσεων/Ερωτήσεις2-Full.mdb"
+        File.Copy(Built, Plans, True)
+        File.Delete(Built)
+        Dim Units = "SELECT `Visible`, `UsePlan`, `cboEduPlanID`, `MaxHours` FROM `tblEnotitesUsers` WHERE `cboUserRealID` = 9002"
+        Dim Seen As New List(Of String)
+        Try
+            Using ClosingMsgBoxes(Seen)
+                Dim frm = Open(Of AutoFillUsersForm)("AutoFillStudents")
+                Dim Plan = Find(Of ComboBox)(frm, "CompleteAutoFillPlanID")
+                Plan.SelectedIndex = Plan.FindStringExact("Πλήρες")
+                Find(Of RadioButton)(frm, "SingleUserName").Checked = True
+                Find(Of TextBox)(frm, "SingleUserNameToAutoFill").Text = "maint_novisits"
+                Find(Of Button)(frm, "StartAutoFill").PerformClick()
+            End Using
+            Assert.Empty(Seen)
+            Dim Filled = Athina.GetDataTable(Units).Rows.Cast(Of DataRow)
+            Assert.Equal(2, Filled.Count)
+            Assert.All(Filled, Sub(r) Assert.Equal({True, True, 7, 20.0}, r.ItemArray))
+        Finally
+            File.Delete(Plans)
+            Athina.ExecuteSqlCommand("UPDATE `tblEnotitesUsers` SET `Visible` = 0, `UsePlan` = 0, `cboEduPlanID` = 0, `MaxHours` = 0 WHERE `cboUserRealID` = 9002")
+        End Try
+    End Sub
+
     ' The menu's e-mail test sends its notice from the support account through smtp.gmail.com:587
-    ' with STARTTLS, which .ci/run points at this machine: the mail reaches the SMTP server there.
+    ' with STARTTLS, which .ci/run points at this machine: the mail reaches the SMTP server there,
+    ' whose certificate this machine trusts (.ci/run).
     <Fact>
     Public Sub EmailTestReachesTheLocalSmtpServer()
         Dim Address = Dns.GetHostAddresses("smtp.gmail.com").First()
         Assert.True(IPAddress.IsLoopback(Address), "smtp.gmail.com must name this machine (.ci/run writes it into /etc/hosts)")
         Using Smtp As New MailServer(Address.ToString(), 587, True)
-            Dim Validation = ServicePointManager.ServerCertificateValidationCallback
-            ServicePointManager.ServerCertificateValidationCallback = Function(s, c, ch, e) True
-            Try
-                Find(Of Button)(Menu, "emailTestButton").PerformClick()
-            Finally
-                ServicePointManager.ServerCertificateValidationCallback = Validation
-            End Try
+            Find(Of Button)(Menu, "emailTestButton").PerformClick()
             Dim Mail = Assert.Single(Smtp.Received())
             Assert.Contains("X-RcptTo: sales@exampleedu.example, support@exampleedu.example", Mail)
             Assert.Contains("text/html", Mail)

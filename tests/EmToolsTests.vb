@@ -16,7 +16,8 @@ Public Class MailServer
         Me.New(If(Environment.GetEnvironmentVariable("GNX_HOST"), "127.0.0.1"), 0, False)
     End Sub
 
-    ' On Host:Port (0: a free port); with StartTls, tests/SmtpStartTls.py with a new self-signed certificate.
+    ' On Host:Port (0: a free port); with StartTls, tests/SmtpStartTls.py with the certificate for
+    ' smtp.gmail.com that .ci/run made and this machine trusts.
     Friend Sub New(Host As String, Port As Integer, StartTls As Boolean)
         Me.Host = Host
         Directory.CreateDirectory(Work)
@@ -29,10 +30,7 @@ Public Class MailServer
         Me.Port = Port
         Dim psi As New ProcessStartInfo("/usr/bin/python3", "-m aiosmtpd -n -l " & Host & ":" & Port & " -c aiosmtpd.handlers.Mailbox " & Path.Combine(Work, "mail")) With {.UseShellExecute = False}
         If StartTls Then
-            Process.Start(New ProcessStartInfo("openssl", "req -x509 -newkey rsa:2048 -nodes -days 1 -subj /CN=" & Host & " -keyout key.pem -out cert.pem") With {
-                          .UseShellExecute = False, .WorkingDirectory = Work, .RedirectStandardError = True}).WaitForExit()
-            psi.Arguments = """" & Path.Combine(BinDir, "..", "tests", "SmtpStartTls.py") & """ " & Host & " " & Port & " " & Path.Combine(Work, "mail") & " " &
-                            Path.Combine(Work, "cert.pem") & " " & Path.Combine(Work, "key.pem")
+            psi.Arguments = """" & Path.Combine(BinDir, "..", "tests", "SmtpStartTls.py") & """ " & Host & " " & Port & " " & Path.Combine(Work, "mail") & " /etc/ssl/gnx-smtp/smtp.crt /etc/ssl/gnx-smtp/smtp.key"
         End If
         Server = Process.Start(psi)
         Dim sw = Stopwatch.StartNew()

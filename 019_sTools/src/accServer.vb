@@ -44,8 +44,10 @@ Public Class accServer
         ' The driver opens the file itself, so the path takes this system's separator.
         Dim FullPath As String = LocalDatabaseFullPath.Replace("\"c, IO.Path.DirectorySeparatorChar)
         ' Dbq and Pwd are the Access driver's keys; Database and NoCreat (open, never create) are
-        ' the stand-in engine's.
-        Return "Driver={" & Driver & "};Dbq=" & FullPath & ";Pwd=" & LocalDatabasePassword & ";Database=" & FullPath & ";NoCreat=1"
+        ' the stand-in engine's. Its driver has no wide entry points, through which unixODBC keeps
+        ' only the low byte of each char, so Database takes the path as a SQLite URI, in UTF-8
+        ' percent-encoded.
+        Return "Driver={" & Driver & "};Dbq=" & FullPath & ";Pwd=" & LocalDatabasePassword & ";Database=file:" & Uri.EscapeDataString(FullPath) & ";NoCreat=1"
     End Function
 
     ''' <summary>
