@@ -627,21 +627,43 @@ Public Class SMToolsTests
         Assert.Equal("", CStr(Value("SELECT IFNULL(Sign, '') FROM tblUsers WHERE UserName = 'smunsigned'")))
     End Sub
 
-    ' J19: the account-type change looks up each student's last order; it is made only for the flex
-    ' Cert products, so another product's student is left as it is, and a student without orders is told so.
+    ' J19: the account-type change looks up each student's last order. For the flex Cert packages the
+    ' selector opens and the package chosen there goes on that order (Cancel leaves it); another
+    ' product's student is left as it is, and a student without orders is told so.
     <Fact>
-    Public Sub RefusesToModifyTheAccountOfOtherProducts()
-        Dim RealID = AddStudent("smmodify")
+    Public Sub ModifiesTheAccountTypeOfFlexCertStudents()
+        Dim Orders As New Dictionary(Of String, String) From {{"smmodify", "1, 1, 1"}, {"smflex1", "19, 34, 58"}, {"smflex2", "20, 37, 61"}, {"smflex3", "19, 35, 59"}}
+        Dim RealIDs As New Dictionary(Of String, Integer)
+        For Each Student In Orders
+            RealIDs(Student.Key) = AddStudent(Student.Key)
+            Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
+            f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", " & Student.Value & ", '1001,1002', '', " & RealIDs(Student.Key) & ")")
+        Next
         AddStudent("smnoorder")
-        Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
-        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
-        SelectStudents("smmodify", "smnoorder")
+        ' Each selector is answered by the current package that it shows: smflex1 takes row 3, smflex2 row 0, smflex3 cancels.
+        Dim Choices As New Dictionary(Of String, Integer) From {{"Ευπαθείς, Target B2", 3}, {"Κανονικό, Target C1/C2", 0}, {"Ευπαθείς , Target C1/C2", -1}}
+        Dim Choose As Action(Of UserModifyAccountSelector) = Nothing
+        Choose = Sub(Selector)
+                     Dim Current = Find(Of Label)(Selector, "StudentNameLabel").Text.Split({vbNewLine}, StringSplitOptions.None)(1)
+                     Dim Choice = Choices(Current)
+                     Choices.Remove(Current)
+                     If Choices.Count > 0 Then WhenShown(Of UserModifyAccountSelector)(Choose)
+                     Find(Of ListBox)(Selector, "ListBox1").SelectedIndex = Choice
+                     Click(Selector, If(Choice < 0, "CancelButton", "OkButton"))
+                 End Sub
+        WhenShown(Of UserModifyAccountSelector)(Choose)
+        SelectStudents("smmodify", "smnoorder", "smflex1", "smflex2", "smflex3")
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK")
         Click(Manager, "UserModifyAccount")
         Dim Text = Assert.Single(Seen)
-        Assert.Contains("Student Real ID : " & RealID & vbCrLf & "Αυτή η διαδικασία έχει υλοποιηθεί μόνο για τους μαθητές των ευπαθών ή κανονικών ομάδων για το flex Cert", Text)
+        Assert.Empty(Choices)
+        Assert.Contains("Student Real ID : " & RealIDs("smmodify") & vbCrLf & "Αυτή η διαδικασία έχει υλοποιηθεί μόνο για τους μαθητές των ευπαθών ή κανονικών ομάδων για το flex Cert", Text)
         Assert.Contains("Δεν βρέθηκαν εγγραφές στις παραγγελίες γι' αυτόν τον μαθητή.", Text)
+        Assert.Contains("Student Real ID : " & RealIDs("smflex1") & vbCrLf & "Το πακέτο του μαθητή άλλαξε σε : Κανονικό, Target C1/C2", Text)
+        Assert.Contains("Student Real ID : " & RealIDs("smflex2") & vbCrLf & "Το πακέτο του μαθητή άλλαξε σε : Ευπαθείς, Target B2", Text)
+        Assert.Contains("Student Real ID : " & RealIDs("smflex3") & vbCrLf & "Η αλλαγή ακυρώθηκε.", Text)
+        Assert.Equal("1, 1, 1 / 20, 37, 61 / 19, 34, 58 / 19, 35, 59", CStr(f.Sales.GetDataTable("SELECT GROUP_CONCAT(CONCAT_WS(', ', cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID) ORDER BY ID SEPARATOR ' / ') FROM tblOrdersStudents WHERE cboUserRealID IN (" & String.Join(",", RealIDs.Values) & ")").Rows(0)(0)))
     End Sub
 
     ' J15: with the new method on, the instructions template (fetched from the remote path that

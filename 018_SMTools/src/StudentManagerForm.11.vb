@@ -155,6 +155,7 @@ Partial Public Class StudentManagerForm
                     Dim myConn As MySqlConnection = Nothing
                     Dim myTrans As MySqlTransaction = Nothing
                     Dim dt As DataTable
+                    Dim NewPackage As String = ""
                     ' Each selected student gets a separate transaction, so a failure for one is
                     ' written to CompletionText and the loop continues with the next.
                     If Me.myS.TransactionStart(myConn, myTrans, curError) Then
@@ -171,10 +172,13 @@ Partial Public Class StudentManagerForm
                                 'cboStudentProductsID = 20 cboStudentProductsEducationsID = 36 cboStudentProductsEducationsVersionsID = 60 (EuPathis B1 Flex)
                                 'cboStudentProductsID = 20 cboStudentProductsEducationsID = 37 cboStudentProductsEducationsVersionsID = 61 (Kanonikos B1 Flex)
                                 If crOrder("cboStudentProductsID") = 19 AndAlso crOrder("cboStudentProductsEducationsID") = 34 AndAlso crOrder("cboStudentProductsEducationsVersionsID") = 58 Then
+                                    NewPackage = ChangeAccountPackage(StudentsGrid.SelectedRows(i), crOrder, CompletionText, myConn, myTrans)
                                 ElseIf crOrder("cboStudentProductsID") = 19 AndAlso crOrder("cboStudentProductsEducationsID") = 35 AndAlso crOrder("cboStudentProductsEducationsVersionsID") = 59 Then
+                                    NewPackage = ChangeAccountPackage(StudentsGrid.SelectedRows(i), crOrder, CompletionText, myConn, myTrans)
                                 ElseIf crOrder("cboStudentProductsID") = 20 AndAlso crOrder("cboStudentProductsEducationsID") = 36 AndAlso crOrder("cboStudentProductsEducationsVersionsID") = 60 Then
+                                    NewPackage = ChangeAccountPackage(StudentsGrid.SelectedRows(i), crOrder, CompletionText, myConn, myTrans)
                                 ElseIf crOrder("cboStudentProductsID") = 20 AndAlso crOrder("cboStudentProductsEducationsID") = 37 AndAlso crOrder("cboStudentProductsEducationsVersionsID") = 61 Then
-
+                                    NewPackage = ChangeAccountPackage(StudentsGrid.SelectedRows(i), crOrder, CompletionText, myConn, myTrans)
                                 Else
                                     CompletionText &= "Αυτή η διαδικασία έχει υλοποιηθεί μόνο για τους μαθητές των ευπαθών ή κανονικών ομάδων για το flex Cert για καμία άλλη περίπτωση. Δεν έγινε καμία ενέργεια γι' αυτόν τον μαθητή."
                                 End If
@@ -183,6 +187,18 @@ Partial Public Class StudentManagerForm
                             End If
                         Else
                             CompletionText &= "Σφάλμα στην εύρεση των πληροφοριών της παραγγελίας του μαθητή. Δεν έγινε καμία ενέργεια. Δοκιμάστε ξανά." & vbNewLine
+                        End If
+                        ' Only a written change is committed. Otherwise the transaction is rolled back, unless
+                        ' ExecuteSqlCommand already rolled it back when the write failed.
+                        If NewPackage <> "" AndAlso Me.myS.TransactionEnd(myConn, myTrans, curError) Then
+                            CompletionText &= "Το πακέτο του μαθητή άλλαξε σε : " & NewPackage & vbNewLine
+                        Else
+                            If NewPackage <> "" Then CompletionText &= "Σφάλμα κατά την αποθήκευση της αλλαγής (" & curError & "). Δεν έγινε καμία αλλαγή." & vbNewLine
+                            Try
+                                myTrans.Rollback()
+                            Catch ex As InvalidOperationException
+                            End Try
+                            myConn.Close()
                         End If
                     Else
                         CompletionText &= "Σφάλμα κατά την έναρξη του transaction (" & curError & ").  Δεν έγινε καμία ενέργεια. Δοκιμάστε ξανά." & vbNewLine
@@ -198,6 +214,30 @@ Partial Public Class StudentManagerForm
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Opens UserModifyAccountSelector for the student of the grid row, whose last order is crOrder,
+    ''' and on OK with another package writes its three IDs on that tblOrdersStudents row, inside the
+    ''' student's transaction. Returns the chosen package's name when it was written, otherwise ""
+    ''' with the reason added to CompletionText.
+    ''' </summary>
+    Private Function ChangeAccountPackage(ByVal StudentRow As DataGridViewRow, ByVal crOrder As DataRow, ByRef CompletionText As String, ByRef myConn As MySqlConnection, ByRef myTrans As MySqlTransaction) As String
+        Dim curError As String = ""
+        Using Selector As New UserModifyAccountSelector(StudentRow.Cells("SurName").Value & " " & StudentRow.Cells("Name").Value, crOrder("cboStudentProductsID"), crOrder("cboStudentProductsEducationsID"), crOrder("cboStudentProductsEducationsVersionsID"))
+            If Selector.ShowDialog(Me) <> DialogResult.OK Then
+                CompletionText &= "Η αλλαγή ακυρώθηκε. Δεν έγινε καμία ενέργεια γι' αυτόν τον μαθητή." & vbNewLine
+            ElseIf Selector.StudentProductsEducationsVersionsIDSelected = crOrder("cboStudentProductsEducationsVersionsID") Then
+                CompletionText &= "Επιλέχθηκε το πακέτο που ήδη έχει. Δεν έγινε καμία ενέργεια γι' αυτόν τον μαθητή." & vbNewLine
+            ElseIf Me.myS.ExecuteSqlCommand("UPDATE `garnero_sales`.`tblOrdersStudents` SET `cboStudentProductsID` = @ProductsID, `cboStudentProductsEducationsID` = @EducationsID, `cboStudentProductsEducationsVersionsID` = @VersionsID WHERE `ID` = @ID",
+                                            Me.myS.GetParamArrayList("@ProductsID", Selector.StudentProductsIDSelected, "@EducationsID", Selector.StudentProductsEducationsIDSelected, "@VersionsID", Selector.StudentProductsEducationsVersionsIDSelected, "@ID", crOrder("ID")),
+                                            curError, False, myConn, myTrans) = 1 Then
+                Return Selector.ListBox1.SelectedItem
+            Else
+                CompletionText &= "Σφάλμα κατά την αλλαγή του πακέτου στην παραγγελία (" & curError & "). Δεν έγινε καμία αλλαγή." & vbNewLine
+            End If
+        End Using
+        Return ""
+    End Function
 
     Private Sub HowToFindMyStudentsLinkLabel_LinkClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles HowToFindMyStudentsLinkLabel.LinkClicked
         ' It reads the help URL from the first row of tblGMApp_HelpParams.

@@ -51,7 +51,15 @@ Public Class UserModifyAccountSelector
     End Function
 
     Private Sub OkButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OkButton.Click
+        If Me.ListBox1.SelectedIndex >= 0 Then
+            Me.StudentProductsIDSelected = Me.ProductsAvailableToChangeData(Me.ListBox1.SelectedIndex, 0)
+            Me.StudentProductsEducationsIDSelected = Me.ProductsAvailableToChangeData(Me.ListBox1.SelectedIndex, 1)
+            Me.StudentProductsEducationsVersionsIDSelected = Me.ProductsAvailableToChangeData(Me.ListBox1.SelectedIndex, 2)
+            Me.DialogResult = DialogResult.OK
+        End If
+    End Sub
 
-
+    Private Sub CancelButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CancelButton.Click
+        Me.DialogResult = DialogResult.Cancel
     End Sub
 End Class
