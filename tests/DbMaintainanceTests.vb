@@ -131,7 +131,8 @@ Public Class DbMaintainanceTests
         Assert.Equal(1L, Value(Athina, "SELECT COUNT(*) FROM `tblExample_Grades` WHERE `cboUserRealID` = 9001"))
     End Sub
 
-    ' A stored query picked, edited and saved in tblGM_SpecialQueries, then run: the grid shows its rows.
+    ' A stored query picked, edited and saved in tblGM_SpecialQueries, then run: the grid shows its rows,
+    ' which the export shows in Excel.
     <Fact>
     Public Sub StoredQueryIsSavedAndRun()
         Dim frm = Open(Of SpecialQueriesForm)("SpecialQueries")
@@ -144,6 +145,7 @@ Public Class DbMaintainanceTests
         Using ClosingMsgBoxes(Seen)
             Find(Of Button)(frm, "SaveChanges").PerformClick()
             Find(Of Button)(frm, "DisplayQueryButton").PerformClick()
+            Find(Of Button)(frm, "ExportToExcelButton").PerformClick()
         End Using
         Assert.Empty(Seen)
         Assert.Equal(Sql, Value(Athina, "SELECT `SqlStr` FROM `tblGM_SpecialQueries` WHERE `ID` = 1"))
@@ -151,6 +153,8 @@ Public Class DbMaintainanceTests
         Dim Rows = CType(Find(Of DataGridView)(frm, "DataGridDisplay").DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0)))
         Assert.Equal({"maint_home", "maint_hours", "maint_left", "maint_novisits", "maint_over"}, Rows.ToArray())
         Assert.Equal("Πλήθος εγγραφών : 5", Find(Of Label)(frm, "CountLabel").Text)
+        Dim Sheet = ShownSheet()
+        Assert.Equal({"UserName", "maint_home", "maint_over"}, {Sheet(1, 1), Sheet(2, 1), Sheet(6, 1)})
     End Sub
 
     ' The return of the hours left on expired home-student orders: in test mode the calculation shows

@@ -145,11 +145,8 @@ Public Class DbOnlineControlsTests
         Assert.Equal(1, CType(g.DataSource, DataTable).Rows.Count)
 
         Find(Of Button)(frm, "ExportToExcelButton").PerformClick()
-        Dim Excel = Microsoft.Office.Interop.Excel.Application.Instances.Last()
-        Dim Sheet = CType(Excel.ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
-        Assert.True(Excel.Visible)
-        Assert.Equal({"Name", "Beta"}, {Sheet.Cells(1, 1).Value, Sheet.Cells(2, 1).Value})
-        Excel.Quit()
+        Dim Sheet = ShownSheet()
+        Assert.Equal({"Name", "Beta"}, {Sheet(1, 1), Sheet(2, 1)})
         frm.Close()
     End Sub
 End Class

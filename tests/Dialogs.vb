@@ -56,6 +56,28 @@ Public Module Dialogs
         GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
     End Sub
 
+    ' The file of ~/Office in which the Office stand-in shows a visible Excel's or Word's newest
+    ' workbook ("Book") or document ("Document"), as its user finds it.
+    Public Function ShownFile(Kind As String) As String
+        Dim Folder = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "Office")
+        Return New DirectoryInfo(Folder).GetFiles(Kind & "*.txt").OrderBy(Function(f) f.LastWriteTimeUtc).Last().FullName
+    End Function
+
+    ' The cells of the newest shown workbook as its file holds them: Sheet(row, column), Nothing where empty.
+    Public Function ShownSheet() As Func(Of Integer, Integer, String)
+        Dim Cells = File.ReadAllLines(ShownFile("Book")).Select(Function(l) l.Split(vbTab)).Where(Function(p) p.Length = 2).ToDictionary(Function(p) p(0), Function(p) p(1))
+        Return Function(Row, Column)
+                   Dim Name = ""
+                   Do While Column > 0
+                       Name = ChrW(AscW("A"c) + (Column - 1) Mod 26) & Name
+                       Column = (Column - 1) \ 26
+                   Loop
+                   Dim Value As String = Nothing
+                   Cells.TryGetValue(Name & Row, Value)
+                   Return Value
+               End Function
+    End Function
+
     Public Function Find(Of T As Control)(Parent As Control, Name As String) As T
         Return CType(Parent.Controls.Find(Name, True).First(), T)
     End Function

@@ -1,6 +1,5 @@
 Imports sTools
 Imports Telerik.WinControls.UI
-Imports Word = Microsoft.Office.Interop.Word
 
 ' The Global Manager's toolbar tools, each opened from MenuForm as the user clicks it, with one result
 ' of each on the form or in the database. Rows a test adds are removed after it.
@@ -104,11 +103,11 @@ Public Class GlobalManagerToolsTests
         Assert.Equal("4 ώρες", Find(Of Label)(Calc, "MinHoursCalced").Text)
         Find(Of TextBox)(Calc, "StudentName").Text = "Maria"
         Click(Calc, "ReportButton")
-        Dim Doc = Word.Application.Instances.Last().ActiveDocument
-        Assert.Contains("Σύνολο ωρών πλάνου : 4", Doc.Range().Text)
-        Assert.Equal(2, Doc.Tables(1).Rows.Count)
-        Assert.Equal("Word", Doc.Tables(1).Cell(1, 1).Range.Text)
-        Assert.Equal("3 ώρες", Doc.Tables(1).Cell(1, 4).Range.Text)
+        Dim Report = File.ReadAllLines(ShownFile("Document"))
+        Assert.Contains("Σύνολο ωρών πλάνου : 4", Report)
+        Dim Rows = Report.Where(Function(l) l.Contains(vbTab)).Select(Function(l) l.Split(vbTab)).ToArray()
+        Assert.Equal(2, Rows.Length)
+        Assert.Equal({"Word", "3 ώρες"}, {Rows(0)(0), Rows(0)(3)})
     End Sub
 
     ' The centre's administrator changes a setting, saves, and sees it when the panel opens again.

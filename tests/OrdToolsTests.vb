@@ -318,11 +318,11 @@ Public Class OrdToolsTests
             Assert.Equal(70.0, CDbl(f.Value("SELECT `NetSum` FROM `tblOrders` WHERE `ID` = " & creditOrder("ID"))), 2)
 
             Click(frm, "OrdersToExcel")
-            Dim sheet = CType(Microsoft.Office.Interop.Excel.Application.Instances.Last().ActiveSheet, Microsoft.Office.Interop.Excel.Worksheet)
-            Dim row = Enumerable.Range(1, orders.Items.Count).Single(Function(r) CInt(sheet.Cells(r, 13).Value) = CInt(creditOrder("ID")))
-            Assert.Equal(70D, CDec(sheet.Cells(row, 3).Value))
-            Assert.Equal("100 - Frontistirio Dokimis", sheet.Cells(row, 10).Value)
-            Assert.Equal("Πιστωτικό υπόλοιπο", sheet.Cells(row, 11).Value)
+            Dim sheet = ShownSheet()
+            Dim row = Enumerable.Range(1, orders.Items.Count).Single(Function(r) CInt(sheet(r, 13)) = CInt(creditOrder("ID")))
+            Assert.Equal(70D, CDec(sheet(row, 3)))
+            Assert.Equal("100 - Frontistirio Dokimis", sheet(row, 10))
+            Assert.Equal("Πιστωτικό υπόλοιπο", sheet(row, 11))
         End Using
     End Sub
     ' A new student's order without the student's name is refused with the form's message, and

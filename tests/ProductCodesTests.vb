@@ -1,6 +1,5 @@
 Imports cTools
 Imports sTools
-Imports Excel = Microsoft.Office.Interop.Excel
 
 ' The product codes' jobs of the Global Manager, each opened from MenuForm's toolbar as gmadmin:
 ' the codes manager (G10), the product catalogue (G11), the statistics centre (G12) and the server
@@ -185,9 +184,9 @@ Public Class ProductCodesTests
         Dim Grid = Find(Of DataGridView)(Stats, "PrCodesStatisticsGrid")
         Assert.Equal(2.5, CDbl(Grid.Rows(0).Cells("HoursUsed").Value))
         Click(Stats, "ExportToExcel")
-        Dim Sheet As Excel.Worksheet = Excel.Application.Instances.Last().ActiveSheet
-        Dim Col = Enumerable.Range(1, 40).First(Function(j) CStr(Sheet.Cells(4, j).Value) = "HoursUsed")
-        Assert.Equal(2.5, CDbl(Sheet.Cells(5, Col).Value))
+        Dim Sheet = ShownSheet()
+        Dim Col = Enumerable.Range(1, 40).First(Function(j) Sheet(4, j) = "HoursUsed")
+        Assert.Equal(2.5, CDbl(Sheet(5, Col)))
     End Sub
 
     ' G10 sessions, session report and disconnect: the open session of a code is listed, reported by
@@ -352,9 +351,9 @@ Public Class ProductCodesTests
         Assert.Equal(Codes, CDec(Grid.Rows(0).Cells("GlobalProductCodesCount").Value))
 
         Click(Centre, "ExportData")
-        Dim Sheet As Excel.Worksheet = Excel.Application.Instances.Last().ActiveSheet
-        Dim Col = Enumerable.Range(1, 10).First(Function(j) CStr(Sheet.Cells(1, j).Value) = "GlobalProductCodesCount")
-        Assert.Equal(Codes, CDec(Sheet.Cells(2, Col).Value))
+        Dim Sheet = ShownSheet()
+        Dim Col = Enumerable.Range(1, 10).First(Function(j) Sheet(1, j) = "GlobalProductCodesCount")
+        Assert.Equal(Codes, CDec(Sheet(2, Col)))
     End Sub
 
     ' G13 server monitor: one cycle purges a code left in use, records the server's load and logs out

@@ -427,27 +427,23 @@ Public Class SMToolsTests
         Next
     End Sub
 
-    ' J9: the flex accounts typed into the sheet that the student manager opens: a demo (a B1 and a B2
-    ' code, ten units) and a three-month B1 (one code, the five B1 units), each marked "ok" in column F.
+    ' J9: the flex accounts typed into the file of the workbook that the student manager shows: a demo
+    ' (a B1 and a B2 code, ten units) and a three-month B1 (one code, the five B1 units), each marked
+    ' "ok" in column F.
     <Fact>
     Public Sub MassProducesFlexStudentsFromAnExcelList()
-        Dim Sheet As Excel.Worksheet = Nothing
         WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
             Sub(Box)
-                Sheet = Excel.Application.Instances.Last().ActiveSheet
-                For Each Row In {({"2", "Eleni", "Flexi", "2101111111", "flexDemoB1B2"}), ({"3", "Nikos", "Flexou", "", "flexB1-3m"})}
-                    Sheet.Range("A" & Row(0)).Value = Row(1)
-                    Sheet.Range("B" & Row(0)).Value = Row(2)
-                    Sheet.Range("C" & Row(0)).Value = Row(3)
-                    Sheet.Range("D" & Row(0)).Value = CStr(Centre)
-                    Sheet.Range("E" & Row(0)).Value = Row(4)
+                For Each Row In {({"2", "Eleni", "Flexi", "2101111111", CStr(Centre), "flexDemoB1B2"}), ({"3", "Nikos", "Flexou", "", CStr(Centre), "flexB1-3m"})}
+                    File.AppendAllLines(ShownFile("Book"), "ABCDE".Select(Function(c, i) c & Row(0) & vbTab & Row(i + 1)))
                 Next
                 AnswerMsgBox(Nothing, "OK")
                 Box.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = "Yes").PerformClick()
             End Sub)
         Try
             Click(Manager, "CustomMassUserProduction")
-            Assert.Equal({"ok", "ok", "Όλοι οι λογαριασμοί δημιουργήθηκαν με επιτυχία"}, {Sheet.Range("F2").Text, Sheet.Range("F3").Text, Sheet.Range("F5").Text})
+            Dim Sheet = ShownSheet()
+            Assert.Equal({"ok", "ok", "Όλοι οι λογαριασμοί δημιουργήθηκαν με επιτυχία"}, {Sheet(2, 6), Sheet(3, 6), Sheet(5, 6)})
             Dim Made = f.Athina.GetDataTable("SELECT * FROM garnero_athina.tblUsers WHERE cboKodikosKentrou = " & Centre & " ORDER BY Name")
             Assert.Equal({"Eleni Flexi 2101111111 flexDemoB1B2", "Nikos Flexou  flexB1-3m"}, Made.Rows.Cast(Of DataRow)().Select(Function(r) r("Name") & " " & r("SurName") & " " & r("Phones") & " " & r("SpecialCategory")).ToArray())
             Assert.Equal("1101,1102,1103,1104,1105,1151,1152,1153,1154,1155", Units(CInt(Made.Rows(0)("RealID"))))
@@ -488,11 +484,11 @@ Public Class SMToolsTests
         AddStudent("smexport2")
         SelectStudents("smexport2")
         Click(Manager, "ExportStudents")
-        Dim Sheet As Excel.Worksheet = Excel.Application.Instances.Last().ActiveSheet
+        Dim Sheet = ShownSheet()
         Dim Column = Grid().Columns("UserName").DisplayIndex + 1
-        Assert.Equal("UserName", Sheet.Cells(1, Column).Value)
-        Assert.Equal("smexport2", Sheet.Cells(2, Column).Value)
-        Assert.Null(Sheet.Cells(3, Column).Value)
+        Assert.Equal("UserName", Sheet(1, Column))
+        Assert.Equal("smexport2", Sheet(2, Column))
+        Assert.Null(Sheet(3, Column))
     End Sub
 
     ' J6: the report of the student's visits (uTools' staff view) and the history of the sessions that

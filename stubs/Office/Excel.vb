@@ -2,7 +2,8 @@
 ' calls. A workbook keeps the values and formulas written into its cells (formulas are kept as
 ' text, not calculated) and is saved as plain UTF-8 text: a line "[sheet name]" per sheet, then a
 ' line "A1<TAB>content" per filled cell, with \, tab, CR and LF written as \\, \t, \r, \n. Open
-' reads that text back. There is no window: Visible only records the setting, and
+' reads that text back. The window of a visible Excel is a file per workbook in that text (see
+' ShownFiles), kept up to date as cells are written and read back when its user has changed it;
 ' Application.Instances lists the running applications as the screen would show them.
 Namespace Microsoft.Office.Interop.Excel
 
@@ -10,9 +11,24 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Application
         Public Shared ReadOnly Instances As New List(Of Application)
 
-        Public Property Visible As Boolean
+        Private Shown As Boolean
         Public ReadOnly Property Workbooks As Workbooks
         Public Property Selection As Object
+
+        ''' <summary>
+        ''' Made visible, the application shows each of its workbooks in its file.
+        ''' </summary>
+        Public Property Visible As Boolean
+            Get
+                Return Shown
+            End Get
+            Set(ByVal value As Boolean)
+                Shown = value
+                For Each Book As Workbook In Workbooks.Books.ToArray
+                    Book.Show()
+                Next
+            End Set
+        End Property
 
         Public Sub New()
             Workbooks = New Workbooks(Me)
@@ -67,22 +83,15 @@ Namespace Microsoft.Office.Interop.Excel
             Dim Book As New Workbook(Me)
             Book.Sheets.List.Add(New WorksheetClass With {.Book = Book, .Name = "Sheet1"})
             Books.Add(Book)
+            Book.Show()
             Return Book
         End Function
 
         Public Function Open(ByVal Filename As String) As Workbook
             Dim Book As New Workbook(Me) With {.FullName = Path.GetFullPath(Filename)}
-            Dim Sheet As Worksheet = Nothing
-            For Each Line As String In File.ReadAllLines(Filename, Encoding.UTF8)
-                If Line.StartsWith("[") AndAlso Line.EndsWith("]") Then
-                    Sheet = New WorksheetClass With {.Book = Book, .Name = Line.Substring(1, Line.Length - 2)}
-                    Book.Sheets.List.Add(Sheet)
-                ElseIf Sheet IsNot Nothing AndAlso Line.Contains(vbTab) Then
-                    Dim Parts() As String = Line.Split({vbTab}, 2, StringSplitOptions.None)
-                    Sheet.Range(Parts(0)).Value = Unescape(Parts(1))
-                End If
-            Next
+            Book.Load(File.ReadAllLines(Filename, Encoding.UTF8))
             Books.Add(Book)
+            Book.Show()
             Return Book
         End Function
 
@@ -103,7 +112,7 @@ Namespace Microsoft.Office.Interop.Excel
             Return Books.ToArray.GetEnumerator
         End Function
 
-        Private Shared Function Unescape(ByVal Text As String) As String
+        Friend Shared Function Unescape(ByVal Text As String) As String
             Return Text.Replace("\\", ChrW(1)).Replace("\t", vbTab).Replace("\r", vbCr).Replace("\n", vbLf).Replace(ChrW(1), "\")
         End Function
     End Class
@@ -112,9 +121,65 @@ Namespace Microsoft.Office.Interop.Excel
         Private ReadOnly Owner As Workbooks
         Public ReadOnly Property Sheets As New Sheets
         Public Property FullName As String = ""
+        ' The file that shows the workbook, the stamp of its content as last written or read here,
+        ' and whether a new cell may be added at its end.
+        Private ShownFile As String
+        Private ShownStamp As String
+        Private Appendable As Boolean
 
         Friend Sub New(ByVal Owner As Workbooks)
             Me.Owner = Owner
+        End Sub
+
+        ''' <summary>
+        ''' Fills the sheets from the saved text, its sheets found by name or added; the cells not
+        ''' in it are emptied.
+        ''' </summary>
+        Friend Sub Load(ByVal Lines() As String)
+            Dim Sheet As Worksheet = Nothing
+            For Each Emptied As Worksheet In Sheets.List
+                Emptied.Filled.Clear()
+            Next
+            For Each Line As String In Lines
+                If Line.StartsWith("[") AndAlso Line.EndsWith("]") Then
+                    Dim Title As String = Line.Substring(1, Line.Length - 2)
+                    Sheet = Sheets.List.FirstOrDefault(Function(s) s.Name = Title)
+                    If Sheet Is Nothing Then
+                        Sheet = New WorksheetClass With {.Name = Title, .Book = Me}
+                        Sheets.List.Add(Sheet)
+                    End If
+                ElseIf Sheet IsNot Nothing AndAlso Line.Contains(vbTab) Then
+                    Dim Parts() As String = Line.Split({vbTab}, 2, StringSplitOptions.None)
+                    Sheet.Range(Parts(0)).Fill(Workbooks.Unescape(Parts(1)))
+                End If
+            Next
+        End Sub
+
+        ''' <summary>
+        ''' While the application is visible, brings the workbook's file up to date: Line, the line
+        ''' of a cell just filled on the last sheet, is added at its end, else the whole text is
+        ''' written.
+        ''' </summary>
+        Friend Sub Show(Optional ByVal Sheet As Worksheet = Nothing, Optional ByVal Line As String = Nothing)
+            If Not Application.Visible OrElse Not Owner.Books.Contains(Me) Then Return
+            If ShownFile Is Nothing Then ShownFile = ShownFiles.Claim(If(FullName = "", "Book", Path.GetFileName(FullName) & " - "))
+            If Line IsNot Nothing AndAlso Appendable AndAlso Sheet Is Sheets.List.LastOrDefault Then
+                File.AppendAllText(ShownFile, Line & Environment.NewLine, New UTF8Encoding(False))
+            Else
+                File.WriteAllText(ShownFile, Text, Encoding.UTF8)
+            End If
+            ShownStamp = ShownFiles.Stamp(ShownFile)
+            Appendable = True
+        End Sub
+
+        ''' <summary>
+        ''' Reads the workbook's file back when its user has changed it since it was written.
+        ''' </summary>
+        Friend Sub Sync()
+            If ShownFile Is Nothing OrElse Not Application.Visible OrElse ShownFiles.Stamp(ShownFile) = ShownStamp Then Return
+            If File.Exists(ShownFile) Then Load(File.ReadAllLines(ShownFile, Encoding.UTF8))
+            ShownStamp = ShownFiles.Stamp(ShownFile)
+            Appendable = False
         End Sub
 
         Public ReadOnly Property Application As Application
@@ -135,16 +200,23 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        Public Sub SaveAs(ByVal Filename As Object)
-            FullName = Path.GetFullPath(CStr(Filename))
-            Dim Text As New StringBuilder
+        ''' <summary>
+        ''' The workbook as SaveAs writes it.
+        ''' </summary>
+        Friend Function Text() As String
+            Dim Saved As New StringBuilder
             For Each Sheet As Worksheet In Sheets.List
-                Text.AppendLine("[" & Sheet.Name & "]")
+                Saved.AppendLine("[" & Sheet.Name & "]")
                 For Each Cell In Sheet.Filled.OrderBy(Function(c) c.Key.Row).ThenBy(Function(c) c.Key.Column)
-                    Text.AppendLine(Range.Address(Cell.Key.Row, Cell.Key.Column) & vbTab & Escape(Convert.ToString(Cell.Value)))
+                    Saved.AppendLine(Range.Address(Cell.Key.Row, Cell.Key.Column) & vbTab & Escape(Convert.ToString(Cell.Value)))
                 Next
             Next
-            File.WriteAllText(FullName, Text.ToString, Encoding.UTF8)
+            Return Saved.ToString
+        End Function
+
+        Public Sub SaveAs(ByVal Filename As Object)
+            FullName = Path.GetFullPath(CStr(Filename))
+            File.WriteAllText(FullName, Text, Encoding.UTF8)
         End Sub
 
         ''' <summary>
@@ -157,7 +229,7 @@ Namespace Microsoft.Office.Interop.Excel
             Owner.Books.Remove(Me)
         End Sub
 
-        Private Shared Function Escape(ByVal Text As String) As String
+        Friend Shared Function Escape(ByVal Text As String) As String
             Return Text.Replace("\", "\\").Replace(vbTab, "\t").Replace(vbCr, "\r").Replace(vbLf, "\n")
         End Function
     End Class
@@ -188,7 +260,17 @@ Namespace Microsoft.Office.Interop.Excel
     Public Class Worksheet
         Friend Book As Workbook
         Friend ReadOnly Filled As New Dictionary(Of (Row As Integer, Column As Integer), Object)
-        Public Property Name As String = ""
+        Private SheetName As String = ""
+
+        Public Property Name As String
+            Get
+                Return SheetName
+            End Get
+            Set(ByVal value As String)
+                SheetName = value
+                Book?.Show()
+            End Set
+        End Property
 
         ''' <summary>
         ''' All the cells of the sheet; Cells(row, column) is one of them.
@@ -219,6 +301,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Sub Delete()
             Book.Sheets.List.Remove(Me)
+            Book.Show()
         End Sub
     End Class
 
@@ -268,22 +351,32 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Property Value As Object
             Get
+                Sheet.Book?.Sync()
                 Dim Content As Object = Nothing
                 Sheet.Filled.TryGetValue((FirstRow, FirstColumn), Content)
                 Return Content
             End Get
             Set(ByVal value As Object)
-                For Row As Integer = FirstRow To LastRow
-                    For Column As Integer = FirstColumn To LastColumn
-                        If value Is Nothing OrElse Convert.ToString(value) = "" Then
-                            Sheet.Filled.Remove((Row, Column))
-                        Else
-                            Sheet.Filled((Row, Column)) = value
-                        End If
-                    Next
-                Next
+                Sheet.Book?.Sync()
+                ' A single cell that was empty is either still empty (nothing to show) or added.
+                Dim WasEmpty As Boolean = FirstRow = LastRow AndAlso FirstColumn = LastColumn AndAlso Not Sheet.Filled.ContainsKey((FirstRow, FirstColumn))
+                Fill(value)
+                If WasEmpty AndAlso Not Sheet.Filled.ContainsKey((FirstRow, FirstColumn)) Then Return
+                Sheet.Book?.Show(Sheet, If(WasEmpty, Address(FirstRow, FirstColumn) & vbTab & Workbook.Escape(Convert.ToString(value)), Nothing))
             End Set
         End Property
+
+        Friend Sub Fill(ByVal value As Object)
+            For Row As Integer = FirstRow To LastRow
+                For Column As Integer = FirstColumn To LastColumn
+                    If value Is Nothing OrElse Convert.ToString(value) = "" Then
+                        Sheet.Filled.Remove((Row, Column))
+                    Else
+                        Sheet.Filled((Row, Column)) = value
+                    End If
+                Next
+            Next
+        End Sub
 
         Public Property Formula As Object
             Get
@@ -365,7 +458,8 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     ''' <summary>
-    ''' A data-validation rule; it is kept but not enforced, as no one types into the cells here.
+    ''' A data-validation rule; it is kept but not enforced: what the user types into the workbook's
+    ''' file is read back as it is.
     ''' </summary>
     Public Class Validation
         Public Property Type As XlDVType

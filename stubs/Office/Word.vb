@@ -3,21 +3,38 @@
 ' goes in at the insertion point, and Find.Execute replaces text in the document and its table
 ' cells. ExportAsFixedFormat writes the document as plain UTF-8 text, a line per paragraph and a
 ' line per table row with the cells split by tabs; Open reads such a text file. Formatting (fonts,
-' borders, widths) is kept on its objects but not written. There is no window: Visible only
-' records the setting, and Application.Instances lists the running applications.
+' borders, widths) is kept on its objects but not written. The window of a visible Word is a file
+' per document in that text (see ShownFiles), kept up to date as the document changes;
+' Application.Instances lists the running applications.
 Namespace Microsoft.Office.Interop.Word
 
     <ProgId("Word.Application")>
     Public Class Application
         Public Shared ReadOnly Instances As New List(Of Application)
 
-        Public Property Visible As Boolean
+        Private Shown As Boolean
         Public ReadOnly Property Version As String = "16.0"
         Public ReadOnly Property Documents As New Documents
 
         Public Sub New()
+            Documents.App = Me
             Instances.Add(Me)
         End Sub
+
+        ''' <summary>
+        ''' Made visible, the application shows each of its documents in its file.
+        ''' </summary>
+        Public Property Visible As Boolean
+            Get
+                Return Shown
+            End Get
+            Set(ByVal value As Boolean)
+                Shown = value
+                For Each Doc As Document In Documents.List.ToArray
+                    Doc.Show()
+                Next
+            End Set
+        End Property
 
         Public ReadOnly Property ActiveDocument As Document
             Get
@@ -52,17 +69,20 @@ Namespace Microsoft.Office.Interop.Word
         Implements IEnumerable
 
         Friend ReadOnly List As New List(Of Document)
+        Friend App As Application
 
         Public Function Add() As Document
             Dim Doc As New Document(Me)
             List.Add(Doc)
+            Doc.Show()
             Return Doc
         End Function
 
         Public Function Open(ByVal FileName As Object) As Document
-            Dim Doc As Document = Add()
-            Doc.FullName = Path.GetFullPath(CStr(FileName))
+            Dim Doc As New Document(Me) With {.FullName = Path.GetFullPath(CStr(FileName))}
             Doc.Content.Append(File.ReadAllText(Doc.FullName, Encoding.UTF8).Replace(vbCrLf, vbCr).Replace(vbLf, vbCr))
+            List.Add(Doc)
+            Doc.Show()
             Return Doc
         End Function
 
@@ -89,10 +109,21 @@ Namespace Microsoft.Office.Interop.Word
         Public ReadOnly Property Tables As New Tables
         Public ReadOnly Property Selection As Selection
         Public Property FullName As String = ""
+        Private ShownFile As String
 
         Friend Sub New(ByVal Owner As Documents)
             Me.Owner = Owner
             Selection = New Selection(Me)
+        End Sub
+
+        ''' <summary>
+        ''' While the application is visible, writes the document to its file as
+        ''' ExportAsFixedFormat does.
+        ''' </summary>
+        Friend Sub Show()
+            If Not Owner.App.Visible OrElse Not Owner.List.Contains(Me) Then Return
+            If ShownFile Is Nothing Then ShownFile = ShownFiles.Claim(If(FullName = "", "Document", Path.GetFileName(FullName) & " - "))
+            ExportAsFixedFormat(ShownFile, WdExportFormat.wdExportFormatPDF)
         End Sub
 
         ''' <summary>
@@ -144,6 +175,7 @@ Namespace Microsoft.Office.Interop.Word
                 Table.Anchor += Text.Length
             Next
             Position += Text.Length
+            Doc.Show()
         End Sub
 
         Public Sub TypeParagraph()
@@ -199,7 +231,7 @@ Namespace Microsoft.Office.Interop.Word
     ''' The whole document, a table cell, or (from the selection) the insertion point.
     ''' </summary>
     Public Class Range
-        Private ReadOnly Doc As Document
+        Friend ReadOnly Doc As Document
         Private ReadOnly CellTable As Table
         Friend ReadOnly Start, Column As Integer
         Public ReadOnly Property Font As New Font
@@ -223,6 +255,7 @@ Namespace Microsoft.Office.Interop.Word
                     Doc.Content.Clear.Append(value)
                     Doc.Tables.List.Clear()
                 End If
+                Doc?.Show()
             End Set
         End Property
 
@@ -277,7 +310,8 @@ Namespace Microsoft.Office.Interop.Word
         ''' </summary>
         Public Function Execute(Optional ByVal FindText As Object = Nothing, Optional ByVal MatchCase As Object = Nothing, Optional ByVal MatchWholeWord As Object = Nothing, Optional ByVal MatchWildcards As Object = Nothing, Optional ByVal MatchSoundsLike As Object = Nothing, Optional ByVal MatchAllWordForms As Object = Nothing, Optional ByVal Forward As Object = Nothing, Optional ByVal Wrap As Object = Nothing, Optional ByVal Format As Object = Nothing, Optional ByVal ReplaceWith As Object = Nothing, Optional ByVal Replace As Object = Nothing) As Boolean
             Dim ReplaceMode As Integer = If(Given(Replace), CInt(Replace), 0)
-            Return Target.Replace(CStr(FindText), Convert.ToString(If(Given(ReplaceWith), ReplaceWith, "")), Given(MatchCase) AndAlso CBool(MatchCase), ReplaceMode <> 1, ReplaceMode = 0)
+            Execute = Target.Replace(CStr(FindText), Convert.ToString(If(Given(ReplaceWith), ReplaceWith, "")), Given(MatchCase) AndAlso CBool(MatchCase), ReplaceMode <> 1, ReplaceMode = 0)
+            Target.Doc?.Show()
         End Function
 
         Private Shared Function Given(ByVal Argument As Object) As Boolean
@@ -289,8 +323,9 @@ Namespace Microsoft.Office.Interop.Word
         Friend ReadOnly List As New List(Of Table)
 
         Public Function Add(ByVal Range As Range, ByVal NumRows As Integer, ByVal NumColumns As Integer, Optional ByVal DefaultTableBehavior As WdDefaultTableBehavior = WdDefaultTableBehavior.wdWord9TableBehavior, Optional ByVal AutoFitBehavior As WdAutoFitBehavior = WdAutoFitBehavior.wdAutoFitFixed) As Table
-            Dim NewTable As New Table(Range.Start, NumRows, NumColumns)
+            Dim NewTable As New Table(Range.Start, NumRows, NumColumns) With {.Doc = Range.Doc}
             List.Add(NewTable)
+            Range.Doc?.Show()
             Return NewTable
         End Function
 
@@ -309,6 +344,7 @@ Namespace Microsoft.Office.Interop.Word
 
     Public Class Table
         Friend Anchor As Integer
+        Friend Doc As Document
         Friend ReadOnly Cells As New List(Of String())
         Public ReadOnly Property Rows As Rows
         Public ReadOnly Property Columns As Columns
@@ -323,7 +359,7 @@ Namespace Microsoft.Office.Interop.Word
         End Sub
 
         Public Function Cell(ByVal Row As Integer, ByVal Column As Integer) As Cell
-            Return New Cell(New Range(Nothing, Me, Row - 1, Column - 1))
+            Return New Cell(New Range(Doc, Me, Row - 1, Column - 1))
         End Function
     End Class
 
@@ -345,6 +381,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Function Add() As Row
             Owner.Cells.Add(Enumerable.Repeat("", Owner.Columns.Count).ToArray)
+            Owner.Doc?.Show()
             Return Item(Count)
         End Function
 
@@ -372,6 +409,7 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Sub Delete()
             Owner.Cells.Remove(RowCells)
+            Owner.Doc?.Show()
         End Sub
     End Class
 
