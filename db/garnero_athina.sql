@@ -365,7 +365,7 @@ CREATE TABLE `tblGPApp_CenterParams_HelpVideos` (
   `FirstTimesExamTestHelpVideoCount` INT DEFAULT 0
 );
 
--- Guess: the custom-GUI settings that CenterControlPanelForm.vb:85 holds as tblGPApp_CustomGUI (never loaded) and Security.vb:73-260 reads from GPApp_Params; as a one-row tblGPApp_ table Security.7.vb:375 loads it.
+-- Guess: the custom-GUI settings that CenterControlPanelForm.8.vb:44 loads (its FTP folders and the masks of the centre's image names) and Security.vb:73-260 reads from GPApp_Params; as a one-row tblGPApp_ table Security.7.vb:375 loads it.
 CREATE TABLE `tblGPApp_CustomGUI` (
   `ID` INT AUTO_INCREMENT PRIMARY KEY,
   `customGUIFTPHost` VARCHAR(255),
@@ -377,7 +377,9 @@ CREATE TABLE `tblGPApp_CustomGUI` (
   `customGUIHTTPHost` VARCHAR(255),
   `customGUIHTTPUrlEncoding` INT DEFAULT 0,
   `customGUIDSBgkImageMaskFileName` VARCHAR(255),
-  `customGUIDSProductImagesMaskFileName` VARCHAR(255)
+  `customGUIDSProductImagesMaskFileName` VARCHAR(255),
+  `customGUIPLBgkImageMaskFileName` VARCHAR(255),
+  `customGUIPLInsideImageMaskFileName` VARCHAR(255)
 );
 
 -- Example name: Security.7.vb:375 loads every one-row garnero_athina table named tblGPApp_* (but not tblGPApp_CenterParams*) into GPApp_Params; column names must not repeat across those tables.

@@ -60,7 +60,20 @@ UPDATE `garnero_applications`.`tblGMApp_SalesParams` SET `SalesEmailUsername` = 
 INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (100, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
 INSERT INTO `garnero_sales`.`tblClientsPaymentsOptions` (`cboClientID`, `CreditStrategyOnOrderPlacement`, `CreditDaysOnOrderPlacement`, `CreditSum`, `NoInvoiceClient`, `FPA`, `CreditStrategyOnOrderPayment`, `CreditDaysOnOrderPayment`) VALUES
   (100, 1, 0, 0, 0, 24, 0, 0);
-INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`, `RealID`) VALUES (1, 'Ενότητα Α', 1, 1001), (2, 'Ενότητα Β', 2, 1002), (3, 'Ενότητα Γ', 3, 1003);
+-- The credit strategies that the users manager's order-system settings (selleZo OrderSystemSetForm) offer, as
+-- OrdersTools.GetWhatToDoAfterOrderPlacementText and ...DeclaredPaymentText apply them; centre 100 is not
+-- yet bound to the beacon (Status 0).
+INSERT INTO `garnero_sales`.`tblOrderPlacementStrategies` (`Strategy`, `StrategyExplanation`) VALUES
+  (0, 'Μόνο με πιστωτικό υπόλοιπο'), (1, 'Αναμονή πληρωμής'), (2, 'Δημιουργία χωρίς ενεργοποίηση μέχρι την πληρωμή'),
+  (3, 'Προσωρινή ενεργοποίηση για τις μέρες πίστωσης'), (4, 'Άμεση ενεργοποίηση');
+INSERT INTO `garnero_sales`.`tblOrderPaymentStrategies` (`Strategy`, `StrategyExplanation`) VALUES
+  (0, 'Αναμονή επιβεβαίωσης πληρωμής'), (1, 'Δημιουργία χωρίς ενεργοποίηση μέχρι την επιβεβαίωση'),
+  (2, 'Προσωρινή ενεργοποίηση για τις μέρες πίστωσης'), (3, 'Άμεση ενεργοποίηση');
+INSERT INTO `garnero_athina`.`tblClients_NeedBeacon` (`cboCenterCode`, `Status`) VALUES (100, 0);
+-- The units keep their RealID as ID: StudentsOrderForm lists them by ID (EnotitaID), writes those IDs in the
+-- order's EnotitesIncluded/EnotitesSelected, and the order's execution gives the student those units, which the
+-- student manager names by tblSMEnotites.
+INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`, `RealID`) VALUES (1001, 'Ενότητα Α', 1, 1001), (1002, 'Ενότητα Β', 2, 1002), (1003, 'Ενότητα Γ', 3, 1003);
 INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductPlatform`, `IsProductVisible`) VALUES (100, 'Αγγλικά B2', 'Home', 1);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (100, 'Ετήσια συνδρομή', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (100, 100, 1);
@@ -85,9 +98,14 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- with hours and no session; 9003 whose hours the hours check recalculates (a Global Monitor session of
 -- 1.5 hours by its lessons, an old one of 1 hour, an old one without lessons); 9004 a home student whose
 -- prepaid order (product 3, which returns the hours left) expired; 9005 left logged in.
-INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `MaxHoursLimit`, `TotalHoursCalc`, `ID6`) VALUES
-  (9001, 1, 'maint_over', 200, 600, 10, 0, ''), (9002, 2, 'maint_novisits', 200, 5, 10, 5, ''), (9003, 3, 'maint_hours', 200, 9, 50, 9, ''),
-  (9004, 4, 'maint_home', 200, 1.5, 10, 1.5, ''), (9005, 5, 'maint_left', 200, 1, 10, 1, '');
+-- Their fields as SingleUserTools.CreateUser writes them (the signed fields are left for the mass re-sign), with
+-- the first and last day of their sessions (StartDate, EndDate) as the platform keeps them.
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `MaxHoursLimit`, `TotalHoursCalc`, `ID6`, `Password`, `Name`, `SurName`, `Phones`, `MaxHours`, `ExpireDate`, `StartDate`, `EndDate`, `StudentType`, `DisableReason`, `StudentMessage`, `SpecialCategory`, `OtherInfo`, `FirstSyncDate`) VALUES
+  (9001, 1, 'maint_over', 200, 600, 10, 0, '', 'pass9001', 'Άννα', 'Υπερωρίδου', '', 10, '31/12/2020', '01/01/2011', '01/01/2020', 1, '', '', '', '', '2011-01-01 09:00'),
+  (9002, 2, 'maint_novisits', 200, 5, 10, 5, '', 'pass9002', 'Βασίλης', 'Απών', '', 10, '31/12/2020', '31/12/2099', '1/1/1900', 1, '', '', '', '', '2019-12-01 09:00'),
+  (9003, 3, 'maint_hours', 200, 9, 50, 9, '', 'pass9003', 'Γιάννης', 'Ωρολόγος', '', 50, '31/12/2020', '01/02/2020', '03/02/2020', 1, '', '', '', '', '2020-01-15 09:00'),
+  (9004, 4, 'maint_home', 200, 1.5, 10, 1.5, '', 'pass9004', 'Δήμητρα', 'Σπιτάκη', '', 10, '31/01/2020', '05/01/2020', '05/01/2020', 1, '', '', '', '', '2020-01-01 00:00'),
+  (9005, 5, 'maint_left', 200, 1, 10, 1, '', 'pass9005', 'Ελένη', 'Συνδεδεμένη', '', 10, '31/12/2020', '01/03/2020', '01/03/2020', 1, '', '', '', '', '2020-02-15 09:00');
 INSERT INTO `garnero_athina`.`tblVisits` (`ID`, `cboStudentRealID`, `cboStudentID`, `cboKodikosKentrou`, `VisitStart`, `VisitEnd`, `TotalHours`, `TotalSeconds`, `eduObjects`, `SuccessfullExit`) VALUES
   (901, 9001, 1, 200, '2011-01-01 10:00', '2020-01-01 01:00', 25, 100, 0, -1), (902, 9001, 1, 200, '2020-01-01 10:00', '2020-01-01 11:00', 1, 3600, 2, -1),
   (903, 9003, 3, 200, '2020-02-01 10:00', '2020-02-01 12:00', 2, 7200, 0, 0), (904, 9003, 3, 200, '2020-02-02 10:00', '2020-02-02 11:00', 1, 3600, 1, -1),
@@ -95,11 +113,11 @@ INSERT INTO `garnero_athina`.`tblVisits` (`ID`, `cboStudentRealID`, `cboStudentI
   (907, 9005, 5, 200, '2020-03-01 09:00', '2020-03-01 10:00', 1, 3600, 0, 0);
 INSERT INTO `garnero_athina`.`tblSMSubCategories` (`ID`, `SubCategoryName`) VALUES (1, 'Υποκατηγορία Α');
 -- A lesson of no unit or subcategory, dated before the Global Monitor, with negative seconds; one of zero
--- seconds from yesterday; the lessons of the hours check's sessions (unit 1001 is the student manager's, below).
+-- seconds from yesterday; the lessons of the hours check's sessions (units 1001 and 1002 are the student manager's, below).
 INSERT INTO `garnero_athina`.`tblLessons` (`cboVisitID`, `cboKodikosKentrou`, `cboEnotitaID`, `cboSubCategoryID`, `StartDateTime`, `EndDateTime`, `TotalSeconds`) VALUES
   (901, 200, 999, 999, '2011-01-01 10:00', '2011-01-01 10:10', -5),
   (902, 200, 1001, 1, DATE_SUB(NOW(), INTERVAL 1 DAY), DATE_SUB(NOW(), INTERVAL 1 DAY), 0),
-  (903, 200, 1001, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1001, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
+  (903, 200, 1001, 1, '2020-02-01 10:00', '2020-02-01 11:00', 3600), (903, 200, 1002, 1, '2020-02-01 11:00', '2020-02-01 11:30', 1800),
   (904, 200, 1001, 1, '2020-02-02 10:00', '2020-02-02 11:00', 3600);
 INSERT INTO `garnero_athina`.`tblConcurrentUserNames` (`UserName`, `LastActivityDateTime`) VALUES ('maint_left', '2020-03-01 10:00');
 -- A grade row of a student who no longer exists, and one of student 9001.
@@ -108,9 +126,10 @@ INSERT INTO `garnero_athina`.`tblGM_SpecialQueries` (`ID`, `Title`, `Description
   (1, 'Μαθητές κέντρου', 'Οι μαθητές ενός κέντρου', 'SELECT `UserName` FROM `tblUsers` WHERE `cboKodikosKentrou` = 100', 'Μαθητές');
 INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `ReturnHoursLeftAfterExpire`, `PrepaidProduct`, `IsVisible`) VALUES (3, 'Μαθητής Home με επιστροφή ωρών', 1, 1, 0);
 INSERT INTO `garnero_sales`.`tblClientsStudentPrepaidPackets` (`ID`, `HoursLeft`, `cboStudentProductsID`, `cboClientID`) VALUES (900, 50, 3, 200);
-INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderActivatedDT`, `cboOrderTypesID`, `OrderExecuted`) VALUES (900, 200, '2020-01-01 00:00', 3, 1);
-INSERT INTO `garnero_sales`.`tblOrdersStudents` (`ID`, `cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `cboClientsStudentPrepaidPacketsID`, `sUsername`) VALUES
-  (900, 900, 3, 9004, 10, 30, 900, 'maint_home');
+INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderActivatedDT`, `OrderPlacedDT`, `cboOrderTypesID`, `OrderExecuted`) VALUES (900, 200, '2020-01-01 00:00', '2020-01-01 00:00', 3, 1);
+-- As the order forms write it and its execution completes it (product 3 names no extra-options table).
+INSERT INTO `garnero_sales`.`tblOrdersStudents` (`ID`, `cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `cboClientsStudentPrepaidPacketsID`, `sUsername`, `sName`, `sSurName`, `sPhones`, `sPassword`, `sStudentMessage`, `sOtherInfo`, `sSpecialCategory`, `OrderType`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `ExtraOptionsDataTable`, `SecondsBought`, `ActiveOrder`, `IsOrderWaiting`, `ExpireDTOfAccount`) VALUES
+  (900, 900, 3, 9004, 10, 30, 900, 'maint_home', 'Δήμητρα', 'Σπιτάκη', '', 'pass9004', '', '', '', 1, 1, '', '', '', 36000, 1, 0, '2020-01-31 00:00');
 
 -- The student manager (018_SMTools): the kinds of student account (StudentType: 1 a home student, 2 a school
 -- student) and the units a student is given, under the IDs that the orders' products name (cboEnotitaRealID).
@@ -119,6 +138,22 @@ INSERT INTO `garnero_athina`.`tblSMEnotites` (`ID`, `Name`) VALUES (1001, 'Εν�
 -- The units of product 100 (as its order rows list them), which the student editor's product-code choice matches.
 INSERT INTO `garnero_athina`.`tblProductsGeneralSetupParams` (`cboAvailableProductsID`, `ParamName`, `ParamValue`) VALUES
   (100, 'ProductEnotitesCount', '3'), (100, 'ProductEnotites1', '1001'), (100, 'ProductEnotites2', '1002'), (100, 'ProductEnotites3', '1003');
+
+-- The education-plan calculator (014 EduPlansCalc): the units it names in the lesson database, each with a
+-- lesson of the first certification (ECDL) for beginners (VideoTime in ms), and Word and Excel with an
+-- exercise of it too. For a beginner: Word 1.5 h + 0.5 h x 2.5 → 3 hours, Excel 2 + 1 x 2.5 → 5,
+-- PowerPoint 2, Access 3, Internet 1, Windows 1, Outlook 2; 17 in all.
+INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`) VALUES
+  (806, 'Word', 1), (820, 'Excel', 2), (821, 'PowerPoint', 3), (822, 'Access', 4), (823, 'Internet', 5), (854, 'Windows', 6), (825, 'Outlook', 7);
+INSERT INTO `mylesson_ldb`.`tblLessons` (`ID`, `cboEnotitaID`, `VideoTime`) VALUES
+  (806, 806, 5400000), (820, 820, 7200000), (821, 821, 3600000), (822, 822, 9000000), (823, 823, 1800000), (854, 854, 2700000), (825, 825, 4500000);
+INSERT INTO `mylesson_ldb`.`tblLessonsCerts` (`cboLessonID`, `cboCertID`) SELECT `ID`, 1 FROM `mylesson_ldb`.`tblLessons` WHERE `cboEnotitaID` IN (806, 820, 821, 822, 823, 854, 825);
+INSERT INTO `mylesson_ldb`.`tblLessonsStudentLevels` (`cboLessonID`, `cboStudentLevelID`) SELECT `ID`, 1 FROM `mylesson_ldb`.`tblLessons` WHERE `cboEnotitaID` IN (806, 820, 821, 822, 823, 854, 825);
+INSERT INTO `mylesson_ldb`.`tblSubCategories` (`ID`, `Enotita`) VALUES (806, 806), (820, 820);
+INSERT INTO `mylesson_ldb`.`tblTests` (`ID`, `cboSubCategoryID`) VALUES (806, 806), (820, 820);
+INSERT INTO `mylesson_ldb`.`tblQuestions` (`ID`, `customID`, `cboTestID`, `VideoTime`, `ViewOrder`) VALUES (806, 806, 806, 1800000, 1), (820, 820, 820, 3600000, 1);
+INSERT INTO `mylesson_ldb`.`tblQuestionsCerts` (`cboqCustomID`, `cboCertID`) VALUES (806, 1), (820, 1);
+INSERT INTO `mylesson_ldb`.`tblQuestionsStudentLevels` (`cboqCustomID`, `cboStudentLevelID`) VALUES (806, 1), (820, 1);
 
 -- A centre administrator of the Global Manager (username centreadmin, password centreadmin) who runs
 -- centre 100: the orders, student and code managers and the centre's control panel, and the beacon
@@ -133,15 +168,33 @@ INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `AccessToAl
   (1400, 0, 1, 1, 1, 0, 1, 1, 0, 0, 0, 0, 0, 0, 1, 0, 0, 0);
 INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
 INSERT INTO `garnero_applications`.`tblGMUser_CenterCodesSelect` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
+-- The centre's students (tblGMUser_CenterStudentsSelect, Selection 1) and the managers' buttons of a centre
+-- administrator: the centre's codes, renewals and reports; its students edited in the client editor
+-- (EditStudentType 2), as ordered, not created or mass-edited here.
+INSERT INTO `garnero_applications`.`tblGMUser_CenterStudentsSelect` (`cboUsersID`, `cboCenterCode`, `Selection`) VALUES (1400, 100, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_CM_Params` (`cboUsersID`, `CodeEditVisible`, `CodeEditRestrictedVisible`, `IDKentrouSelectVisible`, `AvailableProductsVisible`, `ProductCodePartVisible`, `CodesToExpireVisible`, `MassCodesEditVisible`, `CreateCodesVisible`, `CodesStatsVisible`, `CodesDeleteVisible`, `LastCodesCreatedVisible`, `RenewSubscriptionCodesVisible`, `ProductCodeSessionsVisible`, `ShowAllSubscriptionCodesVisible`, `CodeSessionReportVisible`, `CodesDisconnectVisible`) VALUES
+  (1400, 0, 1, 0, 0, 1, 1, 0, 0, 1, 0, 1, 1, 1, 1, 1, 1);
+INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`, `StudentInstructionsNewMethodEnabledByUser`, `StudentInstructionDefaultSaveFolder`, `StudentInstructionsDefaultOpenPDF`, `SessionReportShowSearchTools`, `SessionReportShowExtraSessionInfo`, `EditStudentType`, `StudentsOfCenterVisible`, `UsernameSearchVisible`, `AllStudentsVisible`, `AbsentStudentsVisible`, `ActiveStudentsVisible`, `OnlineStudentsVisible`, `FrozenUsersVisible`, `CreateStudentVisible`, `EditStudentVisible`, `SimpleStudentReportVisible`, `StudentSessionReportVisible`, `DeleteStudentVisible`, `GeneralStudentReportVisible`, `ExportToExcelVisible`, `MassUserProductionVisible`, `CustomMassUserProductionVisible`, `MassUserEditVisible`, `CleanupGradesVisible`, `StudentInstrutionsPDFVisible`, `MassStudentSignVisible`, `CorrectTasksVisible`, `GradesBookVisible`, `TeacherAssignVisible`, `StudentsLastCreatedVisible`, `UserExtendAccountVisible`, `UserModifyAccountVisible`, `UserDisconnectVisible`, `UserFreezeVisible`, `UserUnfreezeVisible`, `StudentInstrutionsNewMethodEnabled`) VALUES
+  (1400, 0, '', 0, 1, 0, 2, 0, 1, 1, 1, 1, 1, 1, 0, 1, 1, 1, 1, 1, 1, 0, 0, 0, 0, 1, 0, 1, 1, 0, 1, 1, 0, 1, 1, 1, 0);
+INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1400, 1, 1, 1, 1);
 INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`, `PaidInTotalDT`, `OrderExecuted`) VALUES
   (1400, 100, 3, NOW() - INTERVAL 2 DAY, 1, 100, 24, 1, NULL, 0), (1401, 100, 3, NOW() - INTERVAL 1 DAY, 1, 50, 24, 1, NULL, 0),
   (1402, 100, 2, NOW() - INTERVAL 1 DAY, 1, 30, 24, 1, NULL, 0), (1403, 100, 1, NOW() - INTERVAL 3 HOUR, 1, 20, 24, 1, NOW() - INTERVAL 1 HOUR, 1),
   (1404, 100, 1, NOW() - INTERVAL 1 YEAR, 1, 20, 24, 4, NOW() - INTERVAL 1 YEAR, 1), (1405, 100, 1, NOW() - INTERVAL 1 YEAR, 1, 50, 24, 5, NOW() - INTERVAL 1 YEAR, 1);
+-- The executed orders were activated when they were paid.
+UPDATE `garnero_sales`.`tblOrders` SET `OrderActivatedDT` = `PaidInTotalDT` WHERE `ID` IN (1403, 1404, 1405);
 INSERT INTO `garnero_sales`.`tblOrdersClientCredit` (`cboOrdersID`, `CreditToAdd`) VALUES (1400, 100), (1401, 50), (1402, 30), (1403, 20);
-INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `Password`, `Name`, `SurName`, `TotalHours`, `MaxHours`, `ExpireDate`, `cboKodikosKentrou`, `HomeStudent`, `StudentType`) VALUES
-  (1400, 1400, 'papadopoulosg', 'pass1400', 'Γιώργος', 'Παπαδόπουλος', 5, 20, DATE_FORMAT(NOW() - INTERVAL 2 DAY, '%d/%m/%Y'), 100, 1, 1);
-INSERT INTO `garnero_sales`.`tblOrdersStudents` (`cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `sUsername`, `sSurName`, `sName`, `OrderType`, `ActiveOrder`, `cboStudentProductsEducationsID`, `cboStudentProductsEducationsVersionsID`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `cboAvailableProductsID`, `ExpireDTOfAccount`) VALUES
-  (1404, 1, 1400, 20, 365, 'papadopoulosg', 'Παπαδόπουλος', 'Γιώργος', 1, 1, 1, 1, 1, '1001,1002,1003', '1001,1002,1003', 100, NOW() - INTERVAL 2 DAY);
+-- The student as order 1404's execution made him (SingleUserTools.CreateUser): his units, and in OtherInfo the
+-- code that the execution created for him (1401, of no subscription); the order row as StudentsOrderForm
+-- wrote it (product 1 names no extra-options table), completed by the execution.
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `Password`, `Name`, `SurName`, `Phones`, `TotalHours`, `MaxHours`, `MaxHoursLimit`, `ExpireDate`, `StartDate`, `EndDate`, `cboKodikosKentrou`, `HomeStudent`, `StudentType`, `DisableReason`, `StudentMessage`, `SpecialCategory`, `OtherInfo`, `FirstSyncDate`) VALUES
+  (1400, 1400, 'papadopoulosg', 'pass1400', 'Γιώργος', 'Παπαδόπουλος', '', 5, 20, 20, DATE_FORMAT(NOW() - INTERVAL 2 DAY, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 1 YEAR, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 10 DAY, '%d/%m/%Y'), 100, 1, 1, '', '', '', 'K100AA-140100-HOMEST', NOW() - INTERVAL 1 YEAR);
+INSERT INTO `garnero_athina`.`tblEnotitesUsers` (`cboUserID`, `cboUserRealID`, `cboKodikosKentrou`, `cboEnotitaID`, `Visible`, `Accessible`, `WebAccessible`, `HomeAccessible`) VALUES
+  (1400, 1400, 100, 1001, -1, -1, -1, -1), (1400, 1400, 100, 1002, -1, -1, -1, -1), (1400, 1400, 100, 1003, -1, -1, -1, -1);
+INSERT INTO `garnero_athina`.`tblProductCodesGlobal` (`ID`, `ProductCode`, `cboAvailableProductsID`, `cboKentroID`, `CreationDate`, `ExpireDate`, `KBToDownloadAllowed`, `HoursLimit`) VALUES
+  (1401, 'K100AA-140100-HOMEST', 100, 100, CURDATE() - INTERVAL 1 YEAR, CURDATE() - INTERVAL 2 DAY, 1, -1);
+INSERT INTO `garnero_sales`.`tblOrdersStudents` (`cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `sUsername`, `sSurName`, `sName`, `sPhones`, `sPassword`, `sStudentMessage`, `sOtherInfo`, `sSpecialCategory`, `OrderType`, `ActiveOrder`, `cboStudentProductsEducationsID`, `cboStudentProductsEducationsVersionsID`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `cboAvailableProductsID`, `ExtraOptionsDataTable`, `cboProductCodesGlobalID`, `SecondsBought`, `IsOrderWaiting`, `ExpireDTOfAccount`) VALUES
+  (1404, 1, 1400, 20, 365, 'papadopoulosg', 'Παπαδόπουλος', 'Γιώργος', '', 'pass1400', '', '', '', 1, 1, 1, 1, 1, '1001,1002,1003', '1001,1002,1003', 100, '', 1401, 72000, 0, NOW() - INTERVAL 2 DAY);
 INSERT INTO `garnero_athina`.`tblProductCodesGlobal` (`ID`, `ProductCode`, `cboAvailableProductsID`, `cboKentroID`, `CreationDate`, `ExpireDate`, `HoursLimit`) VALUES
   (1400, 'K100AA-140000-SUBSCR', 100, 100, CURDATE() - INTERVAL 355 DAY, CURDATE() + INTERVAL 10 DAY, -1);
 INSERT INTO `garnero_athina`.`tblProductCodesSubscriptions` (`cboAvailableSubscriptionsID`, `cboProductCodesGlobalID`) VALUES (100, 1400);
@@ -156,6 +209,20 @@ INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `CCPVisible
 INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1500, 1, 1, 1, 1);
 INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`) VALUES (1500);
 INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1500, 1500);
+-- Centre 1500's order-system settings (ordering not switched on: no orders rights, no beacon yet).
+INSERT INTO `garnero_applications`.`tblGMUser_CM_Params` (`cboUsersID`) VALUES (1500);
+INSERT INTO `garnero_sales`.`tblClientsPaymentsOptions` (`cboClientID`, `CreditStrategyOnOrderPlacement`, `CreditDaysOnOrderPlacement`, `CreditSum`, `NoInvoiceClient`, `FPA`, `CreditStrategyOnOrderPayment`, `CreditDaysOnOrderPayment`) VALUES
+  (1500, 1, 0, 0, 0, 24, 0, 0);
+INSERT INTO `garnero_athina`.`tblClients_NeedBeacon` (`cboCenterCode`, `Status`) VALUES (1500, 0);
+-- The custom-GUI service: the platform's settings of it (one tblGPApp_ row: the FTP and HTTP folders on
+-- this machine and the masks of the centre's image names) and centre 1500's, paid for a year (the
+-- order's execution, OrdersTools) with the launcher's colours that the panel saves ("R; G; B", and the
+-- title colours as Win32 values).
+INSERT INTO `garnero_athina`.`tblGPApp_CustomGUI` (`customGUIFTPHost`, `customGUIFTPUsername`, `customGUIFTPPassword`, `customGUIFTPEncoding`, `customGUIOnlineFolder`, `customGUIDSOnlineFolder`, `customGUIHTTPHost`, `customGUIHTTPUrlEncoding`, `customGUIDSBgkImageMaskFileName`, `customGUIDSProductImagesMaskFileName`, `customGUIPLBgkImageMaskFileName`, `customGUIPLInsideImageMaskFileName`) VALUES
+  ('ftp://127.0.0.1', 'anonymous', '', '1253', '/customGUI', '/customGUI/DS', 'http://127.0.0.1', 1253, 'DSBackground_<kID>.png', 'DSProduct_<kID>_<prID>.png', 'PLBackground_<kID>.png', 'PLInside_<kID>.jpg');
+INSERT INTO `garnero_athina`.`tblGPApp_CenterParams_General` (`cboKodikosKentrouID`, `customGUIEnabled`, `customGUIEnabledUntilDT`) VALUES (1500, 1, NOW() + INTERVAL 1 YEAR);
+INSERT INTO `garnero_athina`.`tblGPApp_CenterParams_CustomGUI` (`cboKodikosKentrouID`, `plBackColor`, `plTransparencyKeyColor`, `plHighlightForeColor`, `plHighlightTransparencyPercentage`, `plHighlightTransparencyColor`, `plInsideTitlesColorNormal`, `plInsideTitlesColorAlert`) VALUES
+  (1500, '31; 78; 121', '255; 0; 255', '255; 255; 255', 30, '0; 0; 0', '7949855', '255');
 
 -- The product codes' jobs of the Global Manager (GlobalProductCodesManager, AvailableProductsManager, StatisticsCenter,
 -- RecordingForm): a centre (1600, the same title as 100), a second product (1600) that the yearly subscription 1600 offers beside
@@ -165,6 +232,7 @@ INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `Produ
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (1600, 'Ετήσια συνδρομή School', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (1600, 100, 1), (1600, 1600, 2);
 INSERT INTO `garnero_athina`.`tblPCsRecorded` (`ID`, `PCName`) VALUES (1600, 'PC-1600');
-INSERT INTO `garnero_athina`.`tblUsers` (`ID`, `UserName`, `cboKodikosKentrou`, `ID6`) VALUES (1600, 'student1600', 1600, '');
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `cboKodikosKentrou`, `ID6`, `Password`, `Name`, `SurName`, `Phones`, `MaxHours`, `MaxHoursLimit`, `ExpireDate`, `StartDate`, `EndDate`, `StudentType`, `DisableReason`, `StudentMessage`, `SpecialCategory`, `OtherInfo`, `FirstSyncDate`) VALUES
+  (1600, 1600, 'student1600', 1600, '', 'pass1600', 'Κατερίνα', 'Σχολική', '', 20, 20, DATE_FORMAT(NOW() + INTERVAL 1 YEAR, '%d/%m/%Y'), '31/12/2099', '1/1/1900', 2, '', '', '', '', '2024-01-01 09:00');
 INSERT INTO `garnero_sales`.`tblClientsPaymentsOptions` (`cboClientID`, `CreditStrategyOnOrderPlacement`, `CreditDaysOnOrderPlacement`, `CreditSum`, `NoInvoiceClient`, `FPA`, `CreditStrategyOnOrderPayment`, `CreditDaysOnOrderPayment`) VALUES
   (1600, 1, 0, 0, 0, 24, 0, 0);

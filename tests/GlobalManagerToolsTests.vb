@@ -72,50 +72,47 @@ Public Class GlobalManagerToolsTests
         Assert.Contains("Κέντρου Διαχειριστής(ccpadmin)", Listed)
     End Sub
 
+    ' The centre administrator's students button: all of centre 100's students (tblGMUser_CenterStudentsSelect),
+    ' the expired ones too once "hide disabled" is cleared, and no other centre's.
     <Fact>
-    Public Sub StudentManagerListsTheStudentsOfACentre()
-        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO tblUsers (UserName, cboKodikosKentrou, TotalHours, MaxHours, StartDate, ExpireDate) VALUES ('gm_student', 1502, 0, 10, '01/01/2024', '31/12/2030')", "DELETE FROM tblUsers WHERE UserName = 'gm_student'")
-        Dim Manager = ClickTool(SignIn("gmadmin", "gmadmin"), "m_StudentManager")
-        Find(Of TextBox)(Manager, "Kentro").Text = "1502"
-        Click(Manager, "StudentsOfKentro")
-        Assert.Equal({"gm_student"}, Column(Find(Of DataGridView)(Manager, "StudentsGrid"), "UserName"))
+    Public Sub StudentManagerListsTheStudentsOfTheUsersCentre()
+        Dim Manager = ClickTool(SignIn("centreadmin", "centreadmin"), "m_StudentManager")
+        Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
+        Click(Manager, "AllStudents")
+        Dim Grid = Find(Of DataGridView)(Manager, "StudentsGrid")
+        Assert.Contains("papadopoulosg", Column(Grid, "UserName"))
+        Assert.All(Column(Grid, "KentroID"), Sub(Kentro) Assert.Equal("100", Kentro))
     End Sub
 
-    ' The calculator's hours of a unit: lessons and (weighted by level) exercises of the certification
-    ' and level, whole hours plus one; a unit with neither gets one hour. The report goes to Word.
+    ' The calculator's hours of the units it names (db/seed.sql): lessons and (weighted by level)
+    ' exercises of the certification and level, whole hours plus one. The report goes to Word.
     <Fact>
     Public Sub EduPlansCalcCountsTheHoursOfEachUnitAndReportsThemInWord()
-        Add(mySQLServer.mySQLServers.mylessons_ldb,
-            "INSERT INTO tblEnotites (ID, Name, ViewOrder) VALUES (806, 'Word', 1), (820, 'Excel', 2);" &
-            "INSERT INTO tblLessons (ID, cboEnotitaID, VideoTime) VALUES (1500, 806, 5400000); INSERT INTO tblLessonsCerts (cboLessonID, cboCertID) VALUES (1500, 1);" &
-            "INSERT INTO tblLessonsStudentLevels (cboLessonID, cboStudentLevelID) VALUES (1500, 1);" &
-            "INSERT INTO tblSubCategories (ID, Enotita) VALUES (1500, 806); INSERT INTO tblTests (ID, cboSubCategoryID) VALUES (1500, 1500);" &
-            "INSERT INTO tblQuestions (ID, customID, cboTestID, VideoTime) VALUES (1500, 1500, 1500, 1800000); INSERT INTO tblQuestionsCerts (cboqCustomID, cboCertID) VALUES (1500, 1);" &
-            "INSERT INTO tblQuestionsStudentLevels (cboqCustomID, cboStudentLevelID) VALUES (1500, 1)",
-            "DELETE FROM tblEnotites WHERE ID IN (806, 820); DELETE FROM tblLessons WHERE ID = 1500; DELETE FROM tblLessonsCerts WHERE cboLessonID = 1500;" &
-            "DELETE FROM tblLessonsStudentLevels WHERE cboLessonID = 1500; DELETE FROM tblSubCategories WHERE ID = 1500; DELETE FROM tblTests WHERE ID = 1500;" &
-            "DELETE FROM tblQuestions WHERE ID = 1500; DELETE FROM tblQuestionsCerts WHERE cboqCustomID = 1500; DELETE FROM tblQuestionsStudentLevels WHERE cboqCustomID = 1500")
         Dim Calc = ClickTool(SignIn("gmadmin", "gmadmin"), "m_EduPlansCalc")
         Find(Of ComboBox)(Calc, "Cert").SelectedIndex = 0
         Click(Calc, "CalcButton")
-        ' 1.5 h of lessons, 0.5 h of exercises and 0.75 h more for the beginner: 2.75 h, so 3 hours.
+        ' 1.5 h of lessons, 0.5 h of exercises and 0.75 h more for the beginner: 2.75 h, so 3 hours;
+        ' half an hour of lessons gives 1.
         Assert.Equal("3 ώρες", Find(Of Label)(Calc, "EnotitaHours_806").Text)
-        Assert.Equal("1 ώρες", Find(Of Label)(Calc, "EnotitaHours_820").Text)
-        Assert.Equal("4 ώρες", Find(Of Label)(Calc, "MinHoursCalced").Text)
+        Assert.Equal("1 ώρες", Find(Of Label)(Calc, "EnotitaHours_823").Text)
+        Assert.Equal("17 ώρες", Find(Of Label)(Calc, "MinHoursCalced").Text)
         Find(Of TextBox)(Calc, "StudentName").Text = "Maria"
         Click(Calc, "ReportButton")
         Dim Doc = Word.Application.Instances.Last().ActiveDocument
-        Assert.Contains("Σύνολο ωρών πλάνου : 4", Doc.Range().Text)
-        Assert.Equal(2, Doc.Tables(1).Rows.Count)
+        Assert.Contains("Σύνολο ωρών πλάνου : 17", Doc.Range().Text)
+        Assert.Equal(7, Doc.Tables(1).Rows.Count)
         Assert.Equal("Word", Doc.Tables(1).Cell(1, 1).Range.Text)
         Assert.Equal("3 ώρες", Doc.Tables(1).Cell(1, 4).Range.Text)
     End Sub
 
-    ' The centre's administrator changes a setting, saves, and sees it when the panel opens again.
+    ' The centre's administrator changes a setting, saves, and sees it when the panel opens again; the
+    ' centre's custom GUI (db/seed.sql), paid up, is open with its launcher colour.
     <Fact>
     Public Sub CentreControlPanelSavesTheCentresSettingsAndLoadsThemAgain()
         Dim Menu = SignIn("ccpadmin", "ccpadmin")
         Dim Panel = ClickTool(Menu, "m_CenterControlPanel")
+        Assert.True(Find(Of Panel)(Panel, "customGUIPanel").Enabled)
+        Assert.Equal(Drawing.Color.FromArgb(31, 78, 121).ToArgb(), Find(Of Label)(Panel, "plBackColorLabel").BackColor.ToArgb())
         Dim ForceEduPlan = Find(Of CheckBox)(Panel, "ForceEduPlan")
         Assert.True(Find(Of Button)(Panel, "SaveChanges").Visible)
         Assert.False(ForceEduPlan.Checked)

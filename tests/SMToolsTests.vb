@@ -92,6 +92,17 @@ Public Class SMToolsTests
         Next
     End Sub
 
+    ' Lists a centre's students of db/seed.sql, ended accounts too, and selects those named.
+    Private Sub SelectSeededStudents(Kentro As Integer, ParamArray UserNames() As String)
+        Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
+        Find(Of TextBox)(Manager, "Kentro").Text = CStr(Kentro)
+        Click(Manager, "StudentsOfKentro")
+        Grid().ClearSelection()
+        For Each r As DataGridViewRow In Grid().Rows
+            If UserNames.Contains(CStr(r.Cells("UserName").Value)) Then r.Selected = True
+        Next
+    End Sub
+
     Private Function Opened(Of T As Form)() As T
         Return Application.OpenForms.OfType(Of T)().Last()
     End Function
@@ -514,21 +525,16 @@ Public Class SMToolsTests
         Assert.Equal(New Date(2024, 5, 1, 10, 0, 0), Assert.Single(Sessions.Rows.Cast(Of DataGridViewRow)()).Cells("Έναρξη (UTC)").Value)
     End Sub
 
-    ' J7: the usage summary of the selected students: total hours and the hours of their lessons in each
-    ' unit over all visits.
+    ' J7: the usage summary of the selected students (centre 200's maint_hours of db/seed.sql): total
+    ' hours and the hours of their lessons in each unit over all visits.
     <Fact>
     Public Sub ReportsTheUsageOfStudents()
-        Dim RealID = AddStudent("smusage")
-        For Each Visit In {({"1001", "1800"}), ({"1001", "1800"}), ({"1002", "900"})}
-            Run("INSERT INTO tblVisits (cboStudentID, cboStudentRealID, cboKodikosKentrou, VisitStart) VALUES (" & RealID & ", " & RealID & ", " & Centre & ", NOW())",
-                "INSERT INTO tblLessons (cboVisitID, cboEnotitaID, TotalSeconds) SELECT MAX(ID), " & Visit(0) & ", " & Visit(1) & " FROM tblVisits WHERE cboStudentRealID = " & RealID)
-        Next
-        SelectStudents("smusage")
+        SelectSeededStudents(200, "maint_hours")
         Click(Manager, "UserUsageReportBtn")
         Dim Text = Find(Of RichTextBox)(Opened(Of UserUsageReport)(), "ReportText").Text
-        Assert.Contains("Papa Maria (smusage)", Text)
-        Assert.Contains("Συνολικές ώρες χρήσης της πλατφόρμας : 2", Text)
-        Assert.Contains("    Ενότητα Α : 1,00" & vbLf & "    Ενότητα Β : 0,25" & vbLf, Text)
+        Assert.Contains("Ωρολόγος Γιάννης (maint_hours)", Text)
+        Assert.Contains("Συνολικές ώρες χρήσης της πλατφόρμας : " & CSng(Value("SELECT TotalHours FROM tblUsers WHERE UserName = 'maint_hours'")) & vbLf, Text)
+        Assert.Contains("    Ενότητα Α : 2,00" & vbLf & "    Ενότητα Β : 0,50" & vbLf, Text)
     End Sub
 
     ' J13: the student's finished activities that wait for marks; the one chosen opens in the grading
@@ -611,20 +617,19 @@ Public Class SMToolsTests
     End Sub
 
     ' J16: the selected students' signatures are written anew from their rows: expiry, hours, password
-    ' and the signed-out state.
+    ' and the signed-out state (centre 200's students of db/seed.sql, whose ID is not their RealID).
     <Fact>
     Public Sub ReSignsStudents()
-        Dim RealID = AddStudent("smsign")
-        AddStudent("smunsigned")
-        SelectStudents("smsign")
+        SelectSeededStudents(200, "maint_over", "maint_hours")
         Click(Manager, "MassUserSign")
-        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
-        Assert.Equal("31/12/2030", f.Enc.DecryptString(CStr(User("ID2"))))
-        Assert.Equal("40", f.Enc.DecryptString(CStr(User("ID5"))))
-        Assert.Equal(RealID & " smsign pw", f.Enc.DecryptString(CStr(User("ID4"))))
-        Assert.Equal(RealID & " " & Centre & " smsign Logged Out", f.Enc.DecryptString(CStr(User("ID6"))))
-        Assert.Equal(RealID & " smsign", f.Enc.DecryptString(CStr(User("Sign"))))
-        Assert.Equal("", CStr(Value("SELECT IFNULL(Sign, '') FROM tblUsers WHERE UserName = 'smunsigned'")))
+        Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = 9001").Rows(0)
+        Assert.Equal("31/12/2020", f.Enc.DecryptString(CStr(User("ID2"))))
+        Assert.Equal("10", f.Enc.DecryptString(CStr(User("ID5"))))
+        Assert.Equal("1 maint_over pass9001", f.Enc.DecryptString(CStr(User("ID4"))))
+        Assert.Equal("1 200 maint_over Logged Out", f.Enc.DecryptString(CStr(User("ID6"))))
+        Assert.Equal("1 maint_over", f.Enc.DecryptString(CStr(User("Sign"))))
+        Assert.Equal("3 maint_hours", f.Enc.DecryptString(CStr(Value("SELECT Sign FROM tblUsers WHERE RealID = 9003"))))
+        Assert.Equal("", CStr(Value("SELECT IFNULL(Sign, '') FROM tblUsers WHERE UserName = 'maint_novisits'")))
     End Sub
 
     ' J19: the account-type change looks up each student's last order; it is made only for the flex

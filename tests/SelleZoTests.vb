@@ -114,47 +114,44 @@ Public Class SelleZoTests
         Assert.Equal({"tblGMUser_Params: " & UserID, "tblClients_NeedBeacon: 9200"}, Shown)
     End Sub
 
-    ' OrderSystemSetForm from the manager: shows the centre's credit policy and the user's order
-    ' rights, and Apply turns on ordering and the beacon and writes the policy.
+    ' OrderSystemSetForm from the manager, on db/seed.sql's centre administrator (centreadmin, centre 100):
+    ' shows the centre's credit policy and the user's order rights (all on), and Apply writes the policy
+    ' and binds the centre to the beacon. The centre's policy and beacon are put back after.
     <Fact>
     Public Sub OrderSystemSetFormEnablesOrderingAndTheBeaconForTheUsersCentre()
-        Dim UserID = AddUser("Sotiriou", "Maria", "msotiriou")
         Dim Sales = f.Server(mySQLServer.mySQLServers.garnero_sales)
-        Sales.ExecuteSqlCommand("DELETE FROM tblOrderPlacementStrategies; DELETE FROM tblOrderPaymentStrategies; " &
-                                "INSERT INTO tblOrderPlacementStrategies (Strategy, StrategyExplanation) VALUES (1, 'Pay first'), (2, 'On credit'); " &
-                                "INSERT INTO tblOrderPaymentStrategies (Strategy, StrategyExplanation) VALUES (1, 'Pay first'), (2, 'On credit'); " &
-                                "INSERT INTO tblClientsPaymentsOptions (cboClientID, CreditStrategyOnOrderPlacement, CreditDaysOnOrderPlacement, CreditSum, NoInvoiceClient, FPA, CreditStrategyOnOrderPayment, CreditDaysOnOrderPayment) VALUES (9300, 1, 0, 50, 0, 24, 1, 0)")
-        Apps.ExecuteSqlCommand("INSERT INTO tblGMUser_Params (cboUsersID) VALUES (" & UserID & "); INSERT INTO tblGMUser_CM_Params (cboUsersID) VALUES (" & UserID & "); " &
-                               "INSERT INTO tblGMUser_SM_Params (cboUsersID) VALUES (" & UserID & "); INSERT INTO tblGMUser_CentersAdmin (cboUsersID, cboCenterCode) VALUES (" & UserID & ", 9300)")
         Dim Athina = f.Server(mySQLServer.mySQLServers.garnero_athina)
-        Athina.ExecuteSqlCommand("INSERT INTO tblClients_NeedBeacon (cboCenterCode, Status) VALUES (9300, 0)")
-
+        Dim Credit = CDec(Sales.GetDataTable("SELECT CreditSum FROM tblClientsPaymentsOptions WHERE cboClientID = 100").Rows(0)(0))
         Dim Manager = OpenManager()
-        Pick(Manager, UserID)
+        Pick(Manager, 1400)
         Dim Seen As New List(Of String)
         WhenShown(Of OrderSystemSetForm)(
             Sub(o)
                 PumpUntil(Function() Find(Of Button)(o, "ApplyButton").Enabled)
-                Assert.False(Find(Of CheckBox)(o, "OrderButtonsEnable").Checked)
+                Assert.True(Find(Of CheckBox)(o, "OrderButtonsEnable").Checked)
                 Assert.True(Find(Of CheckBox)(o, "BeaconEnable").Checked)
-                Assert.Equal(50D, Find(Of NumericUpDown)(o, "CreditSum").Value)
-                Find(Of CheckBox)(o, "OrderButtonsEnable").Checked = True
-                Find(Of ComboBox)(o, "CreditStrategyOnOrderPlacement").SelectedValue = 2
+                Assert.Equal(Credit, Find(Of NumericUpDown)(o, "CreditSum").Value)
+                Find(Of ComboBox)(o, "CreditStrategyOnOrderPlacement").SelectedValue = 3
                 Find(Of NumericUpDown)(o, "CreditDaysOnOrderPlacement").Value = 30
                 AnswerMsgBox(Seen, "OK")
                 Find(Of Button)(o, "ApplyButton").PerformClick()
                 o.Close()
             End Sub)
-        Find(Of Button)(Manager, "SetOrderSystemButton").PerformClick()
+        Try
+            Find(Of Button)(Manager, "SetOrderSystemButton").PerformClick()
 
-        Assert.Equal("Η εφαρμογή έγινε με επιτυχία.", Assert.Single(Seen))
-        Dim Rights = Apps.GetDataTable("SELECT p.ClientOrdersVisible, p.CCPVisible, p.BeaconActive, cm.RenewSubscriptionCodesVisible, sm.UserExtendAccountVisible FROM tblGMUser_Params p, tblGMUser_CM_Params cm, tblGMUser_SM_Params sm " &
-                                       "WHERE p.cboUsersID = " & UserID & " AND cm.cboUsersID = " & UserID & " AND sm.cboUsersID = " & UserID).Rows(0)
-        Assert.All(Rights.ItemArray, Sub(v) Assert.Equal(1, Convert.ToInt32(v)))
-        Dim Policy = Sales.GetDataTable("SELECT * FROM tblClientsPaymentsOptions WHERE cboClientID = 9300").Rows(0)
-        Assert.Equal({2, 30}, {CInt(Policy("CreditStrategyOnOrderPlacement")), CInt(Policy("CreditDaysOnOrderPlacement"))})
-        Dim Beacon = Athina.GetDataTable("SELECT * FROM tblClients_NeedBeacon WHERE cboCenterCode = 9300").Rows(0)
-        Assert.Equal(1, CInt(Beacon("Status")))
-        Assert.Equal(Today.AddDays(30), CDate(Beacon("StrictBeaconStartDT")).Date)
+            Assert.Equal("Η εφαρμογή έγινε με επιτυχία.", Assert.Single(Seen))
+            Dim Rights = Apps.GetDataTable("SELECT p.ClientOrdersVisible, p.CCPVisible, p.BeaconActive, cm.RenewSubscriptionCodesVisible, sm.UserExtendAccountVisible FROM tblGMUser_Params p, tblGMUser_CM_Params cm, tblGMUser_SM_Params sm " &
+                                           "WHERE p.cboUsersID = 1400 AND cm.cboUsersID = 1400 AND sm.cboUsersID = 1400").Rows(0)
+            Assert.All(Rights.ItemArray, Sub(v) Assert.Equal(1, Convert.ToInt32(v)))
+            Dim Policy = Sales.GetDataTable("SELECT * FROM tblClientsPaymentsOptions WHERE cboClientID = 100").Rows(0)
+            Assert.Equal({3, 30}, {CInt(Policy("CreditStrategyOnOrderPlacement")), CInt(Policy("CreditDaysOnOrderPlacement"))})
+            Dim Beacon = Athina.GetDataTable("SELECT * FROM tblClients_NeedBeacon WHERE cboCenterCode = 100").Rows(0)
+            Assert.Equal(1, CInt(Beacon("Status")))
+            Assert.Equal(Today.AddDays(30), CDate(Beacon("StrictBeaconStartDT")).Date)
+        Finally
+            Sales.ExecuteSqlCommand("UPDATE tblClientsPaymentsOptions SET CreditStrategyOnOrderPlacement = 1, CreditDaysOnOrderPlacement = 0 WHERE cboClientID = 100")
+            Athina.ExecuteSqlCommand("UPDATE tblClients_NeedBeacon SET Status = 0, StrictBeaconStartDT = NULL WHERE cboCenterCode = 100")
+        End Try
     End Sub
 End Class
