@@ -239,9 +239,9 @@ Public Class ProductCodesTests
     End Function
 
     ' G11 copy and delete: the copy of a product is signed and carries its signed parameters; deleting
-    ' it takes its codes and parameters with it; closing the manager brings the program's MenuForm
-    ' back. Signs of Greek text hold under the Greek culture of the program's users (Encrypt's Asc and
-    ' Chr use its ANSI code page, 1253).
+    ' it and the product in one go takes their codes and parameters with them; closing the manager
+    ' brings the program's MenuForm back. Signs of Greek text hold under the Greek culture of the
+    ' program's users (Encrypt's Asc and Chr use its ANSI code page, 1253).
     <Fact>
     Public Sub CopiesAProductWithItsParametersAndDeletesTheCopy()
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -269,12 +269,12 @@ Public Class ProductCodesTests
         Assert.True(ParamSignOk(CInt(Value("SELECT `ID` FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` = " & Copy))))
         Dim Code = NewCode(Copy, Today.AddYears(1))
 
-        SelectRows(Grid, {Copy})
-        AnswerMsgBox(Seen, "Yes", "Yes", "OK")
+        SelectRows(Grid, {Product, Copy})
+        AnswerMsgBox(Seen, "Yes", "Yes", "OK", "Yes", "OK")
         Click(Manager, "DeleteAvPr")
-        Assert.Equal(4, Seen.Count)
-        Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblAvailableProducts` WHERE `ID` = " & Copy)))
-        Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` = " & Copy)))
+        Assert.Equal(6, Seen.Count)
+        Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblAvailableProducts` WHERE `ID` IN (" & Product & ", " & Copy & ")")))
+        Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` IN (" & Product & ", " & Copy & ")")))
         Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductCodesGlobal` WHERE `ID` = " & Code.ID)))
 
         Dim Menus = Application.OpenForms.OfType(Of GlobalManager.MenuForm)().Count()
@@ -283,7 +283,8 @@ Public Class ProductCodesTests
     End Sub
 
     ' G11 create: a product made in the editor is signed, and so is the encrypted parameter made for
-    ' it; the parameter copied to another product through ProductMultiSelector is signed too.
+    ' it; the parameter copied to another product through ProductMultiSelector is signed too, once
+    ' the selector's select all, deselect all and cancel have acted.
     <Fact>
     Public Sub CreatesAProductWithAnEncryptedParameterAndCopiesIt()
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -310,13 +311,31 @@ Public Class ProductCodesTests
             AnswerMsgBox(Seen, "OK")
             Click(Editor, "SubmitCreateParam")
             SelectRows(Find(Of DataGridView)(Editor, "SetupParamsGrid"), {Editor.curSetupParamEditID})
+            ' Cancelled with every product selected, nothing is copied.
+            Dim Selected As New List(Of Integer), Cancelled As Boolean
             WhenShown(Of GlobalManager.ProductMultiSelector)(
                 Sub(s)
                     Dim List = Find(Of ListBox)(s, "ProductsList")
+                    Click(s, "SelectAllButton")
+                    Selected.Add(List.Items.Count - List.SelectedItems.Count)
+                    AddHandler s.FormClosing, Sub() Cancelled = True
+                    Click(s, "CancelButton")
+                    If Not Cancelled Then s.Close()
+                End Sub)
+            Click(Editor, "CopySetupParams")
+            Assert.True(Cancelled)
+            Assert.Equal(0L, CLng(Value("SELECT COUNT(*) FROM `tblProductsGeneralSetupParams` WHERE `cboAvailableProductsID` = " & Target)))
+            WhenShown(Of GlobalManager.ProductMultiSelector)(
+                Sub(s)
+                    Dim List = Find(Of ListBox)(s, "ProductsList")
+                    Click(s, "SelectAllButton")
+                    Click(s, "DeselectAllButton")
+                    Selected.Add(List.SelectedItems.Count)
                     List.SetSelected(List.Items.Cast(Of DataRowView)().ToList().FindIndex(Function(r) CInt(r("ID")) = Target), True)
                     Click(s, "OkButton")
                 End Sub)
             Click(Editor, "CopySetupParams")
+            Assert.Equal({0, 0}, Selected.ToArray())
 
             Assert.Equal("Γαλλικά", Value("SELECT `ProductName` FROM `tblAvailableProducts` WHERE `ID` = " & Product))
             Assert.True(sec.IsAvailableProductsRecordSignOk(Product))

@@ -117,12 +117,12 @@ Public Class AvailableProductsManager
                     ' Zero affected rows is reported as a failure even when ErrMSG is empty.
                     If deletionResult > 0 Then
                         MsgBox("Διαγράφτηκαν συνολικά " & CStr(deletionResult) & " εγγραφές απ' όλους τους εμπλεκόμενους πίνακες.", MsgBoxStyle.Information)
-                        LoadAvailableProductsToGrid()
                     Else
                         MsgBox("Δεν έγινε καμία διαγραφή : " & ErrMSG, MsgBoxStyle.Exclamation)
                     End If
                 End If
             Next
+            LoadAvailableProductsToGrid()
         End If
     End Sub
 

@@ -41,4 +41,19 @@ Public Class ProductMultiSelector
         End If
         Me.Close()
     End Sub
+
+    Private Sub SelectAllButton_Click(sender As Object, e As EventArgs) Handles SelectAllButton.Click
+        For i As Integer = 0 To Me.ProductsList.Items.Count - 1
+            Me.ProductsList.SetSelected(i, True)
+        Next
+    End Sub
+
+    Private Sub DeselectAllButton_Click(sender As Object, e As EventArgs) Handles DeselectAllButton.Click
+        Me.ProductsList.ClearSelected()
+    End Sub
+
+    Private Sub CancelButton_Click(sender As Object, e As EventArgs) Handles CancelButton.Click
+        WhereProductsSelected = False
+        Me.Close()
+    End Sub
 End Class
