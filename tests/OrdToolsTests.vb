@@ -83,12 +83,14 @@ Public Class OrdToolsTests
         Find(Of Button)(frm, Name).PerformClick()
     End Sub
 
-    ' Places the order the form shows, answering its closing message, and checks that it went through.
+    ' Places the order the form shows, answering its closing message, and checks that it went through
+    ' and that the form closed.
     Private Sub PlaceOrder(frm As Form)
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK")
         Click(frm, "OrderPlacement")
         Assert.True(CBool(CallByName(frm, "OrderPlacedOk", CallType.Get)), String.Join(" | ", Seen) & " " & OrdersTools.ErrorMessage)
+        Assert.False(frm.Visible)
     End Sub
 
     ' Credit bought (J1), paid by bank transfer (J7: sales are e-mailed) and confirmed by the sales
@@ -182,10 +184,14 @@ Public Class OrdToolsTests
         Assert.Equal(9, CInt(packet("UsersLeft")))
         Assert.Equal(180, CInt(packet("HoursLeft")))
 
-        ' The account has run out; the renewal takes the same product and units, and 20 more hours.
+        ' The account has run out; the renewal takes the same product and units, and 20 more hours. Its
+        ' data has loaded before it shows, as when it opens from the student manager, and it can be
+        ' placed as it opens.
         f.Sales.ExecuteSqlCommand("UPDATE `tblOrdersStudents` SET `ExpireDTOfAccount` = DATE_SUB(now(), INTERVAL 1 DAY) WHERE `ID` = " & student("ID"))
         athina.ExecuteSqlCommand("UPDATE `tblUsers` SET `TotalHours` = 12.3 WHERE `RealID` = " & user("RealID"))
-        Using frm = Shown(New StudentsOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client, StudentsOrderForm.StudentOrderType.RenewStudent, {CInt(user("RealID"))}, True, "mylesson_ldb"), "OrderPlacement")
+        Dim Renewal As New StudentsOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client, StudentsOrderForm.StudentOrderType.RenewStudent, {CInt(user("RealID"))}, True, "mylesson_ldb")
+        WaitForLoaders(Renewal)
+        Using frm = Shown(Renewal, "OrderPlacement")
             Assert.Equal(2, CInt(Find(Of ListBox)(frm, "StudentProducts").SelectedValue))
             PlaceOrder(frm)
         End Using

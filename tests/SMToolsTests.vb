@@ -339,14 +339,15 @@ Public Class SMToolsTests
         Assert.Equal("0:1,1:0", Value("SELECT GROUP_CONCAT(SuccessfullExit, ':', ErrorExitConfirmed ORDER BY SuccessfullExit) FROM tblVisits WHERE cboStudentRealID = " & RealID))
     End Sub
 
-    ' J18: an expired student opens the renewal order form of the user's centre, which takes the product
-    ' of the student's last order; a student still running is refused.
+    ' J18: an expired student opens the renewal order form of the user's centre, which takes the product,
+    ' education, version and units of the student's last order and can be placed as it opens; a student
+    ' still running is refused.
     <Fact>
     Public Sub RenewsAnExpiredStudent()
         Dim RealID = AddStudent("smrenew", "01/01/2024")
         AddStudent("smrunning")
         Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
-        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
+        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1,2', '', " & RealID & ")")
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
 
         SelectStudents("smrunning")
@@ -356,14 +357,16 @@ Public Class SMToolsTests
         Assert.StartsWith("Ένας ή περισσότεροι από τους μαθητές που επιλέξατε δεν μπορούν ν' ανανεωθούν", Assert.Single(Seen))
 
         SelectStudents("smrenew")
-        Dim Product As Object = Nothing
+        Dim Chosen As String = Nothing
         WhenShown(Of OrdTools.StudentsOrderForm)(Sub(frm)
                                                      PumpUntil(Function() frm.Enabled)
-                                                     Product = Find(Of ListBox)(frm, "StudentProducts").SelectedValue
+                                                     Chosen = String.Join(" ", {"StudentProducts", "StudentProductsEducations", "StudentProductsEducationsVersions"}.Select(Function(n) Find(Of ListBox)(frm, n).SelectedValue)) & " " &
+                                                         String.Join(",", Find(Of CheckedListBox)(frm, "StudentProductsEducationsVersionsEnotites").CheckedItems.Cast(Of DataRowView)().Select(Function(r) r("EnotitaID"))) & " " &
+                                                         Find(Of Button)(frm, "OrderPlacement").Enabled
                                                      frm.Close()
                                                  End Sub)
         Click(Manager, "UserExtendAccount")
-        Assert.Equal(1, CInt(Product))
+        Assert.Equal("1 1 1 1,2 True", Chosen)
     End Sub
 
     ' J17: the selected students are linked to the teacher picked in the list, once, and unlinked.

@@ -353,15 +353,14 @@ Partial Public Class StudentsOrderForm
 
                 End If
 
+                Me.StudentProductsLoaded = True
+
                 ' Renewals stay disabled until DSDataLoader_AllDataLoaded has prefilled the
                 ' choices and re-enables the form; when the data loaded before the form did, the
                 ' prefill runs again on the lists bound above.
                 If FormOrderType = StudentOrderType.RenewStudent AndAlso Me.StudentsRealIDsToRenew.Count > 0 Then
                     If AllDataLoadedDone Then DSDataLoader_AllDataLoaded() Else Me.Enabled = False
                 End If
-
-
-                Me.StudentProductsLoaded = True
 
             End If
 
@@ -1985,6 +1984,8 @@ Partial Public Class StudentsOrderForm
 
                                                 MsgBox("Η παραγγελία σας τοποθετήθηκε με επιτυχία.", MsgBoxStyle.Information)
 
+                                                ' Mono closes no disabled form.
+                                                Me.Enabled = True
                                                 Me.Close()
 
                                             Else
