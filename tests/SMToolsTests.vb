@@ -536,7 +536,7 @@ Public Class SMToolsTests
 
     ' J13: the student's finished activities that wait for marks; the one chosen opens in the grading
     ' form of its kind (a text written after reading, with the student's answer) and, once marked,
-    ' leaves the list.
+    ' leaves the list. The mark is typed into its box, whose text is what is saved.
     <Fact>
     Public Sub CorrectsAStudentsActivity()
         Dim RealID = AddStudent("smcorrect")
@@ -545,21 +545,21 @@ Public Class SMToolsTests
         f.App.EssentialsPath = Work
         Using conn As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};Database=" & Path.Combine(Work, "lsDB.mdb"))
             conn.Open()
-            For Each Statement In {"CREATE TABLE tblReadAndThenWrite (ID INTEGER PRIMARY KEY, MaxMarks INTEGER)", "INSERT INTO tblReadAndThenWrite VALUES (7, 10)"}
+            For Each Statement In {"CREATE TABLE tblReadAndThenWrite (ID INTEGER PRIMARY KEY, MaxMarks INTEGER)", "INSERT INTO tblReadAndThenWrite VALUES (7, 20)"}
                 Using cmd As New OdbcCommand(Statement, conn)
                     cmd.ExecuteNonQuery()
                 End Using
             Next
         End Using
         Run("INSERT INTO tblPartMembersStats (cboUserRealID, ActivityPartMembersTableName, cboActivityPartMembersTableID, PartMembersExtendedStatsTableName, MaxMarks, IsComplete, ReviewState, DateTimeCompleted) " &
-            "VALUES (" & RealID & ", 'tblReadAndThenWrite', 7, 'tblExample_ExtendedStats', 10, 1, 0, NOW())",
+            "VALUES (" & RealID & ", 'tblReadAndThenWrite', 7, 'tblExample_ExtendedStats', 20, 1, 0, NOW())",
             "INSERT INTO tblExample_ExtendedStats (cboUserRealID, cboPartMembersStatsID, StudentsAnswer) SELECT " & RealID & ", MAX(ID), 'My town is small.' FROM tblPartMembersStats WHERE cboUserRealID = " & RealID)
         SelectStudents("smcorrect")
         Dim Answer As String = Nothing, Left As Integer = -1
         WhenShown(Of StudentActivitiesToCorrect)(Sub(List)
                                                      WhenShown(Of c_ReadAndThenWrite)(Sub(frm)
                                                                                           Answer = Find(Of Control)(frm, "StudentAnswerControl").Text
-                                                                                          Find(Of NumericUpDown)(frm, "MarksGiven").Value = 8
+                                                                                          Find(Of NumericUpDown)(frm, "MarksGiven").Controls.OfType(Of TextBox)().Single().Text = "15"
                                                                                           Click(frm, "SubmitButton")
                                                                                           frm.Close()
                                                                                       End Sub)
@@ -571,7 +571,7 @@ Public Class SMToolsTests
         Directory.Delete(Work, True)
         Assert.Equal("My town is small.", Answer)
         Assert.Equal(0, Left)
-        Assert.Equal("8 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
+        Assert.Equal("15 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
     End Sub
 
     ' J12: the selected student's grade book, with the units named in the platform's local database

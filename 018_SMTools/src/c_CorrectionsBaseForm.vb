@@ -104,6 +104,11 @@ Public Class c_CorrectionsBaseForm
 
     Private Sub SubmitButton_Click(sender As Object, e As EventArgs) Handles SubmitButton.Click
 
+        ' Mono's NumericUpDown may not have taken a typed mark into Value yet: the typed text is
+        ' taken here, within the box's limits, as Value would take it.
+        Dim TypedMarks As Decimal
+        If Decimal.TryParse(Me.MarksGiven.Text, TypedMarks) Then Me.MarksGiven.Value = Math.Min(Math.Max(TypedMarks, Me.MarksGiven.Minimum), Me.MarksGiven.Maximum)
+
         ' The button and close box stay off while the update runs, so the form cannot be
         ' resubmitted or closed mid-send.
         SubmitButton.Enabled = False
