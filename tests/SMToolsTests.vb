@@ -350,14 +350,15 @@ Public Class SMToolsTests
         Assert.Equal("0:1,1:0", Value("SELECT GROUP_CONCAT(SuccessfullExit, ':', ErrorExitConfirmed ORDER BY SuccessfullExit) FROM tblVisits WHERE cboStudentRealID = " & RealID))
     End Sub
 
-    ' J18: an expired student opens the renewal order form of the user's centre, which takes the product
-    ' of the student's last order; a student still running is refused.
+    ' J18: an expired student opens the renewal order form of the user's centre, which takes the product,
+    ' education, version and units of the student's last order and can be placed as it opens; a student
+    ' still running is refused.
     <Fact>
     Public Sub RenewsAnExpiredStudent()
         Dim RealID = AddStudent("smrenew", "01/01/2024")
         AddStudent("smrunning")
         Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
-        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
+        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1,2', '', " & RealID & ")")
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
 
         SelectStudents("smrunning")
@@ -367,14 +368,16 @@ Public Class SMToolsTests
         Assert.StartsWith("Ένας ή περισσότεροι από τους μαθητές που επιλέξατε δεν μπορούν ν' ανανεωθούν", Assert.Single(Seen))
 
         SelectStudents("smrenew")
-        Dim Product As Object = Nothing
+        Dim Chosen As String = Nothing
         WhenShown(Of OrdTools.StudentsOrderForm)(Sub(frm)
                                                      PumpUntil(Function() frm.Enabled)
-                                                     Product = Find(Of ListBox)(frm, "StudentProducts").SelectedValue
+                                                     Chosen = String.Join(" ", {"StudentProducts", "StudentProductsEducations", "StudentProductsEducationsVersions"}.Select(Function(n) Find(Of ListBox)(frm, n).SelectedValue)) & " " &
+                                                         String.Join(",", Find(Of CheckedListBox)(frm, "StudentProductsEducationsVersionsEnotites").CheckedItems.Cast(Of DataRowView)().Select(Function(r) r("EnotitaID"))) & " " &
+                                                         Find(Of Button)(frm, "OrderPlacement").Enabled
                                                      frm.Close()
                                                  End Sub)
         Click(Manager, "UserExtendAccount")
-        Assert.Equal(1, CInt(Product))
+        Assert.Equal("1 1 1 1,2 True", Chosen)
     End Sub
 
     ' J17: the selected students are linked to the teacher picked in the list, once, and unlinked.
@@ -535,7 +538,7 @@ Public Class SMToolsTests
 
     ' J13: the student's finished activities that wait for marks; the one chosen opens in the grading
     ' form of its kind (a text written after reading, with the student's answer) and, once marked,
-    ' leaves the list.
+    ' leaves the list. The mark is typed into its box, whose text is what is saved.
     <Fact>
     Public Sub CorrectsAStudentsActivity()
         Dim RealID = AddStudent("smcorrect")
@@ -544,21 +547,21 @@ Public Class SMToolsTests
         f.App.EssentialsPath = Work
         Using conn As New OdbcConnection("Driver={Microsoft Access Driver (*.mdb)};Database=" & Path.Combine(Work, "lsDB.mdb"))
             conn.Open()
-            For Each Statement In {"CREATE TABLE tblReadAndThenWrite (ID INTEGER PRIMARY KEY, MaxMarks INTEGER)", "INSERT INTO tblReadAndThenWrite VALUES (7, 10)"}
+            For Each Statement In {"CREATE TABLE tblReadAndThenWrite (ID INTEGER PRIMARY KEY, MaxMarks INTEGER)", "INSERT INTO tblReadAndThenWrite VALUES (7, 20)"}
                 Using cmd As New OdbcCommand(Statement, conn)
                     cmd.ExecuteNonQuery()
                 End Using
             Next
         End Using
         Run("INSERT INTO tblPartMembersStats (cboUserRealID, ActivityPartMembersTableName, cboActivityPartMembersTableID, PartMembersExtendedStatsTableName, MaxMarks, IsComplete, ReviewState, DateTimeCompleted) " &
-            "VALUES (" & RealID & ", 'tblReadAndThenWrite', 7, 'tblExample_ExtendedStats', 10, 1, 0, NOW())",
+            "VALUES (" & RealID & ", 'tblReadAndThenWrite', 7, 'tblExample_ExtendedStats', 20, 1, 0, NOW())",
             "INSERT INTO tblExample_ExtendedStats (cboUserRealID, cboPartMembersStatsID, StudentsAnswer) SELECT " & RealID & ", MAX(ID), 'My town is small.' FROM tblPartMembersStats WHERE cboUserRealID = " & RealID)
         SelectStudents("smcorrect")
         Dim Answer As String = Nothing, Left As Integer = -1
         WhenShown(Of StudentActivitiesToCorrect)(Sub(List)
                                                      WhenShown(Of c_ReadAndThenWrite)(Sub(frm)
                                                                                           Answer = Find(Of Control)(frm, "StudentAnswerControl").Text
-                                                                                          Find(Of NumericUpDown)(frm, "MarksGiven").Value = 8
+                                                                                          Find(Of NumericUpDown)(frm, "MarksGiven").Controls.OfType(Of TextBox)().Single().Text = "15"
                                                                                           Click(frm, "SubmitButton")
                                                                                           frm.Close()
                                                                                       End Sub)
@@ -570,7 +573,7 @@ Public Class SMToolsTests
         Directory.Delete(Work, True)
         Assert.Equal("My town is small.", Answer)
         Assert.Equal(0, Left)
-        Assert.Equal("8 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
+        Assert.Equal("15 2", Value("SELECT CONCAT(MarksGained, ' ', ReviewState) FROM tblPartMembersStats WHERE cboUserRealID = " & RealID))
     End Sub
 
     ' J12: the selected student's grade book, with the units named in the platform's local database
