@@ -358,7 +358,7 @@ Public Class SMToolsTests
         Dim RealID = AddStudent("smrenew", "01/01/2024")
         AddStudent("smrunning")
         Dim OrderID = f.Sales.ExecuteSqlCommand("INSERT INTO tblOrders (cboClientID, cboOrderTypesID, OrderStatus, OrderActivatedDT) VALUES (" & Centre & ", 4, 1, '2023-01-01')", Nothing, "", True)
-        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1,2', '', " & RealID & ")")
+        f.Sales.ExecuteSqlCommand("INSERT INTO tblOrdersStudents (cboOrdersID, cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID, EnotitesSelected, ExtraOptionsDataTable, cboUserRealID) VALUES (" & OrderID & ", 1, 1, 1, '1001,1002', '', " & RealID & ")")
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
 
         SelectStudents("smrunning")
@@ -377,7 +377,7 @@ Public Class SMToolsTests
                                                      frm.Close()
                                                  End Sub)
         Click(Manager, "UserExtendAccount")
-        Assert.Equal("1 1 1 1,2 True", Chosen)
+        Assert.Equal("1 1 1 1001,1002 True", Chosen)
     End Sub
 
     ' J17: the selected students are linked to the teacher picked in the list, once, and unlinked.
