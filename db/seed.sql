@@ -74,7 +74,7 @@ INSERT INTO `garnero_athina`.`tblClients_NeedBeacon` (`cboCenterCode`, `Status`)
 -- order's EnotitesIncluded/EnotitesSelected, and the order's execution gives the student those units, which the
 -- student manager names by tblSMEnotites.
 INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`, `RealID`) VALUES (1001, 'Ενότητα Α', 1, 1001), (1002, 'Ενότητα Β', 2, 1002), (1003, 'Ενότητα Γ', 3, 1003);
-INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductPlatform`, `IsProductVisible`) VALUES (100, 'Αγγλικά B2', 'Home', 1);
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`) VALUES (100, 'Αγγλικά B2', '', 'Home', 1);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (100, 'Ετήσια συνδρομή', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (100, 100, 1);
 INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `myExcelID`, `ViewOrder`, `IsVisible`, `PrepaidProduct`, `MinHours`, `HoursStep`, `FreeHoursSet`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `ProductExtraOptionsDataTable`, `StudentExtraOptionsDataTable`, `CreditOnlyPay`, `StudentType`, `ReturnHoursLeftAfterExpire`) VALUES
@@ -230,7 +230,7 @@ INSERT INTO `garnero_athina`.`tblGPApp_CenterParams_CustomGUI` (`cboKodikosKentr
 -- RecordingForm): a centre (1600, the same title as 100), a second product (1600) that the yearly subscription 1600 offers beside
 -- product 100 (the restricted edit switches between them), a recorded PC and a student of the centre.
 INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (1600, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
-INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductPlatform`, `IsProductVisible`) VALUES (1600, 'Αγγλικά C1', 'School', 1);
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`) VALUES (1600, 'Αγγλικά C1', '', 'School', 1);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (1600, 'Ετήσια συνδρομή School', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (1600, 100, 1), (1600, 1600, 2);
 INSERT INTO `garnero_athina`.`tblPCsRecorded` (`ID`, `PCName`) VALUES (1600, 'PC-1600');
