@@ -2,8 +2,9 @@
 ''' Keeps a form's controls in proportion while the form is resized. LoadControls records the
 ''' form's client size and the place of every control on it, in panels, group boxes, tab pages and
 ''' user controls too; ResizeCurrentForm then scales each place by the form's new client size.
-''' Controls created or moved through the members below take their place in those recorded (design)
-''' units. The form can't be made smaller than MinimumSizePercent of its size at LoadControls.
+''' Controls created or moved through the members below take their place in those recorded units,
+''' but for AddControlToResizeableForm, which takes the designer's units. The form can't be made
+''' smaller than MinimumSizePercent of its size at LoadControls.
 ''' ThreadSafeControls sets properties of the form's controls from any thread.
 ''' </summary>
 Public Class FormResizer
@@ -14,6 +15,10 @@ Public Class FormResizer
     Private MinimumSizePercent As Integer
     Private InitialClientSize As Size
     Private ControlsBounds As New Dictionary(Of Control, Rectangle)
+    ' The form's AutoScaleDimensions as its designer wrote them: when InitializeComponent ends, the
+    ' form scales its controls by CurrentAutoScaleDimensions against them and then forgets them. A
+    ' resizer made before InitializeComponent reads them when InitializeComponent sizes the form.
+    Private DesignAutoScaleDimensions As SizeF
 
     Public Sub New(ByVal FormToResize As Form, ByVal MinimumSizePercent As Integer, ByVal LoadControlsNow As Boolean)
         Me.New(FormToResize, False, MinimumSizePercent, LoadControlsNow)
@@ -27,7 +32,14 @@ Public Class FormResizer
         ThreadSafeControls = New frmThreadSafeControlOperations(FormToResize)
         Me.SuppressResize = SuppressResize
         Me.MinimumSizePercent = MinimumSizePercent
+        AddHandler myForm.SizeChanged, AddressOf FormSizeChanged
         If LoadControlsNow Then LoadControls()
+    End Sub
+
+    Private Sub FormSizeChanged(ByVal sender As Object, ByVal e As EventArgs)
+        If myForm.AutoScaleDimensions.IsEmpty Then Exit Sub
+        DesignAutoScaleDimensions = myForm.AutoScaleDimensions
+        RemoveHandler myForm.SizeChanged, AddressOf FormSizeChanged
     End Sub
 
     Public Sub LoadControls()
@@ -108,13 +120,22 @@ Public Class FormResizer
     End Function
 
     ''' <summary>
-    ''' Puts NewControl on the form under ControlName, with the controls inside it, at a place in
-    ''' design units.
+    ''' Puts NewControl on the form under ControlName at a place in the designer's units, and places
+    ''' it and the controls inside it as the form's designer controls: scaled as the form scaled them
+    ''' from the designer's units, then by the form's size.
     ''' </summary>
     Public Sub AddControlToResizeableForm(ByVal NewControl As Control, ByVal ControlName As String, ByVal lTop As Integer, ByVal lLeft As Integer, ByVal lWidth As Integer, ByVal lHeight As Integer)
+        Dim Scale As New SizeF(1, 1)
+        If Not DesignAutoScaleDimensions.IsEmpty Then Scale = New SizeF(myForm.CurrentAutoScaleDimensions.Width / DesignAutoScaleDimensions.Width, myForm.CurrentAutoScaleDimensions.Height / DesignAutoScaleDimensions.Height)
         NewControl.Name = ControlName
-        AddControl(NewControl, myForm, lTop, lLeft, lWidth, lHeight)
+        myForm.Controls.Add(NewControl)
+        ControlsBounds(NewControl) = New Rectangle(lLeft, lTop, lWidth, lHeight)
         LoadContainer(NewControl)
+        For Each c As Control In ControlsBounds.Keys.Where(Function(k) k Is NewControl OrElse NewControl.Contains(k)).ToList()
+            Dim b As Rectangle = ControlsBounds(c)
+            ControlsBounds(c) = New Rectangle(CInt(b.X * Scale.Width), CInt(b.Y * Scale.Height), CInt(b.Width * Scale.Width), CInt(b.Height * Scale.Height))
+            PlaceControl(c)
+        Next
     End Sub
 
     ''' <summary>

@@ -36,10 +36,11 @@ Partial Public Class MenuForm
     Public Sub New()
 
 
+        ' Made before InitializeComponent, so that it reads the designer's scale of the form.
+        myResizer = New frmTools.FormResizer(Me, False, 50, False)
+
         ' This call is required by the designer.
         InitializeComponent()
-
-        myResizer = New frmTools.FormResizer(Me, False, 50, False)
 
         myResizer.SetBackgroundImage(myResizer.CreateBlankBackground(Brushes.Gray))
 
