@@ -51,11 +51,6 @@ Public Module Dialogs
         End While
     End Sub
 
-    ' What the window manager does when a window comes to the front, which Xvfb alone never does.
-    Public Sub Activated(f As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-    End Sub
-
     Public Function Find(Of T As Control)(Parent As Control, Name As String) As T
         Return CType(Parent.Controls.Find(Name, True).First(), T)
     End Function

@@ -17,6 +17,10 @@ Public Class GlobalManagerTests
         For Each Item In {"m_ClientOrders", "m_ProductCodeManagement", "m_StudentManager", "m_ServerMonitor", "m_NewsManagement"}
             Assert.True(Toolbar.Items(Item).Available, Item)
         Next
+        ' All thirteen flow onto rows that the toolbar shows whole, each reached with one click.
+        For Each Item As ToolStripItem In Toolbar.Items
+            Assert.True(Toolbar.ClientRectangle.Contains(Item.Bounds), Item.Name)
+        Next
         ' gmadmin runs no centre: the centre's panels stay hidden.
         Assert.False(Find(Of Control)(Menu, "NotPaidOrdersPanel").Visible)
     End Sub

@@ -182,21 +182,43 @@ Public Class MenuFormTests
         Assert.Equal(40.0, CDbl(Db.Server(mySQLServer.mySQLServers.garnero_sales).GetDataTable("SELECT `CreditToAdd` FROM `tblOrdersClientCredit` WHERE `cboOrdersID` = " & NewOrder).Rows(0)(0)))
     End Sub
 
-    ' The bank link carries the centre's code; the help items reach OpenGartaNixPageInMembersArea,
-    ' which has no browser here and says so.
+    ' The address that Click opens in the stand-in browser (stubs/Browser), which .ci/desktop puts on
+    ' PATH and which records it in $GNX_BROWSER_LOG.
+    Private Shared Function BrowserOpened(Click As Action) As String
+        Dim Log = Environment.GetEnvironmentVariable("GNX_BROWSER_LOG")
+        Dim Lines = Function() If(File.Exists(Log), File.ReadAllLines(Log), Array.Empty(Of String)())
+        Dim Before = Lines().Length
+        Click()
+        PumpUntil(Function() Lines().Length > Before)
+        Return Lines()(Before)
+    End Function
+
+    ' The bank link on the label's text, the help search and the help items open their pages, built
+    ' from the application's parameters, in the browser; the program goes on.
     <Fact>
-    Public Sub TheBankLinkNamesTheCentreAndTheHelpItemsOpenTheirPages()
+    Public Sub TheBankLinkTheHelpSearchAndTheHelpItemsOpenTheirPages()
         Dim Menu = SignInCentre()
-        Assert.Equal("http://127.0.0.1/banks?ccode=k100", CStr(Find(Of LinkLabel)(Menu, "BanksURL").Links(0).LinkData))
+        Dim Bank = Find(Of LinkLabel)(Menu, "BanksURL")
+        Dim Press = Sub(Name As String, Args As MouseEventArgs) GetType(Control).GetMethod(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Bank, {Args})
+        Dim OnText As New MouseEventArgs(MouseButtons.Left, 1, Bank.Width \ 2, Bank.Height \ 2 - 4, 0)
+        Assert.Equal("http://127.0.0.1/banks?ccode=k100", BrowserOpened(Sub()
+                                                                           Press("OnMouseDown", OnText)
+                                                                           Press("OnMouseUp", OnText)
+                                                                       End Sub))
         Dim Orders = CType(Find(Of ToolStrip)(Menu, "GlobalMenu").Items("m_ClientOrders"), ToolStripDropDownItem)
-        Dim Seen As New List(Of String)
-        AnswerMsgBox(Seen, "OK")
-        MenuItem(Orders, "PriceListToolStripMenuItem").PerformClick()
-        Assert.StartsWith("OpenGartaNixPageInMembersArea : ", Assert.Single(Seen))
+        WhenShown(Function(f) f.Text = "Αναζήτηση βοήθειας", Sub(f)
+                                                                f.Controls.OfType(Of TextBox)().Single().Text = "κωδικοί"
+                                                                f.AcceptButton.PerformClick()
+                                                            End Sub)
+        Assert.Equal("http://127.0.0.1/search?q=%CE%BA%CF%89%CE%B4%CE%B9%CE%BA%CE%BF%CE%AF+site%3Avendor-site.example", BrowserOpened(Sub() MenuItem(Orders, "HelpSearchToolStripMenuItem").PerformClick()))
+        Assert.Equal("http://127.0.0.1/help", BrowserOpened(Sub() MenuItem(Orders, "ΑγοράΣυνδρομητικούΚωδικούToolStripMenuItem").PerformClick()))
+        Assert.Equal("http://127.0.0.1/pricelist", BrowserOpened(Sub() MenuItem(Orders, "PriceListToolStripMenuItem").PerformClick()))
+        Assert.True(Menu.Visible)
     End Sub
 
     ' The beacon of a signed-in centre administrator records the centre, the user and the time, and
-    ' loads the news feed; a news item clicked is counted for the user.
+    ' loads the news feed beside the dashboard's panels; a news item clicked opens its page and is
+    ' counted for the user.
     <Fact>
     Public Sub TheBeaconRecordsTheCentreAndTheNewsFeedCountsAClick()
         Dim Athina = Db.Server(mySQLServer.mySQLServers.garnero_athina)
@@ -211,10 +233,10 @@ Public Class MenuFormTests
         Dim Opened = Function() Apps.GetDataTable("SELECT IFNULL(SUM(`TimesOpened`), 0) FROM `tblGMUser_NewsProperties` WHERE `cboUsersID` = 1400 AND `cboGMAppNewsID` = 1").Rows(0)(0)
         PumpUntil(Function() Menu.Controls.ContainsKey("gmNewsFeedCreated"))
         Dim Before = CInt(Opened())
+        Assert.False(Menu.Controls("gmNewsFeedCreated").Bounds.IntersectsWith(Find(Of Control)(Menu, "SubscriptionCodesPanel").Bounds))
         Dim Title = Find(Of Label)(Find(Of Control)(Menu.Controls("gmNewsFeedCreated"), "NewsItem0"), "TitleLabel")
         Assert.Equal("Καλώς ήρθατε", Title.Text)
-        AnswerMsgBox(Nothing, "OK")
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Title, {EventArgs.Empty})
+        Assert.Equal("http://127.0.0.1/news", BrowserOpened(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Title, {EventArgs.Empty})))
         Assert.Equal(Before + 1, CInt(Opened()))
     End Sub
 

@@ -506,7 +506,6 @@ Public Class SMToolsTests
         SelectStudents("smhist")
         Click(Manager, "StudentReport")
         Dim Report = Opened(Of uTools.StudentReport)()
-        Activated(Report)
         PumpUntil(Function() Find(Of TextBox)(Report, "UserInfo").Text.Contains("Επώνυμο : Historidis"))
 
         Click(Manager, "StudentSessionReport")

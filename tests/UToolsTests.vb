@@ -55,7 +55,6 @@ Public Class UToolsTests
         AddStudentWithVisits(501, "report501")
         Dim Report As New StudentReport("report501", f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, StudentReport.ReportModes.SingleStudent)
         Report.Show()
-        Activated(Report)
         PumpUntil(Function() Lessons(Report).Length > 0)
         Dim Visits = Find(Of DataGridView)(Report, "VisitsTitles")
         Assert.Equal({"08/03/2024 στις 10:00:00", "01/03/2024 στις 10:00:00"}, Visits.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("Έναρξη").Value)).ToArray())
@@ -76,7 +75,6 @@ Public Class UToolsTests
         AddStudentWithVisits(502, "report502")
         Dim Report As New StudentReport("report502", f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, StudentReport.ReportModes.ViewedByStudent)
         Report.Show()
-        Activated(Report)
         PumpUntil(Function() Lessons(Report).Length > 0)
         Assert.Equal({"lesson of 2024-03-01 10:00:00"}, Lessons(Report))
         Dim Info = Find(Of TextBox)(Report, "UserInfo").Text

@@ -153,7 +153,7 @@ Partial Public Class MenuForm
             End If
 
             Dim BanksURLLink1 As LinkLabel.Link
-            BanksURLLink1 = New LinkLabel.Link
+            BanksURLLink1 = New LinkLabel.Link(0, BanksURL.Text.Length)
             ' This runs whatever the center outcome, so with no center the code appended to the
             ' link is k-1. It reads row 0 of tblGMApp_Params.
             BanksURLLink1.LinkData = myApp.AppDS.Tables("tblGMApp_Params").Rows(0)("BanksURL") & "?ccode=k" & cboClientID
