@@ -51,11 +51,6 @@ Public Module Dialogs
         End While
     End Sub
 
-    ' What the window manager does when a window comes to the front, which Xvfb alone never does.
-    Public Sub Activated(f As Form)
-        GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {EventArgs.Empty})
-    End Sub
-
     ' The file of ~/Office in which the Office stand-in shows a visible Excel's or Word's newest
     ' workbook ("Book") or document ("Document"), as its user finds it.
     Public Function ShownFile(Kind As String) As String
