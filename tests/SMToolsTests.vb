@@ -84,17 +84,16 @@ Public Class SMToolsTests
 
     ' Lists the centre's students and selects those named.
     Private Sub SelectStudents(ParamArray UserNames() As String)
-        Find(Of TextBox)(Manager, "Kentro").Text = CStr(Centre)
-        Click(Manager, "StudentsOfKentro")
-        Grid().ClearSelection()
-        For Each r As DataGridViewRow In Grid().Rows
-            If UserNames.Contains(CStr(r.Cells("UserName").Value)) Then r.Selected = True
-        Next
+        SelectStudentsOf(Centre, UserNames)
     End Sub
 
     ' Lists a centre's students of db/seed.sql, ended accounts too, and selects those named.
     Private Sub SelectSeededStudents(Kentro As Integer, ParamArray UserNames() As String)
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
+        SelectStudentsOf(Kentro, UserNames)
+    End Sub
+
+    Private Sub SelectStudentsOf(Kentro As Integer, UserNames() As String)
         Find(Of TextBox)(Manager, "Kentro").Text = CStr(Kentro)
         Click(Manager, "StudentsOfKentro")
         Grid().ClearSelection()
