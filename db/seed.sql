@@ -99,7 +99,9 @@ INSERT INTO `garnero_sales`.`tblCustomGUIServicesCostInfo` (`CostPerYear`, `Cost
 -- 1.5 hours by its lessons, an old one of 1 hour, an old one without lessons); 9004 a home student whose
 -- prepaid order (product 3, which returns the hours left) expired; 9005 left logged in.
 -- Their fields as SingleUserTools.CreateUser writes them (the signed fields are left for the mass re-sign), with
--- the first and last day of their sessions (StartDate, EndDate) as the platform keeps them.
+-- the first and last day of their sessions (StartDate, EndDate) as the platform keeps them. The centre's
+-- client row is as centre 100's (the same title).
+INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (200, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
 INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `cboKodikosKentrou`, `TotalHours`, `MaxHoursLimit`, `TotalHoursCalc`, `ID6`, `Password`, `Name`, `SurName`, `Phones`, `MaxHours`, `ExpireDate`, `StartDate`, `EndDate`, `StudentType`, `DisableReason`, `StudentMessage`, `SpecialCategory`, `OtherInfo`, `FirstSyncDate`) VALUES
   (9001, 1, 'maint_over', 200, 600, 10, 0, '', 'pass9001', 'Άννα', 'Υπερωρίδου', '', 10, '31/12/2020', '01/01/2011', '01/01/2020', 1, '', '', '', '', '2011-01-01 09:00'),
   (9002, 2, 'maint_novisits', 200, 5, 10, 5, '', 'pass9002', 'Βασίλης', 'Απών', '', 10, '31/12/2020', '31/12/2099', '1/1/1900', 1, '', '', '', '', '2019-12-01 09:00'),
@@ -163,7 +165,8 @@ INSERT INTO `mylesson_ldb`.`tblQuestionsStudentLevels` (`cboqCustomID`, `cboStud
 -- loads the news feed. Centre 100's dashboard: two unpaid credit orders (100 and 50 EUR net, 24% VAT),
 -- one awaiting payment confirmation, one confirmed an hour ago, a subscription code that expires in ten
 -- days and a home student who expired two days ago, each with the confirmed order of a year ago that
--- made it. Dates are relative to the time the seed is loaded.
+-- made it. Dates are relative to the time the seed is loaded, so db/load.sh signs the two codes (1400, 1401)
+-- after the seed, as the program signs a code that it creates (db/SeedSign).
 INSERT INTO `garnero_applications`.`tblUsers` (`ID`, `LastName`, `FirstName`, `Username`, `Password`) VALUES (1400, 'Δοκιμής', 'Διαχειριστής κέντρου', 'centreadmin', 'centreadmin');
 INSERT INTO `garnero_applications`.`tblUsersApps` (`cboUsersID`, `cboAppID`) VALUES (1400, 1);
 INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `AccessToAllCodes`, `BeaconActive`, `IsAdminUser`, `ClientOrdersVisible`, `SalesPromotionManagerVisible`, `CodesManagerVisible`, `StudentManagerVisible`, `ProductsVisible`, `StatsVisible`, `ServerMonitorVisible`, `dbMaintainanceVisible`, `EduPlansCalcVisible`, `UsersManagerVisible`, `CCPVisible`, `SalesDepartmentVisible`, `NewsManagementVisible`, `AccessToAllStudents`) VALUES
@@ -171,13 +174,14 @@ INSERT INTO `garnero_applications`.`tblGMUser_Params` (`cboUsersID`, `AccessToAl
 INSERT INTO `garnero_applications`.`tblGMUser_CentersAdmin` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
 INSERT INTO `garnero_applications`.`tblGMUser_CenterCodesSelect` (`cboUsersID`, `cboCenterCode`) VALUES (1400, 100);
 -- The centre's students (tblGMUser_CenterStudentsSelect, Selection 1) and the managers' buttons of a centre
--- administrator: the centre's codes, renewals and reports; its students edited in the client editor
--- (EditStudentType 2), as ordered, not created or mass-edited here.
+-- administrator: the centre's codes, renewals and reports, and the account-type change of its flex Cert
+-- students; its students edited in the client editor (EditStudentType 2), as ordered, not created or
+-- mass-edited here.
 INSERT INTO `garnero_applications`.`tblGMUser_CenterStudentsSelect` (`cboUsersID`, `cboCenterCode`, `Selection`) VALUES (1400, 100, 1);
 INSERT INTO `garnero_applications`.`tblGMUser_CM_Params` (`cboUsersID`, `CodeEditVisible`, `CodeEditRestrictedVisible`, `IDKentrouSelectVisible`, `AvailableProductsVisible`, `ProductCodePartVisible`, `CodesToExpireVisible`, `MassCodesEditVisible`, `CreateCodesVisible`, `CodesStatsVisible`, `CodesDeleteVisible`, `LastCodesCreatedVisible`, `RenewSubscriptionCodesVisible`, `ProductCodeSessionsVisible`, `ShowAllSubscriptionCodesVisible`, `CodeSessionReportVisible`, `CodesDisconnectVisible`) VALUES
   (1400, 0, 1, 0, 0, 1, 1, 0, 0, 1, 0, 1, 1, 1, 1, 1, 1);
 INSERT INTO `garnero_applications`.`tblGMUser_SM_Params` (`cboUsersID`, `StudentInstructionsNewMethodEnabledByUser`, `StudentInstructionDefaultSaveFolder`, `StudentInstructionsDefaultOpenPDF`, `SessionReportShowSearchTools`, `SessionReportShowExtraSessionInfo`, `EditStudentType`, `StudentsOfCenterVisible`, `UsernameSearchVisible`, `AllStudentsVisible`, `AbsentStudentsVisible`, `ActiveStudentsVisible`, `OnlineStudentsVisible`, `FrozenUsersVisible`, `CreateStudentVisible`, `EditStudentVisible`, `SimpleStudentReportVisible`, `StudentSessionReportVisible`, `DeleteStudentVisible`, `GeneralStudentReportVisible`, `ExportToExcelVisible`, `MassUserProductionVisible`, `CustomMassUserProductionVisible`, `MassUserEditVisible`, `CleanupGradesVisible`, `StudentInstrutionsPDFVisible`, `MassStudentSignVisible`, `CorrectTasksVisible`, `GradesBookVisible`, `TeacherAssignVisible`, `StudentsLastCreatedVisible`, `UserExtendAccountVisible`, `UserModifyAccountVisible`, `UserDisconnectVisible`, `UserFreezeVisible`, `UserUnfreezeVisible`, `StudentInstrutionsNewMethodEnabled`) VALUES
-  (1400, 0, '', 0, 1, 0, 2, 0, 1, 1, 1, 1, 1, 1, 0, 1, 1, 1, 1, 1, 1, 0, 0, 0, 0, 1, 0, 1, 1, 0, 1, 1, 0, 1, 1, 1, 0);
+  (1400, 0, '', 0, 1, 0, 2, 0, 1, 1, 1, 1, 1, 1, 0, 1, 1, 1, 1, 1, 1, 0, 0, 0, 0, 1, 0, 1, 1, 0, 1, 1, 1, 1, 1, 1, 0);
 INSERT INTO `garnero_applications`.`tblGMUser_CCP_Params` (`cboUsersID`, `EduPlanUsageVisible`, `EduPlanFixedOptionsVisible`, `PublishScoreUsageAllowVisible`, `SchoolUsageAllowVisible`) VALUES (1400, 1, 1, 1, 1);
 INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`, `PaidInTotalDT`, `OrderExecuted`) VALUES
   (1400, 100, 3, NOW() - INTERVAL 2 DAY, 1, 100, 24, 1, NULL, 0), (1401, 100, 3, NOW() - INTERVAL 1 DAY, 1, 50, 24, 1, NULL, 0),
@@ -260,3 +264,17 @@ INSERT INTO `garnero_athina`.`tblProductsGeneralSetupParams` (`ID`, `cboAvailabl
   (6103, 61, 'ProductEnotites3', '1153', 0, '00103505210=1F350450350550350Q11211F5404500100103505010211111505005004Z551120F11<500G0351020b03505211G0103505203504511Q0003504510[16'),
   (6104, 61, 'ProductEnotites4', '1154', 0, '00103505310=1F350450350550350Q11211F5404500100103505010211111505005004Z551120F11<500G0351020b03505311G0103505303504511Q0003504510[16'),
   (6105, 61, 'ProductEnotites5', '1155', 0, '00103505410=1F350450350550350Q11211F5404500100103505010211111505005004Z551120F11<500G0351020b03505411G0103505403504511Q0003504510[16');
+
+-- Two students of centre 100 (centreadmin's), made a month ago by confirmed orders of the flex Cert packages that the
+-- account-type change accepts (UserModifyAccountSelector): 19/34/58 on Flex B2 (product 56) and 20/37/61 on
+-- Flex B1 (product 61), with those products' units.
+INSERT INTO `garnero_sales`.`tblOrders` (`ID`, `cboClientID`, `OrderStatus`, `OrderPlacedDT`, `InvoiceNeeded`, `NetSum`, `FPA`, `cboOrderTypesID`, `PaidInTotalDT`, `OrderActivatedDT`, `OrderExecuted`) VALUES
+  (1406, 100, 1, NOW() - INTERVAL 1 MONTH, 1, 20, 24, 4, NOW() - INTERVAL 1 MONTH, NOW() - INTERVAL 1 MONTH, 1), (1407, 100, 1, NOW() - INTERVAL 1 MONTH, 1, 20, 24, 4, NOW() - INTERVAL 1 MONTH, NOW() - INTERVAL 1 MONTH, 1);
+INSERT INTO `garnero_athina`.`tblUsers` (`RealID`, `ID`, `UserName`, `Password`, `Name`, `SurName`, `Phones`, `TotalHours`, `MaxHours`, `MaxHoursLimit`, `ExpireDate`, `StartDate`, `EndDate`, `cboKodikosKentrou`, `HomeStudent`, `StudentType`, `DisableReason`, `StudentMessage`, `SpecialCategory`, `OtherInfo`, `FirstSyncDate`) VALUES
+  (1406, 1406, 'flexb2', 'pass1406', 'Ελένη', 'Νικολάου', '', 0, 40, 40, DATE_FORMAT(NOW() + INTERVAL 11 MONTH, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 1 MONTH, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 1 MONTH, '%d/%m/%Y'), 100, 1, 1, '', '', '', '', NOW() - INTERVAL 1 MONTH),
+  (1407, 1407, 'flexb1', 'pass1407', 'Κώστας', 'Δημητρίου', '', 0, 40, 40, DATE_FORMAT(NOW() + INTERVAL 11 MONTH, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 1 MONTH, '%d/%m/%Y'), DATE_FORMAT(NOW() - INTERVAL 1 MONTH, '%d/%m/%Y'), 100, 1, 1, '', '', '', '', NOW() - INTERVAL 1 MONTH);
+INSERT INTO `garnero_athina`.`tblEnotitesUsers` (`cboUserID`, `cboUserRealID`, `cboKodikosKentrou`, `cboEnotitaID`, `Visible`, `Accessible`, `WebAccessible`, `HomeAccessible`) SELECT u.`ID`, u.`RealID`, 100, e.`ID`, -1, -1, -1, -1
+  FROM `garnero_athina`.`tblUsers` AS u, `garnero_athina`.`tblSMEnotites` AS e WHERE (u.`RealID` = 1406 AND e.`ID` BETWEEN 1101 AND 1105) OR (u.`RealID` = 1407 AND e.`ID` BETWEEN 1151 AND 1155);
+INSERT INTO `garnero_sales`.`tblOrdersStudents` (`cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `sUsername`, `sSurName`, `sName`, `sPhones`, `sPassword`, `sStudentMessage`, `sOtherInfo`, `sSpecialCategory`, `OrderType`, `ActiveOrder`, `cboStudentProductsEducationsID`, `cboStudentProductsEducationsVersionsID`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `cboAvailableProductsID`, `ExtraOptionsDataTable`, `cboProductCodesGlobalID`, `SecondsBought`, `IsOrderWaiting`, `ExpireDTOfAccount`) VALUES
+  (1406, 19, 1406, 40, 365, 'flexb2', 'Νικολάου', 'Ελένη', '', 'pass1406', '', '', '', 1, 1, 34, 58, 1, '1101,1102,1103,1104,1105', '1101,1102,1103,1104,1105', 56, '', 0, 144000, 0, NOW() + INTERVAL 11 MONTH),
+  (1407, 20, 1407, 40, 365, 'flexb1', 'Δημητρίου', 'Κώστας', '', 'pass1407', '', '', '', 1, 1, 37, 61, 1, '1151,1152,1153,1154,1155', '1151,1152,1153,1154,1155', 61, '', 0, 144000, 0, NOW() + INTERVAL 11 MONTH);

@@ -83,6 +83,42 @@ Public Class GlobalManagerToolsTests
         Assert.All(Column(Grid, "KentroID"), Sub(Kentro) Assert.Equal("100", Kentro))
     End Sub
 
+    ' The centre administrator's account-type change on the centre's flex Cert students of db/seed.sql: the
+    ' selector shows each student's package, and the one chosen there goes on the student's last order.
+    <Fact>
+    Public Sub TheCentreAdministratorChangesTheAccountTypeOfTheCentresFlexStudents()
+        Dim Sales = f.Server(mySQLServer.mySQLServers.garnero_sales)
+        Dim Packages = Function() CStr(Sales.GetDataTable("SELECT GROUP_CONCAT(CONCAT_WS(', ', cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID) ORDER BY cboOrdersID SEPARATOR ' / ') FROM tblOrdersStudents WHERE cboOrdersID IN (1406, 1407)").Rows(0)(0))
+        Cleanup.Add(Sub() Sales.ExecuteSqlCommand("UPDATE tblOrdersStudents SET cboStudentProductsID = 19, cboStudentProductsEducationsID = 34, cboStudentProductsEducationsVersionsID = 58 WHERE cboOrdersID = 1406;" &
+                                                  "UPDATE tblOrdersStudents SET cboStudentProductsID = 20, cboStudentProductsEducationsID = 37, cboStudentProductsEducationsVersionsID = 61 WHERE cboOrdersID = 1407", Nothing, ""))
+        Assert.Equal("19, 34, 58 / 20, 37, 61", Packages())
+        Dim Manager = ClickTool(SignIn("centreadmin", "centreadmin"), "m_StudentManager")
+        Assert.True(Find(Of Button)(Manager, "UserModifyAccount").Visible)
+        Click(Manager, "AllStudents")
+        Dim Grid = Find(Of DataGridView)(Manager, "StudentsGrid")
+        Grid.ClearSelection()
+        For Each Row As DataGridViewRow In Grid.Rows
+            Row.Selected = {"flexb2", "flexb1"}.Contains(CStr(Row.Cells("UserName").Value))
+        Next
+        ' Each student is given the other's package.
+        Dim Choices As New Dictionary(Of String, Integer) From {{"Νικολάου Ελένη" & vbNewLine & "Ευπαθείς, Target B2", 3}, {"Δημητρίου Κώστας" & vbNewLine & "Κανονικό, Target C1/C2", 0}}
+        Dim Choose As Action(Of SMTools.UserModifyAccountSelector) = Nothing
+        Choose = Sub(Selector)
+                     Dim Choice = Choices(Find(Of Label)(Selector, "StudentNameLabel").Text)
+                     Choices.Remove(Find(Of Label)(Selector, "StudentNameLabel").Text)
+                     If Choices.Count > 0 Then WhenShown(Of SMTools.UserModifyAccountSelector)(Choose)
+                     Find(Of ListBox)(Selector, "ListBox1").SelectedIndex = Choice
+                     Find(Of Button)(Selector, "OkButton").PerformClick()
+                 End Sub
+        WhenShown(Of SMTools.UserModifyAccountSelector)(Choose)
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(Manager, "UserModifyAccount")
+        Assert.Empty(Choices)
+        Assert.Equal(2, Assert.Single(Seen).Split({"Το πακέτο του μαθητή άλλαξε σε"}, StringSplitOptions.None).Length - 1)
+        Assert.Equal("20, 37, 61 / 19, 34, 58", Packages())
+    End Sub
+
     ' The calculator's hours of the units it names (db/seed.sql): lessons and (weighted by level)
     ' exercises of the certification and level, whole hours plus one. The report goes to Word.
     <Fact>

@@ -240,6 +240,20 @@ Public Class MenuFormTests
         Assert.Equal(Before + 1, CInt(Opened()))
     End Sub
 
+    ' At the program's exit Mono aborts the beacon's worker thread: the beacon ends there at once, with no box.
+    <Fact>
+    Public Sub TheBeaconEndsWithNoBoxWhenItsThreadIsAborted()
+        Dim Menu = SignInCentre()
+        Dim DoWork = GetType(GlobalManager.MenuForm).GetMethod("BeaconWorker_DoWork", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim Beacon As New Threading.Thread(Sub() DoWork.Invoke(Menu, {Menu, New ComponentModel.DoWorkEventArgs(Nothing)}))
+        Beacon.Start()
+        Dim Started = Stopwatch.StartNew()
+        PumpUntil(Function() Started.Elapsed.TotalSeconds > 3)
+        Beacon.Abort()
+        Assert.True(Beacon.Join(5000))
+        Assert.Empty(Application.OpenForms.OfType(Of frmTools.MyMsgBox)())
+    End Sub
+
     <Fact>
     Public Sub NewsManagementOpensTheTableEditorOnTheNews()
         Dim Menu = SignIn("gmadmin", "gmadmin")

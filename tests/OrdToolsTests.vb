@@ -69,13 +69,14 @@ Public Class OrdToolsTests
         Return f.Sales.GetDataTable("SELECT * FROM `tblOrders` WHERE `cboClientID` = " & Client & If(OrderType > 0, " AND `cboOrderTypesID` = " & OrderType, "") & " ORDER BY `ID` DESC LIMIT 1").Rows(0)
     End Function
 
-    ' Shows the form and waits until it is shown and the control that its background load enables is on.
+    ' Shows the form and waits until it is shown, the control that its background load enables is on and the load has ended.
     Private Function Shown(Of T As Form)(frm As T, ReadyControl As String) As T
         Dim IsShown As Boolean
         AddHandler frm.Shown, Sub() IsShown = True
         frm.Show()
         Dim c = Find(Of Control)(frm, ReadyControl)
         PumpUntil(Function() IsShown AndAlso c.Enabled)
+        WaitForLoaders(frm)
         Return frm
     End Function
 
@@ -260,9 +261,10 @@ Public Class OrdToolsTests
         Assert.Equal(0.0, Credit(), 2)
         Assert.Equal(OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed, CType(LastOrder(OrdersTools.OrdersTypes.CustomGUIService)("OrderStatus"), OrdersTools.OrderStatuses))
     End Sub
-    ' The sales department's monitor lists the centre's unpaid orders: it cancels a new student's
-    ' order (J12: the account made when it was placed is deleted), discounts a credit order by 10%
-    ' and then by 20 EUR in all (J13), and exports the listed orders to Excel (J14).
+    ' The sales department's monitor lists the centre's unpaid orders, and centre 200's order 900 of no
+    ' cost: it cancels a new student's order (J12: the account made when it was placed is deleted),
+    ' discounts a credit order by 10% and then by 20 EUR in all (J13), and exports the listed orders to
+    ' Excel, each with its centre's client (J14).
     <Fact>
     Public Sub TheSalesDepartmentCancelsDiscountsAndExportsUnpaidOrders()
         SetCredit(0, StrategyOnPlacement:=4)
@@ -290,7 +292,8 @@ Public Class OrdToolsTests
             Dim types = Find(Of CheckedListBox)(frm, "OrdersTypesToInclude")
             PumpUntil(Function() types.Items.Count > 0 AndAlso types.CheckedItems.Count = types.Items.Count)
             Find(Of CheckBox)(frm, "CentersFilterOn").Checked = True
-            Find(Of TextBox)(frm, "CentersToInclude").Text = CStr(Client)
+            Find(Of TextBox)(frm, "CentersToInclude").Text = Client & ",200"
+            Find(Of CheckBox)(frm, "ShowNoCostOrder").Checked = True
             Click(frm, "ShowOrders")
             Dim orders = Find(Of ListBox)(frm, "OrdersList")
             Dim Pick = Sub(ID As Object)
@@ -329,6 +332,8 @@ Public Class OrdToolsTests
             Assert.Equal(70D, CDec(sheet(row, 3)))
             Assert.Equal("100 - Frontistirio Dokimis", sheet(row, 10))
             Assert.Equal("Πιστωτικό υπόλοιπο", sheet(row, 11))
+            Dim noCost = Enumerable.Range(1, orders.Items.Count).Single(Function(r) CInt(sheet(r, 13)) = 900)
+            Assert.Equal({"200", "Frontistirio Dokimis"}, {sheet(noCost, 8), sheet(noCost, 9)})
         End Using
     End Sub
     ' A new student's order without the student's name is refused with the form's message, and

@@ -80,7 +80,8 @@ Public Class ProductCodesTests
         Assert.Equal(a.Code & vbTab & "Αγγλικά B2" & vbNewLine, Clipboard.GetText())
     End Sub
 
-    ' G10 edit: pcEdit saves the changed product and re-signs the code, which Security then accepts.
+    ' G10 edit: pcEdit saves the changed product and the suspension and re-signs the code, which Security
+    ' then accepts.
     <Fact>
     Public Sub EditSavesTheCodeAndSignsItAgain()
         Dim c = NewCode(100, Today.AddYears(1))
@@ -89,6 +90,12 @@ Public Class ProductCodesTests
         Dim Edit = Application.OpenForms.OfType(Of GlobalManager.pcEdit)().Single()
         Assert.Equal(c.Code, Find(Of TextBox)(Edit, "ProductCode").Text)
         Find(Of ComboBox)(Edit, "cboAvailableProductsID").SelectedValue = 1600
+        ' Ticked as a click does, which gives the box the focus; the click on the submit button takes it,
+        ' and the box's validation writes the tick into the code's row.
+        Dim Suspended = Find(Of CheckBox)(Edit, "Suspended")
+        Suspended.Select()
+        Suspended.Checked = True
+        Find(Of Button)(Edit, "SubmitChanges").Select()
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK", "OK")
         Click(Edit, "SubmitChanges")
@@ -96,8 +103,25 @@ Public Class ProductCodesTests
         Assert.Equal(2, Seen.Count)
         Assert.DoesNotContain("δεν", Seen(1))
         Assert.Equal(1600, sec.GetAvailableProductsID(c.ID))
+        Assert.True(CBool(Value("SELECT `Suspended` FROM `tblProductCodesGlobal` WHERE `ID` = " & c.ID)))
         Assert.True(sec.IsGlobalProductCodeRecordSignOk(c.ID))
         Assert.Equal(Value("SELECT `Sign` FROM `tblProductCodesGlobal` WHERE `ID` = " & c.ID), Find(Of TextBox)(Edit, "Sign").Text)
+    End Sub
+
+    ' G10 edit of db/seed.sql's codes (db/load.sh signs them): each opens in pcEdit with no message, its
+    ' sign valid.
+    <Fact>
+    Public Sub TheSeededCodesOpenInTheEditorSigned()
+        For Each ID In {1400, 1401}
+            Dim Seen As New List(Of String)
+            AnswerMsgBox(Seen, "OK")
+            Dim frm = CodesManagerShowing(CStr(Value("SELECT `ProductCode` FROM `tblProductCodesGlobal` WHERE `ID` = " & ID)), ID)
+            Click(frm, "EditProductCode")
+            Assert.Empty(Seen)
+            Click(Application.OpenForms.OfType(Of GlobalManager.pcEdit)().Single(), "SignCheck")
+            Assert.Equal({"Η ψηφιακή υπογραφή του κωδικού είναι έγκυρη."}, Seen)
+            CloseAll()
+        Next
     End Sub
 
     ' G10 restricted edit: only the products of the code's subscription are offered.

@@ -115,8 +115,9 @@ Public Class SelleZoTests
     End Sub
 
     ' OrderSystemSetForm from the manager, on db/seed.sql's centre administrator (centreadmin, centre 100):
-    ' shows the centre's credit policy and the user's order rights (all on), and Apply writes the policy
-    ' and binds the centre to the beacon. The centre's policy and beacon are put back after.
+    ' shows the centre's credit policy, the user's order rights (all on) and, on the form's own thread, the
+    ' beacon box ticked; Apply writes the policy, and binds the centre to the beacon only while the box is
+    ' ticked. The centre's policy and beacon are put back after.
     <Fact>
     Public Sub OrderSystemSetFormEnablesOrderingAndTheBeaconForTheUsersCentre()
         Dim Sales = f.Server(mySQLServer.mySQLServers.garnero_sales)
@@ -129,18 +130,23 @@ Public Class SelleZoTests
             Sub(o)
                 PumpUntil(Function() Find(Of Button)(o, "ApplyButton").Enabled)
                 Assert.True(Find(Of CheckBox)(o, "OrderButtonsEnable").Checked)
-                Assert.True(Find(Of CheckBox)(o, "BeaconEnable").Checked)
+                Dim Beacon = Find(Of CheckBox)(o, "BeaconEnable")
+                Assert.True(Beacon.Visible AndAlso Beacon.Checked AndAlso Not Beacon.InvokeRequired)
                 Assert.Equal(Credit, Find(Of NumericUpDown)(o, "CreditSum").Value)
                 Find(Of ComboBox)(o, "CreditStrategyOnOrderPlacement").SelectedValue = 3
                 Find(Of NumericUpDown)(o, "CreditDaysOnOrderPlacement").Value = 30
-                AnswerMsgBox(Seen, "OK")
+                AnswerMsgBox(Seen, "OK", "OK")
+                Beacon.Checked = False
+                Find(Of Button)(o, "ApplyButton").PerformClick()
+                Assert.Equal(0, CInt(Athina.GetDataTable("SELECT Status FROM tblClients_NeedBeacon WHERE cboCenterCode = 100").Rows(0)(0)))
+                Beacon.Checked = True
                 Find(Of Button)(o, "ApplyButton").PerformClick()
                 o.Close()
             End Sub)
         Try
             Find(Of Button)(Manager, "SetOrderSystemButton").PerformClick()
 
-            Assert.Equal("Η εφαρμογή έγινε με επιτυχία.", Assert.Single(Seen))
+            Assert.Equal({"Η εφαρμογή έγινε με επιτυχία.", "Η εφαρμογή έγινε με επιτυχία."}, Seen)
             Dim Rights = Apps.GetDataTable("SELECT p.ClientOrdersVisible, p.CCPVisible, p.BeaconActive, cm.RenewSubscriptionCodesVisible, sm.UserExtendAccountVisible FROM tblGMUser_Params p, tblGMUser_CM_Params cm, tblGMUser_SM_Params sm " &
                                            "WHERE p.cboUsersID = 1400 AND cm.cboUsersID = 1400 AND sm.cboUsersID = 1400").Rows(0)
             Assert.All(Rights.ItemArray, Sub(v) Assert.Equal(1, Convert.ToInt32(v)))

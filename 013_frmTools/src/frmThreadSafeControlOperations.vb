@@ -2,8 +2,9 @@ Imports System.Windows.Forms
 Imports System.Drawing
 ''' <summary>
 ''' Every setter follows the same pattern. Off the UI thread, it re-invokes itself through the
-''' target control's Invoke, which runs the call on the thread that made the control and blocks the
-''' caller until it finishes. On that second pass InvokeRequired is False, so the else branch
+''' Invoke of the target control or, while the target has no handle yet, of its nearest parent that
+''' has one (MarshalingControl), which runs the call on the thread that made that control and blocks
+''' the caller until it finishes. On that second pass InvokeRequired is False, so the else branch
 ''' performs the change. (Under Mono a form still in its Load event reports no InvokeRequired, so
 ''' marshalling through the form would call the setter again on the calling thread without end.)
 ''' Targets are typed Object and accessed late-bound, so a member the object lacks fails only at
@@ -18,13 +19,26 @@ Public Class frmThreadSafeControlOperations
     Public Sub New(ByRef cForm As Form)
     End Sub
 
+    ''' <summary>
+    ''' The control whose thread a change of myControl must run on, as .NET's InvokeRequired finds
+    ''' it: myControl, or while it has no handle its nearest parent with one (Mono asks only the
+    ''' control itself). Anything else, or a control with no such parent, is returned as it is.
+    ''' </summary>
+    Private Function MarshalingControl(ByVal myControl As Object) As Object
+        Dim Marshaling As Control = TryCast(myControl, Control)
+        Do While Marshaling IsNot Nothing AndAlso Not Marshaling.IsHandleCreated AndAlso Marshaling.Parent IsNot Nothing
+            Marshaling = Marshaling.Parent
+        Loop
+        Return If(Marshaling, myControl)
+    End Function
+
     Delegate Sub SetEnabledCallback(ByVal myControl As Object, ByVal enabled As Boolean)
     Public Sub SetEnabled(ByVal myControl As Object, ByVal enabled As Boolean)
-        ' If the control's handle has not yet been created, InvokeRequired is False, so the
+        ' If neither the control nor a parent has a handle yet, InvokeRequired is False, so the
         ' property is set directly on the calling thread.
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetEnabledCallback(AddressOf SetEnabled)
-            myControl.Invoke(d, myControl, enabled)
+            MarshalingControl(myControl).Invoke(d, myControl, enabled)
         Else
             myControl.Enabled = enabled
         End If
@@ -32,9 +46,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetTextCallback(ByVal myControl As Object, ByVal text As String)
     Public Sub SetText(ByVal myControl As Object, ByVal text As String)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetTextCallback(AddressOf SetText)
-            myControl.Invoke(d, myControl, text)
+            MarshalingControl(myControl).Invoke(d, myControl, text)
         Else
             myControl.text = text
         End If
@@ -46,9 +60,9 @@ Public Class frmThreadSafeControlOperations
     ''' ToolStrip items, which have no InvokeRequired of their own.
     ''' </summary>
     Public Sub SetTextOfObject(ByVal myControlToCheckThread As Object, ByVal text As String, ObjectToSetText As Object)
-        If (myControlToCheckThread.InvokeRequired) Then
+        If (MarshalingControl(myControlToCheckThread).InvokeRequired) Then
             Dim d As New SetTextOfObjectCallback(AddressOf SetTextOfObject)
-            myControlToCheckThread.Invoke(d, myControlToCheckThread, text, ObjectToSetText)
+            MarshalingControl(myControlToCheckThread).Invoke(d, myControlToCheckThread, text, ObjectToSetText)
         Else
             ObjectToSetText.text = text
         End If
@@ -61,9 +75,9 @@ Public Class frmThreadSafeControlOperations
     ''' caller.
     ''' </summary>
     Public Sub SetValue(ByVal myControl As Object, ByVal value As Double)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetValueCallback(AddressOf SetValue)
-            myControl.Invoke(d, myControl, value)
+            MarshalingControl(myControl).Invoke(d, myControl, value)
         Else
             myControl.Value = value
         End If
@@ -71,9 +85,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetVisibleCallback(ByVal myControl As Object, ByVal visible As Boolean)
     Public Sub SetVisible(ByVal myControl As Object, ByVal visible As Boolean)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetVisibleCallback(AddressOf SetVisible)
-            myControl.Invoke(d, myControl, visible)
+            MarshalingControl(myControl).Invoke(d, myControl, visible)
         Else
             myControl.visible = visible
         End If
@@ -81,9 +95,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetForeColorCallback(ByVal myControl As Object, ByVal forecolor As Color)
     Public Sub SetForeColor(ByVal myControl As Object, ByVal forecolor As Color)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetForeColorCallback(AddressOf SetForeColor)
-            myControl.Invoke(d, myControl, forecolor)
+            MarshalingControl(myControl).Invoke(d, myControl, forecolor)
         Else
             myControl.ForeColor = forecolor
         End If
@@ -91,9 +105,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetForeColorOfObjectCallback(ByVal myControl As Object, ByVal forecolor As Color, ObjectToSetForeColor As Object)
     Public Sub SetForeColorOfObject(ByVal myControlToCheckThread As Object, ByVal forecolor As Color, ObjectToSetForeColor As Object)
-        If (myControlToCheckThread.InvokeRequired) Then
+        If (MarshalingControl(myControlToCheckThread).InvokeRequired) Then
             Dim d As New SetForeColorOfObjectCallback(AddressOf SetForeColorOfObject)
-            myControlToCheckThread.Invoke(d, myControlToCheckThread, forecolor, ObjectToSetForeColor)
+            MarshalingControl(myControlToCheckThread).Invoke(d, myControlToCheckThread, forecolor, ObjectToSetForeColor)
         Else
             ObjectToSetForeColor.ForeColor = forecolor
         End If
@@ -101,18 +115,18 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetBackColorCallback(ByVal myControl As Object, ByVal forecolor As Color)
     Public Sub SetBackColor(ByVal myControl As Object, ByVal backcolor As Color)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetBackColorCallback(AddressOf SetBackColor)
-            myControl.Invoke(d, myControl, backcolor)
+            MarshalingControl(myControl).Invoke(d, myControl, backcolor)
         Else
             myControl.BackColor = backcolor
         End If
     End Sub
     Delegate Sub SetDataSourceCallback(ByVal myControl As Object, ByVal DataSource As Object)
     Public Sub SetDataSource(ByVal myControl As Object, ByVal DataSource As Object)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetDataSourceCallback(AddressOf SetDataSource)
-            myControl.Invoke(d, myControl, DataSource)
+            MarshalingControl(myControl).Invoke(d, myControl, DataSource)
         Else
             myControl.DataSource = DataSource
         End If
@@ -120,9 +134,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetDisplayMemberCallback(ByVal myControl As Object, ByVal DisplayMember As String)
     Public Sub SetDisplayMember(ByVal myControl As Object, ByVal DisplayMember As String)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetDisplayMemberCallback(AddressOf SetDisplayMember)
-            myControl.Invoke(d, myControl, DisplayMember)
+            MarshalingControl(myControl).Invoke(d, myControl, DisplayMember)
         Else
             myControl.DisplayMember = DisplayMember
         End If
@@ -130,9 +144,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetValueMemberCallback(ByVal myControl As Object, ByVal ValueMember As String)
     Public Sub SetValueMember(ByVal myControl As Object, ByVal ValueMember As String)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetValueMemberCallback(AddressOf SetValueMember)
-            myControl.Invoke(d, myControl, ValueMember)
+            MarshalingControl(myControl).Invoke(d, myControl, ValueMember)
         Else
             myControl.ValueMember = ValueMember
         End If
@@ -141,9 +155,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetTopCallback(ByVal myControl As Object, ByVal Top As Integer)
     Public Sub SetTop(ByVal myControl As Object, ByVal Top As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetTopCallback(AddressOf SetTop)
-            myControl.Invoke(d, myControl, Top)
+            MarshalingControl(myControl).Invoke(d, myControl, Top)
         Else
             myControl.Top = Top
         End If
@@ -151,18 +165,18 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetLeftCallback(ByVal myControl As Object, ByVal Left As Integer)
     Public Sub SetLeft(ByVal myControl As Object, ByVal Left As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetLeftCallback(AddressOf SetLeft)
-            myControl.Invoke(d, myControl, Left)
+            MarshalingControl(myControl).Invoke(d, myControl, Left)
         Else
             myControl.Left = Left
         End If
     End Sub
     Delegate Sub SetWidthCallback(ByVal myControl As Object, ByVal Width As Integer)
     Public Sub SetWidth(ByVal myControl As Object, ByVal Width As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetWidthCallback(AddressOf SetWidth)
-            myControl.Invoke(d, myControl, Width)
+            MarshalingControl(myControl).Invoke(d, myControl, Width)
         Else
             myControl.Width = Width
         End If
@@ -170,9 +184,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetHeightCallback(ByVal myControl As Object, ByVal Height As Integer)
     Public Sub SetHeight(ByVal myControl As Object, ByVal Height As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetHeightCallback(AddressOf SetHeight)
-            myControl.Invoke(d, myControl, Height)
+            MarshalingControl(myControl).Invoke(d, myControl, Height)
         Else
             myControl.Height = Height
         End If
@@ -180,9 +194,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetSelectedIndexCallback(ByVal myControl As Object, ByVal SelectedIndex As Integer)
     Public Sub SetSelectedIndex(ByVal myControl As Object, ByVal SelectedIndex As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetSelectedIndexCallback(AddressOf SetSelectedIndex)
-            myControl.Invoke(d, myControl, SelectedIndex)
+            MarshalingControl(myControl).Invoke(d, myControl, SelectedIndex)
         Else
             myControl.SelectedIndex = SelectedIndex
 
@@ -191,9 +205,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetSelectedValueCallback(ByVal myControl As Object, ByVal SelectedValue As Integer)
     Public Sub SetSelectedValue(ByVal myControl As Object, ByVal SelectedValue As Integer)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetSelectedValueCallback(AddressOf SetSelectedValue)
-            myControl.Invoke(d, myControl, SelectedValue)
+            MarshalingControl(myControl).Invoke(d, myControl, SelectedValue)
         Else
             myControl.SelectedValue = SelectedValue
 
@@ -203,9 +217,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetItemCheckedCallback(ByVal myControl As Object, ByVal Index As Integer, ByVal value As Boolean)
     Public Sub SetItemChecked(ByVal myControl As Object, ByVal Index As Integer, ByVal value As Boolean)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetItemCheckedCallback(AddressOf SetItemChecked)
-            myControl.Invoke(d, myControl, Index, value)
+            MarshalingControl(myControl).Invoke(d, myControl, Index, value)
         Else
             myControl.SetItemChecked(Index, value)
         End If
@@ -218,9 +232,9 @@ Public Class frmThreadSafeControlOperations
     ''' pulled into range. The order of SetMinimum and SetMaximum calls therefore matters.
     ''' </summary>
     Public Sub SetMinimum(ByVal myControl As Object, ByVal Minimum As Decimal)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetMinimumCallback(AddressOf SetMinimum)
-            myControl.Invoke(d, myControl, Minimum)
+            MarshalingControl(myControl).Invoke(d, myControl, Minimum)
         Else
             myControl.Minimum = Minimum
         End If
@@ -228,9 +242,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetMaximumCallback(ByVal myControl As Object, ByVal Maximum As Decimal)
     Public Sub SetMaximum(ByVal myControl As Object, ByVal Maximum As Decimal)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetMaximumCallback(AddressOf SetMaximum)
-            myControl.Invoke(d, myControl, Maximum)
+            MarshalingControl(myControl).Invoke(d, myControl, Maximum)
         Else
             myControl.Maximum = Maximum
         End If
@@ -239,9 +253,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetIncrementCallback(ByVal myControl As Object, ByVal Increment As Decimal)
     Public Sub SetIncrement(ByVal myControl As Object, ByVal Increment As Decimal)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetIncrementCallback(AddressOf SetIncrement)
-            myControl.Invoke(d, myControl, Increment)
+            MarshalingControl(myControl).Invoke(d, myControl, Increment)
         Else
             myControl.Increment = Increment
         End If
@@ -249,9 +263,9 @@ Public Class frmThreadSafeControlOperations
 
     Delegate Sub SetCheckedCallback(ByVal myControl As Object, ByVal Checked As Boolean)
     Public Sub SetChecked(ByVal myControl As Object, ByVal Checked As Boolean)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New SetCheckedCallback(AddressOf SetChecked)
-            myControl.Invoke(d, myControl, Checked)
+            MarshalingControl(myControl).Invoke(d, myControl, Checked)
         Else
             myControl.Checked = Checked
         End If
@@ -264,9 +278,9 @@ Public Class frmThreadSafeControlOperations
     ''' </summary>
     Public Function GetHandle(ByVal myControl As Object) As IntPtr
         Dim Handle As Object
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New GetHandleCallback(AddressOf GetHandle)
-            Handle = myControl.Invoke(d, myControl)
+            Handle = MarshalingControl(myControl).Invoke(d, myControl)
             Return (CType(Handle, IntPtr))
         Else
             Handle = myControl.Handle
@@ -279,9 +293,9 @@ Public Class frmThreadSafeControlOperations
     ''' myControl must expose Close, in practice a Form.
     ''' </summary>
     Public Sub CloseForm(ByVal myControl As Object)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New CloseFormCallback(AddressOf CloseForm)
-            myControl.Invoke(d, myControl)
+            MarshalingControl(myControl).Invoke(d, myControl)
         Else
             myControl.close()
         End If
@@ -292,9 +306,9 @@ Public Class frmThreadSafeControlOperations
     ''' Refresh repaints at once rather than waiting for the message queue.
     ''' </summary>
     Public Sub RefreshControl(ByVal myControl As Object)
-        If (myControl.InvokeRequired) Then
+        If (MarshalingControl(myControl).InvokeRequired) Then
             Dim d As New RefreshCallback(AddressOf RefreshControl)
-            myControl.Invoke(d, myControl)
+            MarshalingControl(myControl).Invoke(d, myControl)
         Else
             myControl.Refresh()
         End If

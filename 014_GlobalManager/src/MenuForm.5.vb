@@ -360,6 +360,7 @@ Partial Public Class MenuForm
                                     Loop Until Me.StopBeacon Or i2 > sleepSeconds
                                 End If
                             Loop While Not Me.StopBeacon
+                        Catch te As Threading.ThreadAbortException
                         Catch ex As Exception
                             'ΔΕΝ αφήνουμε να σταματήσει ο φάρος, επειδή ήρθε κάποιο σφάλμα
                             Dim myMsgBox As New MyMsgBox("Σφάλμα φάρου", ex.Message, True, 10)
@@ -369,6 +370,7 @@ Partial Public Class MenuForm
                     Loop While Not Me.StopBeacon
                 End If
             End If
+        Catch te As Threading.ThreadAbortException
         Catch ex As Exception
             ' This catch covers only the setup before the loop. Once the loop runs, errors are
             ' caught inside it and the beacon continues.

@@ -94,7 +94,7 @@ Public Class pcEdit
                                  "@kID", cboKentroID.Text,
                                  "@CrDate", Date.Parse(CreationDate.Text).ToString("yyyy-MM-dd"),
                                  "@ExDate", Date.Parse(ExpireDate.Text).ToString("yyyy-MM-dd"),
-                                 "@Sp", Suspended.Checked,
+                                 "@Sp", sTools.mySQLServer.ConvertBooleanToMySqlValue(Suspended.Checked),
                                  "@KBToDownloadAllowed", KBToDownloadAllowed.Value,
                                  "@hourslimit", Int(HoursLimit.Value),
                                  "@pcID", ID.Text

@@ -222,7 +222,6 @@ Partial Class OrdersPaymentsMonitorForm
         Me.DiscountNum.Name = "DiscountNum"
         Me.DiscountNum.Size = New System.Drawing.Size(70, 27)
         Me.DiscountNum.TabIndex = 21
-        Me.DiscountNum.UpDownAlign = System.Windows.Forms.LeftRightAlignment.Left
         '
         'ApplyDiscountButton
         '

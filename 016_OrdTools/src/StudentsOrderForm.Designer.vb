@@ -126,7 +126,6 @@ Partial Class StudentsOrderForm
         Me.Duration.Name = "Duration"
         Me.Duration.Size = New System.Drawing.Size(104, 27)
         Me.Duration.TabIndex = 6
-        Me.Duration.UpDownAlign = System.Windows.Forms.LeftRightAlignment.Left
         '
         'ExtraOptionsButton
         '
@@ -144,7 +143,6 @@ Partial Class StudentsOrderForm
         Me.HoursLimit.Name = "HoursLimit"
         Me.HoursLimit.Size = New System.Drawing.Size(104, 27)
         Me.HoursLimit.TabIndex = 5
-        Me.HoursLimit.UpDownAlign = System.Windows.Forms.LeftRightAlignment.Left
         '
         'Label5
         '
