@@ -102,15 +102,7 @@ Public Class GlobalManagerToolsTests
         Next
         ' Each student is given the other's package.
         Dim Choices As New Dictionary(Of String, Integer) From {{"Νικολάου Ελένη" & vbNewLine & "Ευπαθείς, Target B2", 3}, {"Δημητρίου Κώστας" & vbNewLine & "Κανονικό, Target C1/C2", 0}}
-        Dim Choose As Action(Of SMTools.UserModifyAccountSelector) = Nothing
-        Choose = Sub(Selector)
-                     Dim Choice = Choices(Find(Of Label)(Selector, "StudentNameLabel").Text)
-                     Choices.Remove(Find(Of Label)(Selector, "StudentNameLabel").Text)
-                     If Choices.Count > 0 Then WhenShown(Of SMTools.UserModifyAccountSelector)(Choose)
-                     Find(Of ListBox)(Selector, "ListBox1").SelectedIndex = Choice
-                     Find(Of Button)(Selector, "OkButton").PerformClick()
-                 End Sub
-        WhenShown(Of SMTools.UserModifyAccountSelector)(Choose)
+        SMToolsTests.ChoosePackages(Choices)
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK")
         Click(Manager, "UserModifyAccount")

@@ -643,17 +643,8 @@ Public Class SMToolsTests
         Next
         AddStudent("smnoorder")
         ' Each selector is answered by the current package that it shows: smflex1 takes row 3, smflex2 row 0, smflex3 cancels.
-        Dim Choices As New Dictionary(Of String, Integer) From {{"Ευπαθείς, Target B2", 3}, {"Κανονικό, Target C1/C2", 0}, {"Ευπαθείς , Target C1/C2", -1}}
-        Dim Choose As Action(Of UserModifyAccountSelector) = Nothing
-        Choose = Sub(Selector)
-                     Dim Current = Find(Of Label)(Selector, "StudentNameLabel").Text.Split({vbNewLine}, StringSplitOptions.None)(1)
-                     Dim Choice = Choices(Current)
-                     Choices.Remove(Current)
-                     If Choices.Count > 0 Then WhenShown(Of UserModifyAccountSelector)(Choose)
-                     Find(Of ListBox)(Selector, "ListBox1").SelectedIndex = Choice
-                     Click(Selector, If(Choice < 0, "CancelButton", "OkButton"))
-                 End Sub
-        WhenShown(Of UserModifyAccountSelector)(Choose)
+        Dim Choices As New Dictionary(Of String, Integer) From {{"Papa Maria" & vbNewLine & "Ευπαθείς, Target B2", 3}, {"Papa Maria" & vbNewLine & "Κανονικό, Target C1/C2", 0}, {"Papa Maria" & vbNewLine & "Ευπαθείς , Target C1/C2", -1}}
+        ChoosePackages(Choices)
         SelectStudents("smmodify", "smnoorder", "smflex1", "smflex2", "smflex3")
         Dim Seen As New List(Of String)
         AnswerMsgBox(Seen, "OK")
@@ -666,6 +657,21 @@ Public Class SMToolsTests
         Assert.Contains("Student Real ID : " & RealIDs("smflex2") & vbCrLf & "Το πακέτο του μαθητή άλλαξε σε : Ευπαθείς, Target B2", Text)
         Assert.Contains("Student Real ID : " & RealIDs("smflex3") & vbCrLf & "Η αλλαγή ακυρώθηκε.", Text)
         Assert.Equal("1, 1, 1 / 20, 37, 61 / 19, 34, 58 / 19, 35, 59", CStr(f.Sales.GetDataTable("SELECT GROUP_CONCAT(CONCAT_WS(', ', cboStudentProductsID, cboStudentProductsEducationsID, cboStudentProductsEducationsVersionsID) ORDER BY ID SEPARATOR ' / ') FROM tblOrdersStudents WHERE cboUserRealID IN (" & String.Join(",", RealIDs.Values) & ")").Rows(0)(0)))
+    End Sub
+
+    ' Answers each account-type selector that shows by the student and current package that it names:
+    ' the row of Choices to take, or -1 to cancel. Each answered selector leaves Choices.
+    Friend Shared Sub ChoosePackages(Choices As Dictionary(Of String, Integer))
+        Dim Choose As Action(Of UserModifyAccountSelector) = Nothing
+        Choose = Sub(Selector)
+                     Dim Current = Find(Of Label)(Selector, "StudentNameLabel").Text
+                     Dim Choice = Choices(Current)
+                     Choices.Remove(Current)
+                     If Choices.Count > 0 Then WhenShown(Of UserModifyAccountSelector)(Choose)
+                     Find(Of ListBox)(Selector, "ListBox1").SelectedIndex = Choice
+                     Find(Of Button)(Selector, If(Choice < 0, "CancelButton", "OkButton")).PerformClick()
+                 End Sub
+        WhenShown(Of UserModifyAccountSelector)(Choose)
     End Sub
 
     ' J15: with the new method on, the instructions template (fetched from the remote path that
