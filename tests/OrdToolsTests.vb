@@ -69,14 +69,15 @@ Public Class OrdToolsTests
         Return f.Sales.GetDataTable("SELECT * FROM `tblOrders` WHERE `cboClientID` = " & Client & If(OrderType > 0, " AND `cboOrderTypesID` = " & OrderType, "") & " ORDER BY `ID` DESC LIMIT 1").Rows(0)
     End Function
 
-    ' Shows the form and waits until it is shown, the control that its background load enables is on and the load has ended.
+    ' Shows the form and waits until its background load has ended, it is shown and the control that
+    ' the load enables is on.
     Private Function Shown(Of T As Form)(frm As T, ReadyControl As String) As T
         Dim IsShown As Boolean
         AddHandler frm.Shown, Sub() IsShown = True
         frm.Show()
+        WaitForLoaders(frm)
         Dim c = Find(Of Control)(frm, ReadyControl)
         PumpUntil(Function() IsShown AndAlso c.Enabled)
-        WaitForLoaders(frm)
         Return frm
     End Function
 
@@ -225,7 +226,8 @@ Public Class OrdToolsTests
         Assert.Equal(100, CInt(athina.GetDataTable("SELECT `cboAvailableSubscriptionsID` FROM `tblProductCodesSubscriptions` WHERE `cboProductCodesGlobalID` = " & code("ID")).Rows(0)(0)))
         Assert.NotEqual(codes.Rows(0)("cboProductCodesGlobalID"), codes.Rows(1)("cboProductCodesGlobalID"))
 
-        Using frm = Shown(New SubscriptionCodesOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, {CInt(code("ID"))}), "SubscriptionsList")
+        ' The renewal's load ends with its subscriptions list locked to the code's own subscription.
+        Using frm = Shown(New SubscriptionCodesOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, {CInt(code("ID"))}), "RenewAllWithSubscriptionSelectedRadioButton")
             Find(Of RadioButton)(frm, "RenewAllWithSubscriptionSelectedRadioButton").Checked = True
             Assert.True(Find(Of Button)(frm, "OrderPlacement").Enabled)
             PlaceOrder(frm)
