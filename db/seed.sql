@@ -74,7 +74,9 @@ INSERT INTO `garnero_athina`.`tblClients_NeedBeacon` (`cboCenterCode`, `Status`)
 -- order's EnotitesIncluded/EnotitesSelected, and the order's execution gives the student those units, which the
 -- student manager names by tblSMEnotites.
 INSERT INTO `mylesson_ldb`.`tblEnotites` (`ID`, `Name`, `ViewOrder`, `RealID`) VALUES (1001, 'Ενότητα Α', 1, 1001), (1002, 'Ενότητα Β', 2, 1002), (1003, 'Ενότητα Γ', 3, 1003);
-INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`) VALUES (100, 'Αγγλικά B2', '', 'Home', 1);
+-- Signed as AvPrEditCreate signs a product it saves, under the Greek culture of the program's users (a sign of Greek
+-- text depends on it), as product 1600 below.
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`, `Sign`) VALUES (100, 'Αγγλικά B2', '', 'Home', 1, '0351120I23523403505023>2103511010211=0204503322P4Z4\\2PC03503510Zb0450350511^0350450350350450350G');
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (100, 'Ετήσια συνδρομή', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (100, 100, 1);
 INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `myExcelID`, `ViewOrder`, `IsVisible`, `PrepaidProduct`, `MinHours`, `HoursStep`, `FreeHoursSet`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `ProductExtraOptionsDataTable`, `StudentExtraOptionsDataTable`, `CreditOnlyPay`, `StudentType`, `ReturnHoursLeftAfterExpire`) VALUES
@@ -234,7 +236,7 @@ INSERT INTO `garnero_athina`.`tblGPApp_CenterParams_CustomGUI` (`cboKodikosKentr
 -- RecordingForm): a centre (1600, the same title as 100), a second product (1600) that the yearly subscription 1600 offers beside
 -- product 100 (the restricted edit switches between them), a recorded PC and a student of the centre.
 INSERT INTO `garnero_athina`.`tblClients` (`ID`, `Title`, `TitleDec`) VALUES (1600, '0010331120G11510<E00100111211511211110=0P0111=0=1G1G0=1=10106', 'Frontistirio Dokimis');
-INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`) VALUES (1600, 'Αγγλικά C1', '', 'School', 1);
+INSERT INTO `garnero_athina`.`tblAvailableProducts` (`ID`, `ProductName`, `ProductType`, `ProductPlatform`, `IsProductVisible`, `Sign`) VALUES (1600, 'Αγγλικά C1', '', 'School', 1, '11=0ZT03523423<3505022R350451000b1020350G10503522122P5504[^0330351120350010010451120450D03504Z3504505003510Z35001');
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptions` (`ID`, `SubscriptionName`, `myExcelID`) VALUES (1600, 'Ετήσια συνδρομή School', 5);
 INSERT INTO `garnero_athina`.`tblAvailableSubscriptionsProducts` (`cboAvailableSubscriptionsID`, `cboAvailableProductsID`, `ViewOrder`) VALUES (1600, 100, 1), (1600, 1600, 2);
 INSERT INTO `garnero_athina`.`tblPCsRecorded` (`ID`, `PCName`) VALUES (1600, 'PC-1600');
@@ -278,3 +280,15 @@ INSERT INTO `garnero_athina`.`tblEnotitesUsers` (`cboUserID`, `cboUserRealID`, `
 INSERT INTO `garnero_sales`.`tblOrdersStudents` (`cboOrdersID`, `cboStudentProductsID`, `cboUserRealID`, `HoursBought`, `DurationBought`, `sUsername`, `sSurName`, `sName`, `sPhones`, `sPassword`, `sStudentMessage`, `sOtherInfo`, `sSpecialCategory`, `OrderType`, `ActiveOrder`, `cboStudentProductsEducationsID`, `cboStudentProductsEducationsVersionsID`, `sStudentType`, `EnotitesIncluded`, `EnotitesSelected`, `cboAvailableProductsID`, `ExtraOptionsDataTable`, `cboProductCodesGlobalID`, `SecondsBought`, `IsOrderWaiting`, `ExpireDTOfAccount`) VALUES
   (1406, 19, 1406, 40, 365, 'flexb2', 'Νικολάου', 'Ελένη', '', 'pass1406', '', '', '', 1, 1, 34, 58, 1, '1101,1102,1103,1104,1105', '1101,1102,1103,1104,1105', 56, '', 0, 144000, 0, NOW() + INTERVAL 11 MONTH),
   (1407, 20, 1407, 40, 365, 'flexb1', 'Δημητρίου', 'Κώστας', '', 'pass1407', '', '', '', 1, 1, 37, 61, 1, '1151,1152,1153,1154,1155', '1151,1152,1153,1154,1155', 61, '', 0, 144000, 0, NOW() + INTERVAL 11 MONTH);
+-- The flex Cert packages of those orders, as UserModifyAccountSelector names them: product 19 (Ευπαθείς) and 20
+-- (Κανονικό), each with its Target B2 and Target C1/C2 education (34-37) and their versions (58-61) on Flex B2
+-- (product 56) or Flex B1 (61) with its units. No export category (myExcelID -1: the export writes the package's
+-- name) and no price: they are not offered for new orders.
+INSERT INTO `garnero_sales`.`tblStudentProducts` (`ID`, `ProductName`, `myExcelID`, `ViewOrder`, `IsVisible`, `PrepaidProduct`, `MinHours`, `HoursStep`, `FreeHoursSet`, `MinDuration`, `DurationStep`, `FreeDurationSet`, `ProductExtraOptionsDataTable`, `StudentExtraOptionsDataTable`, `CreditOnlyPay`, `StudentType`, `ReturnHoursLeftAfterExpire`) VALUES
+  (19, 'Flex Cert Ευπαθείς', -1, 19, 0, 0, 40, 0, 0, 365, 0, 0, '', '', 0, 1, 0), (20, 'Flex Cert Κανονικό', -1, 20, 0, 0, 40, 0, 0, 365, 0, 0, '', '', 0, 1, 0);
+INSERT INTO `garnero_sales`.`tblEducations` (`ID`, `EduName`) VALUES (2, 'Target B2'), (3, 'Target C1/C2');
+INSERT INTO `garnero_sales`.`tblVersions` (`ID`, `VersionName`) VALUES (2, 'Flex B2'), (3, 'Flex B1');
+INSERT INTO `garnero_sales`.`tblStudentProductsEducations` (`ID`, `cboStudentProductsID`, `cboEducationsID`) VALUES (34, 19, 2), (35, 19, 3), (36, 20, 2), (37, 20, 3);
+INSERT INTO `garnero_sales`.`tblStudentProductsEducationsVersions` (`ID`, `cboStudentProductsEducationsID`, `cboEducationsVersionsID`, `cboAvailableProductsID`) VALUES (58, 34, 2, 56), (59, 35, 3, 61), (60, 36, 2, 56), (61, 37, 3, 61);
+INSERT INTO `garnero_sales`.`tblStudentProductsEducationsVersionsEnotites` (`cboStudentProductsEducationsVersionsID`, `cboEnotitaRealID`) SELECT v.`ID`, e.`ID`
+  FROM `garnero_sales`.`tblStudentProductsEducationsVersions` AS v, `garnero_athina`.`tblSMEnotites` AS e WHERE v.`ID` BETWEEN 58 AND 61 AND e.`ID` BETWEEN IF(v.`cboAvailableProductsID` = 56, 1101, 1151) AND IF(v.`cboAvailableProductsID` = 56, 1105, 1155);

@@ -238,6 +238,23 @@ Public Class OrdToolsTests
         Assert.Equal(SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, CType(renewal("OrderType"), SubscriptionCodesOrderForm.SubscriptionCodesOrderType))
         Assert.Equal(expires, CDate(renewal("ExpireDateBeforeOrder")))
     End Sub
+    ' The dashboard's renewal of centre 100's expiring code 1400 (MenuForm's renew button), its data
+    ' loaded before it shows: it opens priced as the code was bought (50 EUR and 24% VAT), with no
+    ' option changed, and the order is placed to await its payment.
+    <Fact>
+    Public Sub ARenewalWhoseDataArriveBeforeItShowsOpensPricedAndIsOrdered()
+        SetCredit(0)
+        Dim Renewal As New SubscriptionCodesOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client, SubscriptionCodesOrderForm.SubscriptionCodesOrderType.RenewCodes, {1400})
+        WaitForLoaders(Renewal)
+        Using frm = Shown(Renewal, "OrderPlacement")
+            Assert.Equal("Κόστος (με ΦΠΑ) : 62€", Find(Of Label)(frm, "PriceLabel").Text)
+            PlaceOrder(frm)
+        End Using
+        Dim Placed = LastOrder(OrdersTools.OrdersTypes.SubscriptionCode)
+        f.Sales.ExecuteSqlCommand("DELETE FROM `tblOrdersSubscriptionCodes` WHERE `cboOrdersID` = " & Placed("ID"))
+        f.Sales.ExecuteSqlCommand("DELETE FROM `tblOrders` WHERE `ID` = " & Placed("ID"))
+        Assert.Equal(OrdersTools.OrderStatuses.HolePaymentPending, CType(Placed("OrderStatus"), OrdersTools.OrderStatuses))
+    End Sub
     ' The school-students service (J5) and the custom-GUI service (J6) bought with credit: each is
     ' switched on for the centre for a year.
     <Fact>
@@ -266,7 +283,8 @@ Public Class OrdToolsTests
     ' The sales department's monitor lists the centre's unpaid orders, and centre 200's order 900 of no
     ' cost: it cancels a new student's order (J12: the account made when it was placed is deleted),
     ' discounts a credit order by 10% and then by 20 EUR in all (J13), and exports the listed orders to
-    ' Excel, each with its centre's client (J14).
+    ' Excel, each with its centre's client and a flex student's order with its package, which its
+    ' view shows too (J14).
     <Fact>
     Public Sub TheSalesDepartmentCancelsDiscountsAndExportsUnpaidOrders()
         SetCredit(0, StrategyOnPlacement:=4)
@@ -296,6 +314,7 @@ Public Class OrdToolsTests
             Find(Of CheckBox)(frm, "CentersFilterOn").Checked = True
             Find(Of TextBox)(frm, "CentersToInclude").Text = Client & ",200"
             Find(Of CheckBox)(frm, "ShowNoCostOrder").Checked = True
+            Find(Of CheckBox)(frm, "ShowHolePaymentDoneAndConfirmed").Checked = True
             Click(frm, "ShowOrders")
             Dim orders = Find(Of ListBox)(frm, "OrdersList")
             Dim Pick = Sub(ID As Object)
@@ -336,6 +355,10 @@ Public Class OrdToolsTests
             Assert.Equal("Πιστωτικό υπόλοιπο", sheet(row, 11))
             Dim noCost = Enumerable.Range(1, orders.Items.Count).Single(Function(r) CInt(sheet(r, 13)) = 900)
             Assert.Equal({"200", "Frontistirio Dokimis"}, {sheet(noCost, 8), sheet(noCost, 9)})
+            Dim flex = Enumerable.Range(1, orders.Items.Count).Single(Function(r) CInt(sheet(r, 13)) = 1406)
+            Assert.Equal("Flex Cert Ευπαθείς > Νικολάου Ελένη (flexb2) - Δημιουργία", sheet(flex, 10))
+            Pick(1406)
+            Assert.Equal("Flex Cert Ευπαθείς", Find(Of TextBox)(frm, "ExtraOrderData_PacketName").Text)
         End Using
     End Sub
     ' A new student's order without the student's name is refused with the form's message, and

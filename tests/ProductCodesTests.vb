@@ -124,6 +124,31 @@ Public Class ProductCodesTests
         Next
     End Sub
 
+    ' G11 edit of db/seed.sql's products: each is signed and opens in the product editor with no
+    ' message, its sign valid under the program's Greek culture.
+    <Fact>
+    Public Sub TheSeededProductsOpenInTheEditorSigned()
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
+        Try
+            Dim Manager = Open(Of GlobalManager.AvailableProductsManager)("m_ProductSetupParams")
+            For Each ID In {100, 1600}
+                Assert.IsType(Of String)(Value("SELECT `Sign` FROM `tblAvailableProducts` WHERE `ID` = " & ID))
+                Dim Seen As New List(Of String)
+                AnswerMsgBox(Seen, "OK")
+                SelectRows(Find(Of DataGridView)(Manager, "AvPrGrid"), {ID})
+                Click(Manager, "EditAvPr")
+                Assert.Empty(Seen)
+                Dim Editor = Application.OpenForms.OfType(Of GlobalManager.AvPrEditCreate)().Last()
+                Click(Editor, "CheckSign")
+                Assert.Equal({"Η ψηφιακή υπογραφή του προϊόντος είναι έγκυρη."}, Seen)
+                Editor.Close()
+            Next
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+    End Sub
+
     ' G10 restricted edit: only the products of the code's subscription are offered.
     <Fact>
     Public Sub RestrictedEditSwitchesAmongTheSubscriptionsProducts()

@@ -832,10 +832,11 @@ Public Class SubscriptionCodesOrderForm
     End Sub
 
     ''' <summary>
-    ''' Pricing is allowed from this point on.
+    ''' Pricing is allowed from this point on; what has already loaded is priced now.
     ''' </summary>
     Private Sub SubscriptionCodesOrderForm_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         Me.FormFullyLoaded = True
+        If SubscriptionsLoaded Then CalcTotalOrderCost()
     End Sub
 
 
