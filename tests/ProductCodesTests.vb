@@ -128,25 +128,22 @@ Public Class ProductCodesTests
     ' message, its sign valid under the program's Greek culture.
     <Fact>
     Public Sub TheSeededProductsOpenInTheEditorSigned()
-        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
-        Try
-            Dim Manager = Open(Of GlobalManager.AvailableProductsManager)("m_ProductSetupParams")
-            For Each ID In {100, 1600}
-                Assert.IsType(Of String)(Value("SELECT `Sign` FROM `tblAvailableProducts` WHERE `ID` = " & ID))
-                Dim Seen As New List(Of String)
-                AnswerMsgBox(Seen, "OK")
-                SelectRows(Find(Of DataGridView)(Manager, "AvPrGrid"), {ID})
-                Click(Manager, "EditAvPr")
-                Assert.Empty(Seen)
-                Dim Editor = Application.OpenForms.OfType(Of GlobalManager.AvPrEditCreate)().Last()
-                Click(Editor, "CheckSign")
-                Assert.Equal({"Η ψηφιακή υπογραφή του προϊόντος είναι έγκυρη."}, Seen)
-                Editor.Close()
-            Next
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = Culture
-        End Try
+        InGreekCulture(
+            Sub()
+                Dim Manager = Open(Of GlobalManager.AvailableProductsManager)("m_ProductSetupParams")
+                For Each ID In {100, 1600}
+                    Assert.IsType(Of String)(Value("SELECT `Sign` FROM `tblAvailableProducts` WHERE `ID` = " & ID))
+                    Dim Seen As New List(Of String)
+                    AnswerMsgBox(Seen, "OK")
+                    SelectRows(Find(Of DataGridView)(Manager, "AvPrGrid"), {ID})
+                    Click(Manager, "EditAvPr")
+                    Assert.Empty(Seen)
+                    Dim Editor = Application.OpenForms.OfType(Of GlobalManager.AvPrEditCreate)().Last()
+                    Click(Editor, "CheckSign")
+                    Assert.Equal({"Η ψηφιακή υπογραφή του προϊόντος είναι έγκυρη."}, Seen)
+                    Editor.Close()
+                Next
+            End Sub)
     End Sub
 
     ' G10 restricted edit: only the products of the code's subscription are offered.
@@ -292,10 +289,15 @@ Public Class ProductCodesTests
     ' program's users (Encrypt's Asc and Chr use its ANSI code page, 1253).
     <Fact>
     Public Sub CopiesAProductWithItsParametersAndDeletesTheCopy()
+        InGreekCulture(AddressOf CopyAndDeleteAProduct)
+    End Sub
+
+    ' Runs Act under the program's Greek culture, which signs of Greek text need.
+    Private Shared Sub InGreekCulture(Act As Action)
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("el-GR")
         Try
-            CopyAndDeleteAProduct()
+            Act()
         Finally
             Threading.Thread.CurrentThread.CurrentCulture = Culture
         End Try
