@@ -16,8 +16,8 @@ Public Class AutoFillUsersForm
         Me.mySQLUsers = mySQLUsers
         Me.mySQLUsersPasswords = mySQLUsersPasswords
         LocalDB = New sTools.accServer
-        ' Path and password are read once, from the designer defaults, so edits to those boxes
-        ' after the form opens do not reach LocalDB.
+        ' Path and password are read here from the designer defaults, and read again from
+        ' those boxes when start is pressed.
         LocalDB.SetLocalDatabaseFullPath(LocalDBPath.Text, LocalDBPassword.Text)
         Dim dt As DataTable = Nothing
         Dim sqlS As String = "SELECT * FROM tblCompleteAutoFillPlans ORDER BY CompleteAutoFillPlanName ASC"
@@ -71,6 +71,7 @@ Public Class AutoFillUsersForm
     End Sub
 
     Private Sub StartAutoFill_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StartAutoFill.Click
+        LocalDB.SetLocalDatabaseFullPath(LocalDBPath.Text, LocalDBPassword.Text)
         AutoFillThread()
     End Sub
 
