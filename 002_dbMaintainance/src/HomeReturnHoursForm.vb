@@ -499,7 +499,9 @@ Public Class HomeReturnHoursForm
 
             Dim cboStudentRealID As Integer = myDataGrid.CurrentRow.Cells("RealID").Value
             Dim OrderStartDT As Date = myDataGrid.CurrentRow.Cells("OrderActivatedDT").Value
-            Dim OrderExpireDT As Date = myDataGrid.CurrentRow.Cells("ExpireDTCalculatedForOrder").Value
+            Dim OrderExpireDT As Date = If(IsDBNull(myDataGrid.CurrentRow.Cells("ExpireDTCalculatedForOrder").Value), _
+                                           myDataGrid.CurrentRow.Cells("OrderExpireDate").Value, _
+                                           myDataGrid.CurrentRow.Cells("ExpireDTCalculatedForOrder").Value)
 
             ' This uses the same inclusive window as the calculation, so the sessions listed are
             ' the ones that were summed for this order. TotalHours is shown per session, while the
