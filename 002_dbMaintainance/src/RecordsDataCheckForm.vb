@@ -476,7 +476,12 @@ Public Class RecordsDataCheckForm
     Private Sub stExceededMaxHours_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stExceededMaxHours_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsExceededMaxHoursDT Is Nothing Then dbm_mylessons.GetStudentsExceededMaxHours(StudentsExceededMaxHoursDT)
+        If StudentsExceededMaxHoursDT Is Nothing Then
+            If dbm_mylessons.GetStudentsExceededMaxHours(StudentsExceededMaxHoursDT) < 0 Then
+                MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+                Exit Sub
+            End If
+        End If
         Dim DisplayForm As New GridDisplayForm(StudentsExceededMaxHoursDT)
         ' ShowDialog blocks this form until the grid is closed, so only one result grid is open at
         ' a time.
@@ -487,7 +492,10 @@ Public Class RecordsDataCheckForm
     Private Sub stTotalHoursInvalid_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stTotalHoursInvalid_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsTotalHoursInvalid Is Nothing Then dbm_mylessons.GetStudentsTotalHoursInvalid(StudentsTotalHoursInvalid)
+        If StudentsTotalHoursInvalid Is Nothing AndAlso dbm_mylessons.GetStudentsTotalHoursInvalid(StudentsTotalHoursInvalid) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(StudentsTotalHoursInvalid)
         DisplayForm.ShowDialog()
 
@@ -496,7 +504,10 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidVisitStartEnd_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidVisitStartEnd_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidVisitStartEnd Is Nothing Then dbm_mylessons.GetSessionsInvalidVisitStartEnd(SessionsInvalidVisitStartEnd)
+        If SessionsInvalidVisitStartEnd Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidVisitStartEnd(SessionsInvalidVisitStartEnd) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidVisitStartEnd)
         DisplayForm.ShowDialog()
 
@@ -505,7 +516,10 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidTotalHours_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidTotalHours_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidTotalHours Is Nothing Then dbm_mylessons.GetSessionsInvalidTotalHours(SessionsInvalidTotalHours)
+        If SessionsInvalidTotalHours Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidTotalHours(SessionsInvalidTotalHours) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidTotalHours)
         DisplayForm.ShowDialog()
 
@@ -514,7 +528,10 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidTotalHoursTotalSecondsDiff_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidTotalHoursTotalSecondsDiff_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidTotalHoursTotalSecondsDiff Is Nothing Then dbm_mylessons.GetSessionsInvalidTotalHoursTotalSecondsDiff(SessionsInvalidTotalHoursTotalSecondsDiff)
+        If SessionsInvalidTotalHoursTotalSecondsDiff Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidTotalHoursTotalSecondsDiff(SessionsInvalidTotalHoursTotalSecondsDiff) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidTotalHoursTotalSecondsDiff)
         DisplayForm.ShowDialog()
 
@@ -523,7 +540,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithoutSessions_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithoutSessions_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithoutSessions Is Nothing Then dbm_mylessons.GetLessonsWithoutSessions(LessonsWithoutSessions)
+        If LessonsWithoutSessions Is Nothing AndAlso dbm_mylessons.GetLessonsWithoutSessions(LessonsWithoutSessions) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsWithoutSessions)
         DisplayForm.ShowDialog()
 
@@ -532,7 +552,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsInvalidStartEndDateTime_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsInvalidStartEndDateTime_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsInvalidStartEndDateTime Is Nothing Then dbm_mylessons.GetLessonsInvalidStartEndDateTime(LessonsInvalidStartEndDateTime)
+        If LessonsInvalidStartEndDateTime Is Nothing AndAlso dbm_mylessons.GetLessonsInvalidStartEndDateTime(LessonsInvalidStartEndDateTime) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsInvalidStartEndDateTime)
         DisplayForm.ShowDialog()
 
@@ -541,7 +564,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsInvalidTotalSeconds_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsInvalidTotalSeconds_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsInvalidTotalSeconds Is Nothing Then dbm_mylessons.GetLessonsInvalidTotalSeconds(LessonsInvalidTotalSeconds)
+        If LessonsInvalidTotalSeconds Is Nothing AndAlso dbm_mylessons.GetLessonsInvalidTotalSeconds(LessonsInvalidTotalSeconds) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsInvalidTotalSeconds)
         DisplayForm.ShowDialog()
 
@@ -550,7 +576,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsZeroTotalSeconds_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsZeroTotalSeconds_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsZeroTotalSeconds Is Nothing Then dbm_mylessons.GetLessonsZeroTotalSeconds(LessonsZeroTotalSeconds)
+        If LessonsZeroTotalSeconds Is Nothing AndAlso dbm_mylessons.GetLessonsZeroTotalSeconds(LessonsZeroTotalSeconds) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsZeroTotalSeconds)
         DisplayForm.ShowDialog()
 
@@ -559,7 +588,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithOutEnotita_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithOutEnotita_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithOutEnotita Is Nothing Then dbm_mylessons.GetLessonsWithOutEnotita(LessonsWithOutEnotita)
+        If LessonsWithOutEnotita Is Nothing AndAlso dbm_mylessons.GetLessonsWithOutEnotita(LessonsWithOutEnotita) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsWithOutEnotita)
         DisplayForm.ShowDialog()
 
@@ -567,7 +599,10 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithOutSubCategory_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithOutSubCategory_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithOutSubCategory Is Nothing Then dbm_mylessons.GetLessonsWithOutSubCategory(LessonsWithOutSubCategory)
+        If LessonsWithOutSubCategory Is Nothing AndAlso dbm_mylessons.GetLessonsWithOutSubCategory(LessonsWithOutSubCategory) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(LessonsWithOutSubCategory)
         DisplayForm.ShowDialog()
 
@@ -582,7 +617,10 @@ Public Class RecordsDataCheckForm
 
         'Ενημερώνω τους μαθητές για τους οποίους υπάρχει διαφορά ανάμεσα στο TotalHours και στο TotalHoursCalc
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        dbm_mylessons.GetStudentsWithHoursDiff(StudentsWithHoursDiff)
+        If dbm_mylessons.GetStudentsWithHoursDiff(StudentsWithHoursDiff) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         ' Shows the rows just fetched, which replace anything the last "Check All" left in
         ' StudentsWithHoursDiff.
         Dim DisplayForm As New GridDisplayForm(StudentsWithHoursDiff)
@@ -594,7 +632,10 @@ Public Class RecordsDataCheckForm
 
         'Ενημερώνω τα κέντρα που έχουν μαθητές που ακόμα χρησιμοποιούν παλιές άδειες και όχι την καινούργια global.
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτά τα κέντρα
-        If KentraWithStudentsStillWorkingOldPlatform Is Nothing Then dbm_mylessons.GetKentraWithStudentsStillWorkingOldPlatform(KentraWithStudentsStillWorkingOldPlatform)
+        If KentraWithStudentsStillWorkingOldPlatform Is Nothing AndAlso dbm_mylessons.GetKentraWithStudentsStillWorkingOldPlatform(KentraWithStudentsStillWorkingOldPlatform) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(KentraWithStudentsStillWorkingOldPlatform)
         DisplayForm.ShowDialog()
 
@@ -603,7 +644,10 @@ Public Class RecordsDataCheckForm
     Private Sub StudentsStillWorkingOldPlatform_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StudentsStillWorkingOldPlatform_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτούς τους μαθητές
-        If StudentsStillWorkingOldPlatform Is Nothing Then dbm_mylessons.GetStudentsStillWorkingOldPlatform(StudentsStillWorkingOldPlatform)
+        If StudentsStillWorkingOldPlatform Is Nothing AndAlso dbm_mylessons.GetStudentsStillWorkingOldPlatform(StudentsStillWorkingOldPlatform) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(StudentsStillWorkingOldPlatform)
         DisplayForm.ShowDialog()
 
@@ -628,7 +672,10 @@ Public Class RecordsDataCheckForm
     Private Sub StudentsWithTotalHoursWithoutVisits_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StudentsWithTotalHoursWithoutVisits_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsWithTotalHoursWithoutVisits Is Nothing Then dbm_mylessons.GetStudentsWithTotalHoursWithoutVisits(StudentsWithTotalHoursWithoutVisits)
+        If StudentsWithTotalHoursWithoutVisits Is Nothing AndAlso dbm_mylessons.GetStudentsWithTotalHoursWithoutVisits(StudentsWithTotalHoursWithoutVisits) < 0 Then
+            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+            Exit Sub
+        End If
         Dim DisplayForm As New GridDisplayForm(StudentsWithTotalHoursWithoutVisits)
         DisplayForm.ShowDialog()
 
