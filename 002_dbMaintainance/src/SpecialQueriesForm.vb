@@ -82,7 +82,7 @@ Public Class SpecialQueriesForm
                     GroupsListBox.ValueMember = "sqGroup"
                     ' Binding selects the first item, and this clears it so no group filter looks
                     ' active after a load.
-                    GroupsListBox.SetSelected(0, False)
+                    If GroupsListBox.Items.Count > 0 Then GroupsListBox.SetSelected(0, False)
                 Else
                     MsgBox("SpecialQueriesForm_Load : Σφάλμα κατά την εύρεση των groups του tblGM_SpecialQueries > " & stResult, MsgBoxStyle.Exclamation)
                 End If
@@ -97,20 +97,20 @@ Public Class SpecialQueriesForm
         Try
             Dim stSql, stResult As String
             Dim nQueryID As Integer
-            Dim SelectedGroupIndicesBuffer() As Integer ' Θα γραφτύν αν αλλάξουν οι εγγραφές του tblGM_SpecialQueries εσκεμμένα
+            Dim SelectedGroupIndicesBuffer() As String ' Θα γραφτύν αν αλλάξουν οι εγγραφές του tblGM_SpecialQueries εσκεμμένα
             Dim nResultCode As Integer
             Dim x As Integer
             SaveChanges.Enabled = False
             stResult = ""
             nQueryID = SpQuerySelector.SelectedValue
             ' The group selection is saved before the update because LoadQueries rebinds
-            ' GroupsListBox and drops it. The indices are restored by position, so they name the
-            ' same groups only while the save leaves the sorted list of distinct groups unchanged.
+            ' GroupsListBox and drops it. The groups are restored by name, and a group that no
+            ' longer exists after the save is skipped.
             ReDim SelectedGroupIndicesBuffer(GroupsListBox.SelectedIndices.Count - 1)
             If GroupsListBox.SelectedItems.Count > 0 Then
                 ReDim SelectedGroupIndicesBuffer(GroupsListBox.SelectedIndices.Count - 1)
                 For x = 0 To GroupsListBox.SelectedIndices.Count - 1
-                    SelectedGroupIndicesBuffer(x) = GroupsListBox.SelectedIndices(x)
+                    SelectedGroupIndicesBuffer(x) = GroupsListBox.GetItemText(GroupsListBox.SelectedItems(x))
                 Next
             End If
             stSql = "UPDATE `tblGM_SpecialQueries` SET `Title`=@curTitle,`Description`=@curDescription,`SqlStr`=@curSqlStr, `sqGroup` = @sqGroup WHERE `ID` = @curID"
@@ -127,7 +127,7 @@ Public Class SpecialQueriesForm
                             ' FormIsLoading is already false here, so each SetSelected runs
                             ' GroupsListBox_SelectedIndexChanged and refilters the query list by
                             ' the restored groups.
-                            GroupsListBox.SetSelected(SelectedGroupIndicesBuffer(x), True)
+                            If GroupsListBox.FindStringExact(SelectedGroupIndicesBuffer(x)) >= 0 Then GroupsListBox.SetSelected(GroupsListBox.FindStringExact(SelectedGroupIndicesBuffer(x)), True)
                         Next
                     End If
                 End If
@@ -156,10 +156,10 @@ Public Class SpecialQueriesForm
                         If selectedRows.Count = 1 Then
                             DisplayQueryButton.Enabled = True
                             SaveChanges.Enabled = True
-                            SqQueryTitle.Text = selectedRows(0).Item("Title")
-                            SpQueryDescription.Text = selectedRows(0).Item("Description")
-                            SqlCommand.Text = selectedRows(0).Item("SqlStr")
-                            GroupTextBox.Text = selectedRows(0).Item("sqGroup")
+                            SqQueryTitle.Text = selectedRows(0).Item("Title").ToString()
+                            SpQueryDescription.Text = selectedRows(0).Item("Description").ToString()
+                            SqlCommand.Text = selectedRows(0).Item("SqlStr").ToString()
+                            GroupTextBox.Text = selectedRows(0).Item("sqGroup").ToString()
                             SaveChanges.Enabled = True
                         End If
 
@@ -264,7 +264,7 @@ Public Class SpecialQueriesForm
         Try
             ' The text is matched anywhere in the title or the group, using * as the DataTable
             ' LIKE wildcard.
-            Dim myResult() As DataRow = SpQueriesDT.Select("Title LIKE '*" & sqSearchBox.Text & "*' OR sqGroup LIKE '*" & sqSearchBox.Text & "*'")
+            Dim myResult() As DataRow = SpQueriesDT.Select("Title LIKE '*" & EscapeLikeValue(sqSearchBox.Text) & "*' OR sqGroup LIKE '*" & EscapeLikeValue(sqSearchBox.Text) & "*'")
             If Not myResult Is Nothing Then
                 If myResult.Count > 0 Then
                     ' CopyToDataTable throws on an empty row set, which is why Count is checked
@@ -300,7 +300,7 @@ Public Class SpecialQueriesForm
                         For nIndex = 0 To GroupsListBox.SelectedItems.Count - 1
                             ' SelectedItems holds DataRowView items, and (0) is their sqGroup
                             ' column. Groups "A" and "B" give "sqGroup = 'A' OR sqGroup = 'B'".
-                            SelectionString &= "sqGroup = '" & GroupsListBox.SelectedItems(nIndex)(0) & "'"
+                            SelectionString &= "sqGroup = '" & GroupsListBox.SelectedItems(nIndex)(0).ToString().Replace("'", "''") & "'"
                             If nIndex < GroupsListBox.SelectedItems.Count - 1 Then
                                 SelectionString &= " OR "
                             End If
@@ -338,7 +338,7 @@ Public Class SpecialQueriesForm
         Try
             ' This filters only the group list. The query list changes when the group selection
             ' does.
-            Dim myResult() As DataRow = sqGroupsDT.Select("sqGroup LIKE '*" & GroupsSearchBox.Text & "*'")
+            Dim myResult() As DataRow = sqGroupsDT.Select("sqGroup LIKE '*" & EscapeLikeValue(GroupsSearchBox.Text) & "*'")
             If Not myResult Is Nothing Then
                 If myResult.Count > 0 Then
                     GroupsListBox.DataSource = myResult.CopyToDataTable
@@ -374,4 +374,18 @@ Public Class SpecialQueriesForm
             SaveChanges.Enabled = True
         End If
     End Sub
+
+    Private Function EscapeLikeValue(value As String) As String
+        Dim sb As New System.Text.StringBuilder()
+        For Each c As Char In value
+            If c = "["c OrElse c = "]"c Then
+                sb.Append("[").Append(c).Append("]")
+            ElseIf c = "'"c Then
+                sb.Append("''")
+            Else
+                sb.Append(c)
+            End If
+        Next
+        Return sb.ToString()
+    End Function
 End Class
