@@ -97,7 +97,7 @@ Public Class NumericValueLockable
         End Get
         Set(ByVal value As Image)
             _LockedImage = value
-            If _LockedImage IsNot Nothing Then
+            If _LockedImage IsNot Nothing AndAlso LockCheckBox.Checked Then
                 LockCheckBox.Image = _LockedImage
                 Invalidate()
             End If
