@@ -144,6 +144,7 @@ Public Class QueryPresenterForm
             Next
         Else
             For Each row In DataGridDisplay.Rows
+                If row.IsNewRow Then Continue For
                 iRow += 1 ' Προσθέτουμε ένα στο Ν της γραμμής
                 ExcelCol = 1
                 For Each cell In row.Cells  ' Μπαίνουμε μέσα στα κελιά της συγκεκριμένης γραμμής.
