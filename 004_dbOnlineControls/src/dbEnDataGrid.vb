@@ -78,7 +78,7 @@ Public Class dbEnDataGrid
                 Dim hRow As DataRow = SchemaDT.Rows(i)
                 Dim strHeaderName As String = gDBTools.GetFieldValueIfNotDBNull(hRow, "RelatedMainValueFieldName")
                 If strHeaderName <> "" Then
-                    sqlFieldList = sqlFieldList & hRow("RelatedMainValueField") & " as " & strHeaderName & ", "
+                    sqlFieldList = sqlFieldList & "t" & i & "." & hRow("RelatedMainValueField") & " as " & strHeaderName & ", "
                 Else
                     sqlFieldList = sqlFieldList & "t" & i & "." & hRow("RelatedMainValueField") & ", "
                     hRow("RelatedMainValueFieldName") = hRow("RelatedMainValueField")
@@ -131,6 +131,10 @@ Public Class dbEnDataGrid
 
             LoadThread = New Thread(AddressOf LoadDataInGridThread)
             LoadThread.Start()
+        Else
+            ' A load is still running; queue another one that waits on the shared lock and reads the current query
+            LoadThread = New Thread(AddressOf LoadDataInGridThread)
+            LoadThread.Start()
         End If
     End Sub
 
@@ -145,12 +149,9 @@ Public Class dbEnDataGrid
 
                 If gridDT IsNot Nothing Then
                     Dim mtw As MainThreadWork = AddressOf ApplyDataGridSource
-                    While Me.ParentForm Is Nothing
-                        ' We need to wait here for the parent form to be available
-                        Thread.Sleep(100)
-                    End While
-                    If Me.ParentForm IsNot Nothing Then
-                        Me.ParentForm.Invoke(mtw)
+                    ' Apply on the control's own thread once its handle exists; otherwise HandleCreated applies it
+                    If Me.IsHandleCreated AndAlso Not Me.IsDisposed Then
+                        Me.Invoke(mtw)
                     End If
                 Else
                     MsgBox("LoadDataInGridThread (data grid load error) [sql = " & DataSelectSqlStr & "] : " & errMsg)
@@ -167,7 +168,7 @@ Public Class dbEnDataGrid
     Private Sub ApplyDataGridSource()
         Try
             If gridDT IsNot Nothing Then
-                If SchemaDT.Rows.Count > 0 Then
+                If SchemaDT IsNot Nothing AndAlso SchemaDT.Rows.Count > 0 Then
                     ' Hide remaining fields that are related and that are not the related field that was set up as display name
                     For i = 0 To gridDT.Columns.Count - 1 - SchemaDT.Rows.Count
                         Dim Col As DataColumn = gridDT.Columns(i)
@@ -193,6 +194,11 @@ Public Class dbEnDataGrid
         LoadingLabel.Visible = False
         Me.Refresh()
         Thread.Sleep(10)
+    End Sub
+
+    Private Sub dbEnDataGrid_HandleCreated(sender As Object, e As EventArgs) Handles Me.HandleCreated
+        ' Apply data that was loaded before the control had a window handle
+        If gridDT IsNot Nothing Then ApplyDataGridSource()
     End Sub
 
     Private Sub SearchTextBox_TextChanged(sender As Object, e As EventArgs) Handles SearchTextBox.TextChanged
@@ -274,12 +280,13 @@ Public Class dbEnDataGrid
                 For Each SchemaRow As DataRow In SchemaDT.Rows
                     Dim sqlKomanda As String = "SELECT * FROM " & SchemaRow("cboTable") & " WHERE " & SchemaRow("cboField") & " = " & rowID
                     Dim CheckDT As DataTable = myServ.GetDataTable(sqlKomanda, myServ.GetParamArrayList, errMsg)
-                    If CheckDT IsNot Nothing AndAlso CheckDT.Rows.Count > 0 Then Return True
+                    If CheckDT Is Nothing OrElse CheckDT.Rows.Count > 0 Then Return True
                 Next
 
             End If
         Else
             If errMsg <> "" Then MsgBox("HasDependingRecords (error) : " & errMsg, MsgBoxStyle.Exclamation)
+            Return True
         End If
 
         'Everything checks and we may proceed with the deletion.
@@ -316,7 +323,7 @@ Public Class dbEnDataGrid
                 NextPage.Enabled = False
                 PrevPage.Enabled = False
             End If
-        Else
+        ElseIf StartRec <> 0 Or RowsToShow <> 0 Then
             Me.DataSelectSqlStr &= " LIMIT " & StartRec & "," & RowsToShow
             NextPage.Enabled = True
             PrevPage.Enabled = True
