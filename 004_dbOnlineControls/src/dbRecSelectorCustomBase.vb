@@ -76,14 +76,13 @@ Public Class dbRecSelectorCustomBase
     End Sub
     Private Sub dbRecSelectorCustomBase_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Dim myBr As New SolidBrush(Color.DarkGreen)
-        Dim myGraph As Graphics = CreateGraphics()
+        Dim myGraph As Graphics = e.Graphics
         ' The divider sits 2 px below the add button. With the designer values 3 + 39 + 2, it
         ' starts at y 44 and runs the full width, 2 px tall.
         Dim myY As Integer = NewRecord.Top + NewRecord.Height + 2
         myGraph.FillRectangle(myBr, New Rectangle(0, myY, Me.Width, 2))
-        ' A new brush and graphics object are made on every paint, so both are released here.
+        ' A new brush is made on every paint, so it is released here; the paint graphics belong to the caller.
         myBr.Dispose()
-        myGraph.Dispose()
 
     End Sub
     ''' <summary>
