@@ -220,10 +220,10 @@ Public Class dbSingleRec
                         curCol = recDT.Columns(FieldNr)
                         curCtrl = CreateFieldLabel(fromX, fromY, curCol, fromY)
                         If Not curCtrl Is Nothing Then
-                            ' Holds the name of the first column's label. It gets focus once all
+                            ' Holds the name of the first column's input. It gets focus once all
                             ' inputs are built.
                             If FieldNr = 0 Then
-                                FirstFieldName = curCtrl.Name
+                                FirstFieldName = curCol.ColumnName
                             End If
                             Me.Controls(RecordControlsPanel.Name).Controls.Add(curCtrl)
                         End If
@@ -237,7 +237,9 @@ Public Class dbSingleRec
                     SaveButton.Top = fromY
                     CancelAndCloseButton.Top = fromY
                     fromY += SaveButton.Height
-                    RecordControlsPanel.Controls(FirstFieldName).Select()
+                    If Not RecordControlsPanel.Controls(FirstFieldName) Is Nothing Then
+                        RecordControlsPanel.Controls(FirstFieldName).Select()
+                    End If
                 Else
                     MsgBox("Rows found = " & recDT.Rows.Count & " instead of 1.", MsgBoxStyle.Exclamation)
                 End If
@@ -518,10 +520,10 @@ Public Class dbSingleRec
                 ' succeeds.
                 Me.Controls(RecordControlsPanel.Name).Controls("ID").Text = ID
                 InsertRecord = True
+                Me.RecordExists = True
             Else
                 MsgBox("InsertRecord : " & ErrMsg, MsgBoxStyle.Exclamation)
             End If
-            Me.RecordExists = True
         Catch ex As Exception
             MsgBox("InsertRecord (error) : " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -545,9 +547,11 @@ Public Class dbSingleRec
                 If dataColumn.DataType Is GetType(String) Then
                     GetControlValue = CType(CurCtrl, TextBox).Text
                 ElseIf dataColumn.DataType Is GetType(Int64) Or dataColumn.DataType Is GetType(Int32) Or dataColumn.DataType Is GetType(Int16) Or dataColumn.DataType Is GetType(Byte) Or dataColumn.DataType Is GetType(SByte) Then
-                    ' Empty or non-numeric text makes Convert.ToInt64 throw. The catch below shows
-                    ' a message, and the value stays "".
-                    GetControlValue = Convert.ToInt64(CType(CurCtrl, TextBox).Text).ToString
+                    ' Non-numeric text makes Convert.ToInt64 throw. The catch below shows a
+                    ' message, and the value stays "". Empty text gives 0.
+                    If CType(CurCtrl, TextBox).Text <> "" Then
+                        GetControlValue = Convert.ToInt64(CType(CurCtrl, TextBox).Text).ToString
+                    End If
                     If GetControlValue = "" Then
                         GetControlValue = 0
                     End If
@@ -624,6 +628,9 @@ Public Class dbSingleRec
         If curCol.ColumnName <> "ID" Then
             Dim ControlValue As String = GetControlValue(curCol.ColumnName, False).ToString
             Dim RowValue As String = GetFieldValueIfNotDBNull(curRow, curCol.ColumnName, False)
+            If curCol.DataType Is GetType(DateTime) AndAlso IsDBNull(curRow(curCol.ColumnName)) Then
+                RowValue = DateTimePicker.MinimumDateTime.ToString
+            End If
             If ControlValue <> RowValue Then
                 ColumnChanged = True
             End If
