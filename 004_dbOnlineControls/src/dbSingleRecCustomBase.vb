@@ -184,14 +184,13 @@ Public Class dbSingleRecCustomBase
 
     Private Sub dbSingleRecCustomBase_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         Dim br As New SolidBrush(Color.DarkBlue)
-        Dim gr As Graphics = CreateGraphics()
+        Dim gr As Graphics = e.Graphics
         ' Draws a 2-pixel line just below the save button. For example, Top 10 plus Height 39 plus
         ' 2 gives rows 51 and 52.
         Dim YofFoatingLine As Integer = SaveRecord.Top + SaveRecord.Height + 2
         gr.FillRectangle(br, New Rectangle(0, YofFoatingLine, Width, 2))
 
         br.Dispose()
-        gr.Dispose()
     End Sub
 
     Public Sub SetupForNewRecord()
@@ -340,8 +339,8 @@ Public Class dbSingleRecCustomBase
     Private Sub SaveAndClose_Click(sender As Object, e As EventArgs) Handles SaveAndClose.Click
 
 
-        ' The control closes and RecordClosed is raised even when this returns False.
-        SaveCurrentRecord()
+        ' The control stays open when the save fails and the record still has unsaved changes.
+        If Not SaveCurrentRecord() AndAlso _isDirty Then Return
 
         HasOtherRecord = False
         Hide()
