@@ -245,9 +245,9 @@ Public Class IconsList
 
                 If (AutoArrange = True) Then
                     ' Counts the columns that fit in the saved width. For example, width 500,
-                    ' margin 10, spacing 20 and icon width 80 give (500-20-20)/100 = 4.6, so 4
+                    ' margin 10, spacing 20 and icon width 80 give (500-20+20)/100 = 5, so 5
                     ' columns.
-                    ColsInPanel = Math.Truncate((InitialWidth - HMargin * 2 - IconsHSpacing) / (IconsW + IconsHSpacing))
+                    ColsInPanel = Math.Truncate((InitialWidth - HMargin * 2 + IconsHSpacing) / (IconsW + IconsHSpacing))
                     ' Rows round up: 10 icons in 4 columns give 2 full rows plus one for the
                     ' remainder, so 3 rows.
                     RowsInPanel = Math.Truncate((a.Count) / ColsInPanel)
@@ -272,7 +272,7 @@ Public Class IconsList
 
                 Dim AreaWidth As Integer 'keeps the width of the horizontal area bearing all icons
                 ' Counts margins on both sides but no spacing after the last column. With the
-                ' numbers above this is 20 + 4*100 - 20 = 400.
+                ' numbers above this is 20 + 5*100 - 20 = 500.
                 AreaWidth = HMargin * 2 + ColsInPanel * (IconsW + IconsHSpacing) - IconsHSpacing
 
                 ControlTop = VMargin
@@ -285,11 +285,11 @@ Public Class IconsList
                     'this means we need to make the icons appear centered, so we need first to check the real necessary width
                     If a.Count < ColsInPanel Then
                         ' With fewer icons than one row, only their own width is centred. Centring
-                        ' then starts each row at (500-400)/2 = 50 with the numbers above.
+                        ' then starts each row at (500-500)/2 + 10 = 10 with the numbers above.
                         AreaWidth = HMargin * 2 + a.Count * (IconsW + IconsHSpacing) - IconsHSpacing
                     End If
                     'we now just use the center trick
-                    ControlLeft = (InitialWidth - AreaWidth) / 2
+                    ControlLeft = (InitialWidth - AreaWidth) / 2 + HMargin
                 End If
                 j = 0
 
@@ -343,7 +343,7 @@ Public Class IconsList
                     Else
                         ' Every row starts at the same left edge, so a shorter last row is not
                         ' centred on its own.
-                        ControlLeft = (InitialWidth - AreaWidth) / 2
+                        ControlLeft = (InitialWidth - AreaWidth) / 2 + HMargin
                     End If
                 Next
             End If
