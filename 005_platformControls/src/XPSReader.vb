@@ -76,7 +76,10 @@ Public Class XPSReader
             Dim myXPS1 As myXPS
             myXPS1 = New myXPS
             ' The package is kept in mydv so that UnLoadDocument can close it.
-            mydv = New XpsDocument(XPSFileToView, IO.FileAccess.Read)
+            ' The previous package is closed only once the new one has opened.
+            Dim NewDocument As New XpsDocument(XPSFileToView, IO.FileAccess.Read)
+            If mydv IsNot Nothing Then mydv.Close()
+            mydv = NewDocument
             myXPS1.DocumentViewer1.Document = mydv.GetFixedDocumentSequence
 
             XPSHost.Child = myXPS1
@@ -101,21 +104,25 @@ Public Class XPSReader
     Private Sub ZoomIn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomIn.Click
         ' Each click scales the zoom by 10 percent. One click in and one out gives 100 x 1.1 x 0.9
         ' = 99, not 100.
+        If XPSHost.Child Is Nothing Then Exit Sub
         CType(XPSHost.Child, myXPS).DocumentViewer1.Zoom *= 1.1
         XPSHost.Focus()
     End Sub
 
     Private Sub ZoomOut_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOut.Click
+        If XPSHost.Child Is Nothing Then Exit Sub
         CType(XPSHost.Child, myXPS).DocumentViewer1.Zoom *= 0.9
         XPSHost.Focus()
     End Sub
 
     Private Sub ZoomOnePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomOnePage.Click
+        If XPSHost.Child Is Nothing Then Exit Sub
         CType(XPSHost.Child, myXPS).DocumentViewer1.FitToMaxPagesAcross(1)
         XPSHost.Focus()
     End Sub
 
     Private Sub ZoomTwoPages_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ZoomTwoPages.Click
+        If XPSHost.Child Is Nothing Then Exit Sub
         CType(XPSHost.Child, myXPS).DocumentViewer1.FitToMaxPagesAcross(2)
         XPSHost.Focus()
     End Sub
