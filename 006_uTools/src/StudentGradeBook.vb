@@ -303,11 +303,13 @@ Public Class StudentGradeBook
         Cursor = Cursors.Default
     End Sub
 
-    Private Function GetScoreString(GenLevel As oldStudent.GradesGroups, GenLevelID As Integer, Optional qCustomID As Integer = 0) As String
+    Private Function GetScoreString(GenLevel As oldStudent.GradesGroups, GenLevelID As Integer, Optional qCustomID As Integer = 0, Optional ActivityTableName As String = "") As String
         Dim r As Boolean = False
+        If GenGrades Is Nothing Then Return ""
         ' Scores are looked up in GenGrades, so CalcGradesByGroup must have run first. Exactly one
-        ' row per level and ID is expected, and duplicates are treated like no match.
-        Dim drArr() As DataRow = GenGrades.Select("curGenLevel = " & GenLevel & " AND cbocurGenLevelID = " & GenLevelID)
+        ' row per level, ID and activity table name (empty above the activity parts) is expected,
+        ' and duplicates are treated like no match.
+        Dim drArr() As DataRow = GenGrades.Select("curGenLevel = " & GenLevel & " AND cbocurGenLevelID = " & GenLevelID & " AND ActivityTableName = '" & ActivityTableName & "'")
         Dim MaxMarks As Integer
         Dim MarksGained As Integer
         Dim Percentage As Single
@@ -446,7 +448,7 @@ Public Class StudentGradeBook
                 Dim sb As String
                 Dim qtitle As String
                 For i = 0 To drArr.Count - 1
-                    sb = GetScoreString(oldStudent.GradesGroups.Activity, drArr(i).Item("ID"), drArr(i).Item("CustomID"))
+                    sb = GetScoreString(oldStudent.GradesGroups.Activity, drArr(i).Item("CustomID"), drArr(i).Item("CustomID"))
 
                     If Not IsDBNull(drArr(i).Item("Question")) Then
                         ' Long question texts are cut to 100 characters plus "..." so the score
@@ -512,7 +514,7 @@ Public Class StudentGradeBook
                                             ' "Activity Part #2".
                                             PartName = "Activity Part #" & UnitPartsTable.Rows(i).Item("ViewOrder")
                                         End If
-                                        act = GetScoreString(oldStudent.GradesGroups.ActivityPart, UnitPartsTable.Rows(i).Item("ID"))
+                                        act = GetScoreString(oldStudent.GradesGroups.ActivityPart, UnitPartsTable.Rows(i).Item("ID"), 0, UnitsTableName)
                                         ' The node name embeds the parts table name, and the
                                         ' member loader splits it on "_", so a table name
                                         ' containing an underscore yields more than three parts
