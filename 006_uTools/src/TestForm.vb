@@ -35,6 +35,7 @@ Public Class TestForm
     End Sub
 
     Private Sub LogOutStudent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LogOutStudent.Click
+        If myStudent Is Nothing Then Exit Sub
         If myStudent.SessionClose(True) Then
             MsgBox("Ο μαθητής αποσυνδέθηκε με επιτυχία", MsgBoxStyle.Information)
         Else
@@ -43,6 +44,7 @@ Public Class TestForm
     End Sub
 
     Private Sub NewRootEduObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewRootEduObject.Click
+        If myStudent Is Nothing Then Exit Sub
 
         Dim eduObjectTypeID As Integer
         ' Val reads the leading number of the text and gives 0 for empty or non-numeric input, and
@@ -89,6 +91,7 @@ Public Class TestForm
 
 
     Private Sub UpdateSession_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles UpdateSession.Click
+        If myStudent Is Nothing Then Exit Sub
 
         Dim serverDateTimeCurrent As Date
 
@@ -101,6 +104,7 @@ Public Class TestForm
     End Sub
 
     Private Sub NewSubEduObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewSubEduObject.Click
+        If myStudent Is Nothing Then Exit Sub
         If myStudent.SessionRecordEduObjectStartThread(Int(Val(cboEnotitaID.Text)), _
                                                        Int(Val(cboSubCategoryID.Text)), _
                                                        Int(Val(cboTestID.Text)), _
@@ -118,6 +122,7 @@ Public Class TestForm
     End Sub
 
     Private Sub NewParentEduObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewParentEduObject.Click
+        If myStudent Is Nothing Then Exit Sub
         If myStudent.SessionRecordEduObjectStartThread(Int(Val(cboEnotitaID.Text)), _
                                                       Int(Val(cboSubCategoryID.Text)), _
                                                       Int(Val(cboTestID.Text)), _
@@ -135,6 +140,7 @@ Public Class TestForm
     End Sub
 
     Private Sub NewSameLevelEduObject_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewSameLevelEduObject.Click
+        If myStudent Is Nothing Then Exit Sub
         If myStudent.SessionRecordEduObjectStartThread(Int(Val(cboEnotitaID.Text)), _
                                                       Int(Val(cboSubCategoryID.Text)), _
                                                       Int(Val(cboTestID.Text)), _
@@ -152,6 +158,7 @@ Public Class TestForm
     End Sub
 
     Private Sub PauseSession_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PauseSession.Click
+        If myStudent Is Nothing Then Exit Sub
         If myStudent.SessionPause() Then
             MsgBox("Η παύση έγινε με επιτυχία.", MsgBoxStyle.Information)
 
@@ -161,6 +168,7 @@ Public Class TestForm
     End Sub
 
     Private Sub ResumeSession_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ResumeSession.Click
+        If myStudent Is Nothing Then Exit Sub
 
         If myStudent.SessionResume() Then
             MsgBox("Η επανέναρξη έγινε με επιτυχία.", MsgBoxStyle.Information)
