@@ -25,7 +25,7 @@ Module TestStartModule
                                             sTools.mySQLServer.mySQLServers.myGartaNix_utf8)
         Dim frm As New StudentGradeBook("user2", _
                                         "\\fileserver.example\GartaNix\Βάση Ερωτήσεων\Ερωτήσεις2-Full.mdb", _
-                                        "ETUJF20X", CInt(msrv1.GetConnectionString), "", "", "")
+                                        "ETUJF20X", sTools.mySQLServer.mySQLServers.myGartaNix_utf8, "", "", "")
         ' ShowDialog blocks until the form closes.
         frm.ShowDialog()
 
