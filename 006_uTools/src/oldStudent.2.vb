@@ -126,7 +126,7 @@ Partial Public Class oldStudent
                             Me.CalcGradesByGroup()
 
                         Else
-                            ErrorMessage = "DownloadStudentGradesThread (2) : Student's main grades did not download properly > " & tmpErrorMsg
+                            ErrorMessage = "DownloadStudentGradesThread (2) : Student's main grades did not download properly > " & StudentGrades.GetErrorMessage()
                             Exit Try
                         End If
 
