@@ -319,9 +319,9 @@ Partial Public Class oldStudent
                 ' If the online time cannot be read, or the stored value cannot be read back,
                 ' dtupdate stays False. The database update then leaves DateTimeCompleted out.
                 Try
-                    ' The completion time is stamped whenever the earlier row was not complete,
-                    ' whatever IsComplete is now.
-                    If Not InitGradesRow("IsComplete") Then
+                    ' The completion time is stamped only when the earlier row was not complete
+                    ' and IsComplete is now set. Otherwise the stored value is kept.
+                    If Not InitGradesRow("IsComplete") And IsComplete Then
                         OldDateTimeCompleted = onDT.GetMySQLOnlineDateTime(SecurityTools.UseOnlyWebPageForDateTime)
                         allRows(0).Item("DateTimeCompleted") = OldDateTimeCompleted
                     Else
@@ -405,7 +405,7 @@ Partial Public Class oldStudent
                 myDR("ReviewState") = ReviewState
                 myDR("PartMembersExtendedStatsTableName") = PartMembersExtendedStatsTableName
                 myDR("TeachersNotes") = ""
-                myDR("SecondsUsed") = 0
+                myDR("SecondsUsed") = SecondsUsed
 
                 ' Assignment errors are ignored, leaving the column at its default.
                 Try
