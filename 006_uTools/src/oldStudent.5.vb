@@ -98,7 +98,9 @@ Partial Public Class oldStudent
                         If i = 2 Then 'in the second time delete duplicates if any
                             If dr.Count > 1 Then
                                 For Each myDataRow2 In dr
-                                    StudentGrades.DeleteRow(myDataRow2, "ID")
+                                    If myDataRow2 IsNot dr(0) Then
+                                        StudentGrades.DeleteRow(myDataRow2, "ID")
+                                    End If
                                 Next
                             End If
                         End If
@@ -765,7 +767,7 @@ Partial Public Class oldStudent
             '--------------New Method------- determine if student is logged in by checking from tblVisits is there is any open session
             If SecurityTools.GPParams()("StudentLoggedInNewMethod") Then
                 Dim SessionsDT As DataTable = Nothing
-                Return (GetStudentActiveSessionsCount(SecurityTools.GPParams()("MaxSecondsSessionIsConsideredAlive"), SessionsDT) = 1)
+                Return (GetStudentActiveSessionsCount(SecurityTools.GPParams()("MaxSecondsSessionIsConsideredAlive"), SessionsDT) >= 1)
             End If
 
 
