@@ -444,6 +444,7 @@ Partial Public Class oldStudent
                                             ' it. The stored value is the encrypted visit ID.
                                             r = My.Computer.Registry.CurrentUser.OpenSubKey(GartaNixMainKey, True)
                                             r.SetValue("ActiveUserSession", CurrentSessionString, Microsoft.Win32.RegistryValueKind.String)
+                                            r.Close()
                                         End If
                                         StudentSessionsCount = GetStudentSessionsCount()
                                         ret = True
