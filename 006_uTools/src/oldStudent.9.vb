@@ -235,6 +235,7 @@ Partial Public Class oldStudent
                     RegKey = My.Computer.Registry.CurrentUser.OpenSubKey( _
                         GartaNixMainKey, True)
                     RegKey.DeleteValue("ActiveUserSession")
+                    RegKey.Close()
                 End If
 
                 VisitSuccess = True
