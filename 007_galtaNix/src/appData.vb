@@ -177,7 +177,11 @@ Public Class AppData
 
 
                 If Not IsAppEnabled Then
-                    Dim AppIntroMessage As String = gDBTools.GetFieldValueIfNotDBNull(AppDS.Tables(tblApplications)(0), "AppIntroMessage", False)
+                    Dim AppIntroMessage As String = ""
+                    If AppDS.Tables.Contains(tblApplications) Then AppIntroMessage = gDBTools.GetFieldValueIfNotDBNull(AppDS.Tables(tblApplications)(0), "AppIntroMessage", False)
+                    If ShowInitProgress Then
+                        AppProgressForm.Hide()
+                    End If
                     If AppIntroMessage <> "" Then
                         MsgBox(AppIntroMessage, vbInformation, "Global Manager")
                         Exit Sub
@@ -428,7 +432,8 @@ Public Class AppData
                                         If MsgBox("Η λήψη της ενημέρωσης δεν έγινε σωστά. Πατηστε ΝΑΙ για να προσπαθήσετε ξανά ή ΌΧΙ για να βγείτε από το πρόγραμμα. Δεν είναι δυνατό να προχωρήσετε χωρίς την λήψη της ενημέρωσης.", vbYesNo) = vbYes Then
                                             'Try again
                                             DirsChecked = 0
-                                            Res = fd.DownloadEntireFolderTree(AppPath, DirList, False, True, Nothing, True, True, False, AppUpdatesPath, DirsChecked, False, False, 0)
+                                            DirsDownloaded = 0
+                                            Res = fd.DownloadEntireFolderTree(AppUpdatesPath, DirList, False, True, Nothing, True, True, False, Nothing, DirsChecked, False, False, DirsDownloaded)
                                         Else
                                             'Silent failure, don't update the app. We don't want to close the user's app.
                                             SilentUpdate = True
@@ -477,6 +482,7 @@ Public Class AppData
                                                     'Note: It is implied that the new update files have been downloaded in the AppUpdates Folder
                                                     'The app must close in order to be updated
                                                     HasToCloseForUpdates = True
+                                                    AppExecutablesUpdateOk = True
 
                                                     Shell(IO.Path.Combine(AppPath, "AppUpdateCopy.exe") & " " & ControlChars.Quote & AppUpdatesPath & ControlChars.Quote & " " _
                                                                   & ControlChars.Quote & AppPath & ControlChars.Quote & " " _
@@ -498,6 +504,8 @@ Public Class AppData
                                         MsgBox("Ο αριθμός των αρχείων που φαίνεται ότι λήφθηκαν ίσως είναι λανθασμένος.", vbExclamation)
                                     End If
 
+                                Else
+                                    AppExecutablesUpdateOk = True
                                 End If
                             Else
 
@@ -605,6 +613,7 @@ Public Class AppData
                     DeleteFilesAndFolderTreeUnderFolder(diD.FullName)
                     My.Computer.FileSystem.DeleteDirectory(diD.FullName, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 Next
+                DeletedTreeOk = True
 
             Else
                 DeletedTreeOk = True
