@@ -327,6 +327,11 @@ Public Class SingleUserTools
             'αποθήκευση στον validation server
             If DeleteAllUserEnotites(ExistingUserID, ExistingcboKodikosKentrou, b, myConn, myTrans) = True Then
 
+                If StudentEnotites.Rows.Count = 0 Then
+                    SetUserEnotites = True
+                    Exit Function
+                End If
+
                 Sign2 = Enc.EncryptString(CStr(0))
 
                 sQ = "INSERT INTO `" & tblEnotitesUsers & "` (`cboEnotitaID`, `cboUserRealID`, `cboUserID`, `cboKodikosKentrou`, " & _
@@ -938,7 +943,11 @@ Public Class SingleUserTools
             UserFields = ConvertRowToHashTable(datat.Rows(0))
             If UserFields Is Nothing = False Then
                 UserEnotites = myS.GetDataTable("SELECT * FROM `tblEnotitesUsers` WHERE `cboUserID` = @uid AND `cboKodikosKentrou` = @cboKodikosKentrou ORDER BY `cboEnotitaID`", myS.GetParamArrayList("@uid", UserFields("ID"), "@cboKodikosKentrou", UserFields("cboKodikosKentrou")), rm)
-                GetUserData = True
+                If UserEnotites IsNot Nothing Then
+                    GetUserData = True
+                Else
+                    ErrorMessage = "Δεν ήταν δυνατό να διαβαστούν οι ενότητες του μαθητή. " & rm
+                End If
             Else
                 ErrorMessage = "Δεν ήταν δυνατό να διαβαστούν τα δεδομένα του μαθητή."
             End If
@@ -1624,7 +1633,7 @@ Public Class SingleUserTools
             Dim SQL As String
             Dim rm As String = ""
 
-            SQL = "UPDATE tblUsers SET TotalHours = 0, TotalDays = 0, StartDate = '31/12/2099', EndDate = '1/1/1990', ID3 = @id3 WHERE UserName = @username"
+            SQL = "UPDATE tblUsers SET TotalHours = 0, TotalDays = 0, StartDate = '31/12/2099', EndDate = '1/1/1900', ID3 = @id3 WHERE UserName = @username"
 
             If myS.ExecuteSqlCommand(SQL, myS.GetParamArrayList("@id3", Enc.EncryptString(CStr(0)), "@username", UserName), rm) = 1 Then
                 ResetUser = True
@@ -1672,6 +1681,8 @@ Public Class SingleUserTools
                 End If
 
             Next
+
+            DeleteStudentGrades = True
 
             If AllGradesTablesEmpty = True Then
                 MsgBox("Οι βαθμολογίες του μαθητή ήταν ήδη κενές και δεν χρειάστηκε να γίνει διαγραφή", MsgBoxStyle.Information)
