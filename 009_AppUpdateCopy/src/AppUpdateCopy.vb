@@ -76,7 +76,11 @@ Module AppUpdateCopy
                                              True) Then
             vtError = "10"
             'Delete update files
-            DeleteFilesAndFolderTreeUnderFolder(vtFromFolder)
+            Try
+              DeleteFilesAndFolderTreeUnderFolder(vtFromFolder)
+            Catch ex As Exception
+
+            End Try
 
             'Update registry to new version
             Dim vlVersion As String
@@ -142,14 +146,14 @@ Module AppUpdateCopy
         DeleteFilesAndFolderTreeUnderFolder(vlDirectoryInfo.FullName)
         My.Computer.FileSystem.DeleteDirectory(vlDirectoryInfo.FullName, FileIO.DeleteDirectoryOption.DeleteAllContents)
       Next
+      vlReturn = True
 
     Else
       vlReturn = True
     End If
 
 
-    ' Returns True only when the folder did not exist; a completed deletion returns False. Main
-    ' ignores the result.
+    ' Main ignores the result.
     Return vlReturn
 
   End Function
@@ -361,7 +365,7 @@ Module AppUpdateCopy
     Loop Until (Not vlProcessExists) Or vlRetries = 0
 
     If vlProcessExists Then
-      ' Each call kills at most one process, the first one found with that name.
+      ' Each call kills every process found with that name.
       CloseProcessWithName("athinaglobalplatform")
       CloseProcessWithName("athinaglobalplatformnet64")
       CloseProcessWithName("athinaglobalplatformnet32")
@@ -516,7 +520,15 @@ Module AppUpdateCopy
     Dim vlID As Integer
     vlID = getProcessID(exeFileName, IsCaseSensitive)
     If vlID > 0 Then
-      CloseProcess(vlID)
+      For Each vlProcess As System.Diagnostics.Process In System.Diagnostics.Process.GetProcesses()
+        Try
+          If String.Equals(vlProcess.ProcessName, exeFileName, If(IsCaseSensitive, StringComparison.Ordinal, StringComparison.CurrentCultureIgnoreCase)) Then
+            CloseProcess(vlProcess.Id)
+          End If
+        Catch ex As Exception
+
+        End Try
+      Next
     End If
   End Sub
 
