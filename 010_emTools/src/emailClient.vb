@@ -69,9 +69,10 @@ Public Class emailClient
         ' A wrong usage password returns without sending and without setting ErrorMessage.
         If Not IsUsagePasswordOk() Then Exit Sub
         Dim DecryptFlag As Boolean
+        Dim SmtpServer As SmtpClient = Nothing
+        Dim mail As MailMessage = Nothing
         Try
-            Dim SmtpServer As New SmtpClient()
-            Dim mail As New MailMessage()
+            SmtpServer = New SmtpClient()
             ' When the flag is false, the password is used exactly as given.
             If FromemailPasswordIsEncrypted Then FromemailPassword = Enc.DecryptString(FromemailPassword, DecryptFlag)
             SmtpServer.Credentials = New Net.NetworkCredential(FromemailUsername, FromemailPassword)
@@ -110,6 +111,9 @@ Public Class emailClient
             ' Failures from address parsing, attachments or Send all end here and are not
             ' rethrown.
             ErrorMessage = "SendEmail : " & ex.Message
+        Finally
+            If mail IsNot Nothing Then mail.Dispose()
+            If SmtpServer IsNot Nothing Then SmtpServer.Dispose()
         End Try
     End Sub
 
