@@ -19,7 +19,7 @@ Public Module emailSender
 
         Try
             ' Create the MailMessage object
-            Dim mail As New MailMessage()
+            Using mail As New MailMessage()
 
             ' Set From address
             mail.From = New MailAddress(senderEmail, senderEmailDisplayString)
@@ -37,7 +37,7 @@ Public Module emailSender
             mail.IsBodyHtml = True
 
             ' Configure SMTP client
-            Dim smtp As New SmtpClient(mailhost, mailport)
+            Using smtp As New SmtpClient(mailhost, mailport)
 
             ' The key must match the one the stored password was encrypted with.
             Dim encrypt = New sTools.Encrypt("00105105400100104<5<:04Z4<51049")
@@ -55,6 +55,8 @@ Public Module emailSender
             Console.WriteLine("Order notification email sent successfully!")
             smtp.Dispose()
             GC.Collect()
+            End Using
+            End Using
 
         Catch ex As Exception
             Console.WriteLine("emailSender.SendEmailUsingGmail Error sending email: " & ex.Message)
