@@ -138,7 +138,7 @@ Public Class HttpDownloader
             End If
 
             HttpFullRemotePath = HttpUtility.UrlEncode(remotePath & "/" & remoteFileName, System.Text.Encoding.GetEncoding(HTTPUrlEncoding_)).Replace("+", "%20")
-            HttpFullRemotePath = HttpFullRemotePath.Replace("%2f", "/").Replace("%3a", ":")
+            HttpFullRemotePath = HttpFullRemotePath.Replace("%2f", "/").Replace("%3a", ":").Replace("%3f", "?").Replace("%3d", "=").Replace("%26", "&").Replace("%25", "%")
 
             Dim RemoteFUri As New System.Uri(HttpFullRemotePath)
 
@@ -198,7 +198,7 @@ Public Class HttpDownloader
 
             HttpFullRemotePath = remotePath & "/" & HttpUtility.UrlEncode(remoteFileName, System.Text.Encoding.GetEncoding(HTTPUrlEncoding_)).Replace("+", "%20")
 
-            myWebClient.DownloadFile(HttpFullRemotePath, localPath)
+            myWebClient.DownloadFile(HttpFullRemotePath, localPath & "\" & localFileName)
 
             curResult = True
 
@@ -248,7 +248,7 @@ Public Class HttpDownloader
 
             If EncodeURI Then
                 HttpFullRemotePath = HttpUtility.UrlEncode(remotePath & "/" & remoteFileName, System.Text.Encoding.GetEncoding(HTTPUrlEncoding_)).Replace("+", "%20")
-                HttpFullRemotePath = HttpFullRemotePath.Replace("%2f", "/").Replace("%3a", ":")
+                HttpFullRemotePath = HttpFullRemotePath.Replace("%2f", "/").Replace("%3a", ":").Replace("%3f", "?").Replace("%3d", "=").Replace("%26", "&").Replace("%25", "%")
             Else
                 HttpFullRemotePath = remotePath & "/" & remoteFileName
             End If
@@ -487,6 +487,7 @@ Public Class HttpDownloader
                                         WasCancelled = False
 
                                         DownloadTimeouted = True
+                                        LastFileSizeChange = Now
 
                                         ' DownloadTimeouted stays True while bytes keep arriving,
                                         ' so it means "still alive" here. The loop ends when the
@@ -541,14 +542,15 @@ Public Class HttpDownloader
                             Else
 
                                 ' When the server gave no length (ContentLength −1) or a length of
-                                ' 0, nothing is fetched and an empty temp file takes the place of
-                                ' the download. A size of −1 also means TotalKBDownloaded is not
-                                ' increased.
+                                ' 0, the file is fetched in one blocking call into the temp file,
+                                ' and its size on disk is counted in TotalKBDownloaded.
                                 Dim tempFileStream As IO.FileStream = IO.File.Create(LocalFilePath, 1)
                                 tempFileStream.Close()
                                 tempFileStream.Dispose()
 
-                                FileSizeDownloaded = OnlineFileSizeReturned
+                                myWebClient.DownloadFile(New System.Uri(RemoteFullHTTPPath), LocalFilePath)
+
+                                FileSizeDownloaded = My.Computer.FileSystem.GetFileInfo(LocalFilePath).Length
 
                             End If
 
@@ -563,12 +565,14 @@ Public Class HttpDownloader
                             ' The old file is deleted before the rename because RenameFile throws
                             ' when the target name exists. Until the rename succeeds, no file
                             ' exists under the final name.
-                            If My.Computer.FileSystem.FileExists(LocalStorePath & "\" & LocalFileName) Then
+                            Dim DownloadIsComplete As Boolean = My.Computer.FileSystem.FileExists(LocalFilePath) AndAlso (OnlineFileSizeReturned <= 0 OrElse My.Computer.FileSystem.GetFileInfo(LocalFilePath).Length = OnlineFileSizeReturned)
+
+                            If DownloadIsComplete AndAlso My.Computer.FileSystem.FileExists(LocalStorePath & "\" & LocalFileName) Then
                                 My.Computer.FileSystem.DeleteFile(LocalStorePath & "\" & LocalFileName)
                             End If
 
 
-                            Dim RenameFileSuccessful As Boolean = True
+                            Dim RenameFileSuccessful As Boolean = DownloadIsComplete
                             Dim RenameFileAttempts As Integer = 1
 
                             ' The rename is tried up to 3 times, 100 ms apart. If every try fails,
@@ -577,6 +581,7 @@ Public Class HttpDownloader
                             Do
                                 Try
 
+                                    If Not DownloadIsComplete Then Exit Do
                                     My.Computer.FileSystem.RenameFile(LocalFilePath, LocalFileName)
                                     RenameFileSuccessful = True
                                 Catch tempEx As Exception
