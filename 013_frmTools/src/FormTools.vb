@@ -138,6 +138,7 @@ Public Module FormTools
         Dim MsgBoxEditableForm As New MsgBoxEditable(MessageTitle, MessageToShow)
         MsgBoxEditableForm.ShowDialog()
         FinalTextInMessage = MsgBoxEditableForm.MessageBox.Text
+        MsgBoxEditableForm.Dispose()
     End Sub
     ''' <summary>
     ''' The row must have the columns DontShowMessage, ShowMessageOnlyInDebugMode, MessageTitle,
@@ -164,6 +165,7 @@ Public Module FormTools
     Public Sub myMsgBox(MessageTitle As String, MessageHTMLToShow As String, MakeTopMost As Boolean)
         Dim myFrm As New MyMsgBox(MessageTitle, MessageHTMLToShow, MakeTopMost, -1)
         myFrm.ShowDialog()
+        myFrm.Dispose()
     End Sub
 
     Public Sub MsgBoxRich(MessaegeHTMLText As String, TitleText As String, IconToShow As MsgBoxRich.IconsToShow, Optional ShowModal As Boolean = True)
@@ -173,6 +175,7 @@ Public Module FormTools
         ' caller.
         If ShowModal Then
             myFrmMsgBoxRich.ShowDialog()
+            myFrmMsgBoxRich.Dispose()
         Else
             myFrmMsgBoxRich.Show()
         End If
