@@ -237,7 +237,7 @@ Public Class LabelsList
     End Sub
 
     Private Sub LabelsList_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
-        ' Kept false so the first refresh skips removal, since no labels exist yet. It is set
+        ' Kept false during this refresh, which removes any labels built before Load. It is set
         ' afterwards so the hover and paint handlers act only once the labels are built.
         ControlLoaded = False
         RefreshLabelsList()
@@ -250,7 +250,7 @@ Public Class LabelsList
         ' cHeight 30 and VerticalSpace 10, the labels sit at 5, 45 and 85.
         Top = Me.TopPadding
         '--------------------------------------------------------------------------------------------------------------------------------------------
-        If ControlLoaded Then
+        If Me.Controls.Count > 0 Then
             '--------------------------------------------------------------------------------------------------------------------------------------
             Dim ControlToBeRemoved As List(Of Control)
             ' Matches are gathered first and removed in a second loop, because removing from
@@ -265,6 +265,7 @@ Public Class LabelsList
             Next
             For i As Integer = 0 To ControlToBeRemoved.Count - 1
                 Me.Controls.Remove(ControlToBeRemoved(i))
+                ControlToBeRemoved(i).Dispose()
             Next
             ControlToBeRemoved.Clear()
             ControlToBeRemoved = Nothing
@@ -322,11 +323,12 @@ Public Class LabelsList
                 rec = New Rectangle(0, 0, sender.Width, sender.Height)
                 ' Fills the whole label. The alpha comes from cHighlightTransparency, and only the
                 ' red, green and blue of cHighlightTransparencyColor are used.
-                e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(Me.cHighlightTransparency_,
+                Using HighlightBrush As New SolidBrush(Color.FromArgb(Me.cHighlightTransparency_,
                                                                        Me.cHighlightTransparencyColor_.R,
                                                                        Me.cHighlightTransparencyColor_.G,
-                                                                       Me.cHighlightTransparencyColor_.B)),
-                                         rec)
+                                                                       Me.cHighlightTransparencyColor_.B))
+                    e.Graphics.FillRectangle(HighlightBrush, rec)
+                End Using
             End If
         End If
     End Sub
