@@ -21,7 +21,10 @@ Public Class ProbeForm
         ' Client size leaves out borders and title bar, so it is smaller than the window size
         ' above.
         MsgBox(Me.ClientSize.Width & " xxx " & Me.ClientSize.Height)
-        Dim xDpi As Integer = CInt(Fix(Me.CreateGraphics.DpiX))
+        Dim xDpi As Integer
+        Using dpiGraphics As Graphics = Me.CreateGraphics()
+            xDpi = CInt(Fix(dpiGraphics.DpiX))
+        End Using
         MsgBox("Screen DPI : " & xDpi)
 
 
