@@ -278,7 +278,7 @@ Public Class AvPrEditCreate
         ElseIf FormProductMode = FormUseModes.EditMode Then
             Try
                 qrs = "UPDATE `garnero_athina`.`tblAvailableProducts` SET `ProductName` = @pn, `ProductType` = @pt, 
-                                                                              `ProductPlatform` = @pp, `Sign` = @ns,
+                                                                              `ProductPlatform` = @pp, `ComputerTraining` = @ct, `Sign` = @ns,
                                                                                `IsProductVisible`=@IsProductVisible, `IsProductInDevelopment`=@IsProductInDevelopment, 
                                                                                `IsProductOutOfOrder`=@IsProductOutOfOrder, `IsProductObsolete`=@IsProductObsolete,
                                                                                `DynamicSelector`=@DynamicSelector, `ViewOrder`=@ViewOrder, 
@@ -287,6 +287,7 @@ Public Class AvPrEditCreate
                                                                                WHERE (`ID` = @pID) LIMIT 1"
 
                 ResRet = myServ.ExecuteSqlCommand(qrs, myServ.GetParamArrayList("@pn", ProductName.Text, "@pt", ProductType.Text, "@pp", ProductPlatform.Text,
+                                                                                    "@ct", sTools.mySQLServer.ConvertBooleanToMySqlValue(ComputerTraining.Checked),
                                                                                     "@ns", "Temp",
                                                                                     "@IsProductVisible", sTools.mySQLServer.ConvertBooleanToMySqlValue(IsProductVisibleCheckBox.Checked),
                                                                                     "@IsProductInDevelopment",
@@ -325,13 +326,13 @@ Public Class AvPrEditCreate
                 ' and shown directly.
                 Sign.Text = gpcTools.sT.GetSignField(gpcTools.tblAvailableProducts, AvPrEditID, "Sign")
                 Me.Refresh()
-                ' αν το προϊόν φορτώθηκε σε κατάσταση λειτουργίας δημιουργίας νέου προϊόντος, τότε αφού αποθηκευθεί, θα μετατραπεί σε λειτουργία επεξεργασίας για να είναι εύκολη η καταχώρηση παραμέτρων
-                If FormProductMode = FormUseModes.CreateMode Then
-                    FormProductMode = FormUseModes.EditMode
-                    InitEditMode()
-                End If
             Else
                 MsgBox("Δεν ήταν δυνατό να εισαχθεί ψηφιακή υπογραφή για το προϊόν με ID = " & CStr(AvPrEditID), MsgBoxStyle.Exclamation)
+            End If
+            ' αν το προϊόν φορτώθηκε σε κατάσταση λειτουργίας δημιουργίας νέου προϊόντος, τότε αφού αποθηκευθεί, θα μετατραπεί σε λειτουργία επεξεργασίας για να είναι εύκολη η καταχώρηση παραμέτρων
+            If FormProductMode = FormUseModes.CreateMode Then
+                FormProductMode = FormUseModes.EditMode
+                InitEditMode()
             End If
         End If
 
@@ -602,6 +603,7 @@ Public Class AvPrEditCreate
                 CopySelectedSetupParamsToProduct(avprSelected)
             Next
         End If
+        pmtr.Dispose()
 
     End Sub
 
