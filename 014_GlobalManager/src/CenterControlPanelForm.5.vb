@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.Data.Common
 Imports GMAppObjs
 Imports MySql.Data.MySqlClient
@@ -23,6 +24,10 @@ Partial Public Class CenterControlPanelForm
         Dim curCertID As Integer = -1
         Dim curLevelID As Integer = -1
         Dim curTargetID As Integer = -1
+        Dim curConn As MySqlConnection = Nothing
+        Dim curTrans As MySqlTransaction = Nothing
+        Dim newProductRows As New List(Of DataRow)
+        Dim newSubscriptionRows As New List(Of DataRow)
         Try
             If FreeCert.Checked = False Then
                 ' If the list has no selection, SelectedValue is Nothing and CInt turns it into 0,
@@ -37,9 +42,6 @@ Partial Public Class CenterControlPanelForm
             If FreeTarget.Checked = False Then
                 curTargetID = CInt(EduPlanTarget.SelectedValue)
             End If
-            '#
-            Dim curConn As MySqlConnection
-            Dim curTrans As MySqlTransaction
             '#
             If AthinaServer.TransactionStart(curConn, curTrans, curError) = True Then
                 '#
@@ -71,7 +73,7 @@ Partial Public Class CenterControlPanelForm
                     curDynSelectorEnabled = 2
                 End If
                 ' Exactly one affected row counts as success. Anything else stops every later
-                ' step, so nothing further is written and the transaction is not ended here. Two
+                ' step, so nothing further is written and the transaction is rolled back. Two
                 ' settings are stored inverted from their checkboxes: SchoolUsersStrictModeEnabled
                 ' is true when the "Disabled" box is unchecked, and customGUIEnabledByCenter is
                 ' true when the "NOT" box is unchecked.
@@ -85,6 +87,7 @@ Partial Public Class CenterControlPanelForm
                                                                             "@customGUIEnabledByCenter", sTools.mySQLServer.ConvertBooleanToMySqlValue((customGUIEnabledByCenterNOT.Checked = False), 1), _
                                                                             "@DynamicSelector", curDynSelectorEnabled), curError, False, curConn, curTrans) <> 1 Then
                     '# Σφάλμα
+                    RollbackSave(curConn, curTrans, newProductRows, newSubscriptionRows)
                     MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                     ' The raw error text is shown only in debug mode. Users see only the generic
                     ' message.
@@ -179,6 +182,7 @@ Partial Public Class CenterControlPanelForm
                                                                                                                           "@cProductSeeMoreLink", ProductSeeMoreLink, _
                                                                                                                           "@cProductSeeMoreTitle", ProductSeeMoreTitle), curError, True, curConn, curTrans)
                                     If newAvPrID > 0 Then
+                                        newProductRows.Add(curAvPrDT)
                                         ' The cached row gets the new ID and values, so the next
                                         ' save takes the update branch for this product instead of
                                         ' inserting it again.
@@ -257,6 +261,7 @@ Partial Public Class CenterControlPanelForm
                                         ' ID, and it is stored so the row is updated rather than
                                         ' inserted next time.
                                         If newAvSbID > 0 Then
+                                            newSubscriptionRows.Add(currAvSbDT)
                                             currAvSbDT("cavsbID") = newAvSbID
                                             currAvSbDT("cboKodikosKentrouID") = curCenterCode
                                             currAvSbDT("cboAvailableSubscriptionsID") = currAvSbDT("avsbID")
@@ -360,9 +365,9 @@ Partial Public Class CenterControlPanelForm
                         ' still counts as a success. The in-memory user row is set before the
                         ' database update.
                         If StudentInstructionsNewMethodOptionsGroupBox.Enabled = True Then
-                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("StudentInstructionsNewMethodEnabledByUser") = StudentInstructionsNewMethodEnabledByUser.Checked
-                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("StudentInstructionDefaultSaveFolder") = StudentInstructionDefaultSaveFolder.Text
-                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params")(0)("StudentInstructionsDefaultOpenPDF") = StudentInstructionsDefaultOpenPDF.Checked
+                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionsNewMethodEnabledByUser") = StudentInstructionsNewMethodEnabledByUser.Checked
+                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionDefaultSaveFolder") = StudentInstructionDefaultSaveFolder.Text
+                            GMApplication.myApp.UserLoggedIn.UserAppDS.Tables("tblGMUser_SM_Params").Rows(0)("StudentInstructionsDefaultOpenPDF") = StudentInstructionsDefaultOpenPDF.Checked
                             '#
                             sqlStr = "UPDATE `garnero_applications`.`tblGMUser_SM_Params` " & _
                                      "SET `StudentInstructionsNewMethodEnabledByUser` = @StudentInstructionsNewMethodEnabledByUser, " & _
@@ -398,16 +403,26 @@ Partial Public Class CenterControlPanelForm
                             CenterParams_GeneralRecordExists = True
                         Else
                             '# Σφάλμα
+                            RollbackSave(curConn, curTrans, newProductRows, newSubscriptionRows)
                             MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                             If GMApplication.myApp.DebugMode = True Then
                                 MsgBox("Σφάλμα : " & curError, MsgBoxStyle.OkOnly)
                             End If
                         End If
                         '# Τέλος : Αποθήκευση CenterParams_General...
+                    Else
+                        RollbackSave(curConn, curTrans, newProductRows, newSubscriptionRows)
                     End If
+                End If
+            Else
+                '# Σφάλμα
+                MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
+                If GMApplication.myApp.DebugMode = True Then
+                    MsgBox("Σφάλμα : " & curError, MsgBoxStyle.OkOnly)
                 End If
             End If
         Catch ex As Exception
+            RollbackSave(curConn, curTrans, newProductRows, newSubscriptionRows)
             ' Any exception in any step ends up here. Only the generic message is shown, and
             ' ex.Message appears only in debug mode.
             MsgBox("Σφάλμα κατά την αποθήκευση των αλλαγών. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
@@ -419,6 +434,23 @@ Partial Public Class CenterControlPanelForm
         ' failure.
         SaveChanges.ForeColor = Drawing.Color.Black
         SaveChanges.Enabled = True
+    End Sub
+
+    Private Sub RollbackSave(ByVal conn As MySqlConnection, ByVal trans As MySqlTransaction, ByVal newProductRows As List(Of DataRow), ByVal newSubscriptionRows As List(Of DataRow))
+        Try
+            If trans IsNot Nothing Then trans.Rollback()
+        Catch
+        End Try
+        Try
+            If conn IsNot Nothing Then conn.Close()
+        Catch
+        End Try
+        For Each r As DataRow In newProductRows
+            r("cavprID") = DBNull.Value
+        Next
+        For Each r As DataRow In newSubscriptionRows
+            r("cavsbID") = DBNull.Value
+        Next
     End Sub
 
 End Class
