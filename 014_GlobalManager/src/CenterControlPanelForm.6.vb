@@ -27,7 +27,7 @@ Partial Public Class CenterControlPanelForm
             Console.WriteLine(customGUIOpenFileDialog.FileName)
             ' The dialog filter does not stop a typed file name, so the extension is checked again
             ' here.
-            If customGUIOpenFileDialog.FileName.EndsWith(ImageType) Then
+            If customGUIOpenFileDialog.FileName.EndsWith(ImageType, StringComparison.OrdinalIgnoreCase) Then
                 FileInfo = My.Computer.FileSystem.GetFileInfo(customGUIOpenFileDialog.FileName)
                 Try
                     ' The size is checked before the file is decoded, so an oversized file is
@@ -35,8 +35,13 @@ Partial Public Class CenterControlPanelForm
                     If (CheckersLS.NumberCheckers.isNumberInArea(FileInfo.Length, SizeRangeBytes, True, 2, "~"c, "|"c)) Then
                         'Open the file, and add it into the images
                         Dim fs As New FileStream(customGUIOpenFileDialog.FileName, FileMode.Open, FileAccess.Read)
-                        CurImage = Image.FromStream(fs)
-                        fs.Close()
+                        Try
+                            Using LoadedImage As Image = Image.FromStream(fs)
+                                CurImage = New Bitmap(LoadedImage)
+                            End Using
+                        Finally
+                            fs.Close()
+                        End Try
                         'Check the dimensions of the file and notify the usre
                         DimensionsOK = True
                         If WidthRange <> "-1" Then 'If width is set to "-1" we do not check the dimensions
@@ -270,6 +275,10 @@ Partial Public Class CenterControlPanelForm
 
         ' The values are taken from CurrentRow, and only when exactly one row is selected.
         If (ReturnHoursReportGrid.SelectedRows.Count = 1) Then
+            If IsDBNull(ReturnHoursReportGrid.CurrentRow.Cells.Item("Κωδικός Μαθητή").Value) Then
+                MsgBox("Δεν βρέθηκε μαθητής που να αντιστοιχεί σε αυτή την παραγγελία.", MsgBoxStyle.Information)
+                Exit Sub
+            End If
             RealUserID = ReturnHoursReportGrid.CurrentRow.Cells.Item("Κωδικός Μαθητή").Value
             OrderStartDT = ReturnHoursReportGrid.CurrentRow.Cells.Item("Έναρξη παραγγελίας").Value
             OrderEndDT = ReturnHoursReportGrid.CurrentRow.Cells.Item("Τέλος παραγγελίας").Value
