@@ -159,6 +159,7 @@ Public Class EduPlansCalc
     ''' An unchecked unit is greyed out, and both the calculation and the report skip it.
     ''' </summary>
     Private Sub EnotitaStateChanged(sender As Object, e As EventArgs)
+        Me.ReportButton.Enabled = False
         With CType(sender, CheckBox)
             If Not .Checked Then
                 CType(Me.EnotitesOfProduct.Controls("EnotitaCheck_" & .Tag), Control).ForeColor = Color.Gray
@@ -282,12 +283,12 @@ Public Class EduPlansCalc
 
         ' Selects lessons tied to the certification that match either the level or the target.
         ' Grouping on unit and VideoTime collapses the duplicate rows the LEFT JOINs produce for a
-        ' lesson with several level or target rows. It also counts equal video lengths within a
-        ' unit only once. HAVING then keeps only the requested unit.
-        SQL = "SELECT tblLessons.cboEnotitaID, tblLessons.VideoTime FROM ((`" & Me.mylesson_ldbName & "`.`tblLessons` INNER JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsCerts` ON tblLessons.ID = tblLessonsCerts.cboLessonID) LEFT JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsStudentLevels` ON tblLessons.ID = tblLessonsStudentLevels.cboLessonID) LEFT JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsStudentTargets` ON tblLessons.ID = tblLessonsStudentTargets.cboLessonID " & _
+        ' lesson with several level or target rows. The lesson ID is grouped too, so each lesson
+        ' counts once. HAVING then keeps only the requested unit.
+        SQL = "SELECT tblLessons.cboEnotitaID, tblLessons.ID, tblLessons.VideoTime FROM ((`" & Me.mylesson_ldbName & "`.`tblLessons` INNER JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsCerts` ON tblLessons.ID = tblLessonsCerts.cboLessonID) LEFT JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsStudentLevels` ON tblLessons.ID = tblLessonsStudentLevels.cboLessonID) LEFT JOIN `" & Me.mylesson_ldbName & "`.`tblLessonsStudentTargets` ON tblLessons.ID = tblLessonsStudentTargets.cboLessonID " & _
         "WHERE (((tblLessonsCerts.cboCertID)=" & myCert & ") AND ((tblLessonsStudentLevels.cboStudentLevelID)=" & myLevel & ")) " & _
         "OR (((tblLessonsCerts.cboCertID)=" & myCert & ") AND ((tblLessonsStudentTargets.cboStudentTargetID)=" & myTarget & "))" & _
-        "GROUP BY tblLessons.cboEnotitaID, tblLessons.VideoTime HAVING(((tblLessons.cboEnotitaID) = " & EnotitaID & "))"
+        "GROUP BY tblLessons.cboEnotitaID, tblLessons.ID, tblLessons.VideoTime HAVING(((tblLessons.cboEnotitaID) = " & EnotitaID & "))"
         dt = Me.myS.GetDataTable(SQL, Nothing, ErrStr, False, -1, False, Nothing, Nothing)
         If ErrStr = "" Then
             If dt.Rows.Count > 0 Then
