@@ -144,7 +144,7 @@ Public Class GlobalProductCodesManager
 
         ' This runs after the title lookup, which may have just replaced the text with a numeric
         ' ID.
-        If Me.IDKentrou.Text = "" Or IsNumeric(Me.IDKentrou.Text) Then
+        If ProductCodeSelection <> pcSelectionModes.Kentro OrElse Me.IDKentrou.Text = "" OrElse IsNumeric(Me.IDKentrou.Text) Then
             If Me.IDKentrou.Text <> "" Then
                 ' IsNumeric also accepts decimals and negatives. "12.7" becomes 13, and "-5" falls
                 ' into the all-centers query because KentroID is below 0.
@@ -281,6 +281,10 @@ Public Class GlobalProductCodesManager
                 End If
 
             End If
+        Else
+            MsgBox("Δεν βρέθηκε κέντρο για το κείμενο : " & Me.IDKentrou.Text, MsgBoxStyle.Exclamation)
+            Me.Cursor = Cursors.Default
+            Exit Sub
         End If
 
 
@@ -421,13 +425,14 @@ Public Class GlobalProductCodesManager
                 For i As Integer = 0 To dtCentersAccessNotAdmin.Rows.Count - 1
                     CentersAccessSqlIn &= dtCentersAccessNotAdmin.Rows(i).Item("cboCenterCode") & ","
                 Next
+                If dtCentersAccessNotAdmin.Rows.Count = 0 Then CentersAccessSqlIn &= "-1"
                 CentersAccessSqlIn = CentersAccessSqlIn.Trim(CChar(",")) & ")"
                 'Έχω τώρα το "WHERE IN" κομμάτι και μέσα σ' αυτό περιλαμβάνονται όλα τα επιτρεπόμενα IDs κέντρων στα οποία έχει πρόσβαση ο χρήστης
                 SQLAvProds = "SELECT `ID`, `ProductName` FROM `tblAvailableProducts` WHERE `ID` IN (SELECT `cboAvailableProductsID` FROM `tblProductCodesGlobal` WHERE `cboKentroID` IN " & CentersAccessSqlIn & " GROUP BY `cboAvailableProductsID`) ORDER BY ProductName ASC"
             Else
                 ' This value is non-empty, so every query below still takes its restricted branch;
                 ' a failed lookup never makes the user look like an admin.
-                CentersAccessSqlIn = "-1" 'Για να βγάλει κενό
+                CentersAccessSqlIn = "(-1)" 'Για να βγάλει κενό
             End If
         Else
             'Είναι Admin. Θα τραβήξει όλα τα k.χ. προϊόντα. Σε αυτή την περίπτωση το CentersAccessSqlIn αποτελεί κενή συμβολοσειρά.
