@@ -197,7 +197,7 @@ Public Class GlobalProductCodesStatistics
         xlWS.Range("Q2").Formula = "=AVERAGE(Q5:Q" & SCR & ")"
 
         xlWS.Range("F2:Q2").select()
-        xlApp.Selection.numberformat = "#.##0,00"
+        xlApp.Selection.numberformat = "#,##0.00"
 
 
         ' AutoFilter on one header cell extends to the whole contiguous header row.
