@@ -80,7 +80,7 @@ Partial Class ProductMultiSelector
         Me.AcceptButton = Me.OkButton
         Me.AutoScaleDimensions = New System.Drawing.SizeF(10.0!, 23.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.CancelButton
+        MyBase.CancelButton = Me.CancelButton
         Me.ClientSize = New System.Drawing.Size(792, 570)
         Me.Controls.Add(Me.CancelButton)
         Me.Controls.Add(Me.OkButton)
