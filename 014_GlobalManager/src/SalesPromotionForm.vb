@@ -32,6 +32,7 @@ Public Class SalesPromotionForm
                                                                 mySQLUsers, mySQLUsersPasswords)
         ' ShowDialog blocks until the grid is closed, so this form opens only one grid at a time.
         dlg.ShowDialog()
+        dlg.Dispose()
 
     End Sub
 
@@ -43,6 +44,7 @@ Public Class SalesPromotionForm
                                                                 mySQLServerHost,
                                                                 mySQLUsers, mySQLUsersPasswords)
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub ContactsList_Click(sender As Object, e As EventArgs) Handles ContactsList.Click
@@ -53,6 +55,7 @@ Public Class SalesPromotionForm
                                                                 mySQLServerHost,
                                                                 mySQLUsers, mySQLUsersPasswords)
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
 End Class
