@@ -49,8 +49,11 @@ Public Class TestForm
     End Sub
 
     Private Sub ShowOrder_Click(sender As Object, e As EventArgs) Handles ShowOrder.Click
-        ' CInt throws if the box is empty or not numeric, and rounds a decimal such as "211.6" to
-        ' 212. The designer starts the box at "211".
-        OrderControl.SetupForEditRecord(CInt(OrderID.Text))
+        ' Only a whole number in the box is loaded; empty, non-numeric or decimal text such as
+        ' "211.6" is ignored. The designer starts the box at "211".
+        Dim lOrderID As Integer
+        If Integer.TryParse(OrderID.Text, lOrderID) Then
+            OrderControl.SetupForEditRecord(lOrderID)
+        End If
     End Sub
 End Class
