@@ -31,6 +31,8 @@ Public Class clsExcelReport
                     p_ADOType = ADODB.DataTypeEnum.adVarWChar
                 ElseIf oColumn.ValueType Is GetType(UInteger) Then
                     p_ADOType = ADODB.DataTypeEnum.adUnsignedInt
+                Else
+                    p_ADOType = ADODB.DataTypeEnum.adVarWChar
                 End If
 
                 If p_ADOType = ADODB.DataTypeEnum.adVarWChar Then
@@ -58,7 +60,7 @@ Public Class clsExcelReport
                     If oColumn.Visible = True Then
                         ' Empty cells become DBNull rather than an empty value, so Excel leaves
                         ' those cells blank.
-                        If oRow.Cells(oColumn.Name).Value.ToString = "" Then
+                        If oRow.Cells(oColumn.Name).Value Is Nothing OrElse oRow.Cells(oColumn.Name).Value.ToString = "" Then
                             If p_rs.Fields(oColumn.Name).Attributes And ADODB.FieldAttributeEnum.adFldIsNullable Then
                                 p_rs.Fields(oColumn.Name).Value = System.DBNull.Value
                             End If
@@ -159,6 +161,9 @@ Public Class clsExcelReport
                 ElseIf rs.Fields(tempLoop).Type.ToString = "11" Then
                     strFormat = "@"
 
+                ElseIf rs.Fields(tempLoop).Type.ToString = "adDBDate" Then
+                    strFormat = "[$-1809]ddd, dd-mmm-yyyy;@"
+
                 ElseIf rs.Fields(tempLoop).Type.ToString = "adDBTimeStamp" Then
                     If rs.Fields(tempLoop).Name.Contains("Date") Then
                         strFormat = "[$-1809]ddd, dd-mmm-yyyy;@"
@@ -229,15 +234,20 @@ Public Class clsExcelReport
                 ' path must exist.
                 objWorkbook.Close(True, Application.StartupPath & "\Excel\AVCDDUpdate.xls")
                 objExcel.Application.Quit()
+                objExcel = Nothing
             ElseIf bolSave Then
                 objExcel.DisplayAlerts = False
                 objWorkbook.SaveAs(Application.StartupPath & "\Excel\AVCDDUpdate.xls")
                 objExcel.DisplayAlerts = True
             End If
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
 Quit_Sub:
+        If bolOpen = False AndAlso objExcel IsNot Nothing Then
+            objExcel.DisplayAlerts = False
+            objExcel.Quit()
+        End If
         objWorksheet = Nothing
         objWorkbook = Nothing
         objExcel = Nothing
