@@ -73,6 +73,7 @@ Module gpcTools
             myCombo.DataSource = cDT
             myCombo.DisplayMember = FieldToDisplay
             myCombo.ValueMember = FieldToSave
+            rslt = True
         Else
             MsgBox("PopulateComboBoxFromMYSQL : " & errMsg, MsgBoxStyle.Exclamation)
         End If
