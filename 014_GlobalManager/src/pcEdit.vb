@@ -19,7 +19,7 @@ Public Class pcEdit
             pcDataTable = New DataTable
             mySQL = "SELECT * FROM `" & gpcTools.tblProductCodesGlobal & "` WHERE `ID` = @pcID LIMIT 1"
             pcDataTable = myServ.GetDataTable(mySQL, myServ.GetParamArrayList("@pcID", pcID.ToString()), myErrorReport)
-            If pcDataTable IsNot Nothing Then
+            If pcDataTable IsNot Nothing AndAlso pcDataTable.Rows.Count > 0 Then
                 ID.DataBindings.Add("Text", pcDataTable, "ID")
                 ProductCode.DataBindings.Add("Text", pcDataTable, "ProductCode")
                 mySQL = "SELECT `ID`, `ProductName` FROM `" & gpcTools.tblAvailableProducts & "` ORDER BY `ProductName`"
@@ -77,7 +77,7 @@ Public Class pcEdit
         Me.Validate()
         ' Validate pushes any pending edit from the focused control into its binding. The UPDATE
         ' below reads the control values, not the DataTable rows.
-        pcDataTable.AcceptChanges()
+        If pcDataTable IsNot Nothing Then pcDataTable.AcceptChanges()
         'Save changes to database
         Dim mySQL As String
         Dim myErrorReport As String = ""
@@ -109,6 +109,8 @@ Public Class pcEdit
                 ' Reload the new signature from the database so the box shows what was stored.
                 Sign.Text = gpcTools.sT.GetSignField(gpcTools.tblProductCodesGlobal, pcID, "Sign")
                 MsgBox("Η ενημέρωση των αλλαγών έγινε με επιτυχία.", MsgBoxStyle.Information)
+            ElseIf myErrorReport <> "" Then
+                MsgBox("Δεν ήταν δυνατό να γίνει η ενημέρωση του κωδικού, δημιουργήθηκε το παρακάτω σφάλμα : " & myErrorReport, MsgBoxStyle.Exclamation)
             Else
                 MsgBox("Παρόλο που δεν δημιουργήθκε κάποιο σφάλμα φαίνεται ότι η ενημέρωση της εγγραφής δεν έγινε.", MsgBoxStyle.Exclamation)
             End If
