@@ -148,7 +148,7 @@ Public Class pcEditMassive
                         MsgBox("Οι κωδικοί ενημερώθηκαν σωστά αλλά " & lRowsAffected & " κωδικοί δεν έχουν λάβει την σωστή ψηφιακή υπογραφή.", vbExclamation)
                     End If
                 Else
-                    MsgBox("Ενημερώθηκαν μόνο " & lRowsAffected & " κωδικοί από τους " & Codes.Count & " που είχαν επιλεχθεί. Γι' αυτούς που ενημερώθηκαν δεν έχει τεθεί η ψηφιακή υπογραφή στην σωστή τιμή.", vbExclamation)
+                    MsgBox("Ενημερώθηκαν μόνο " & lRowsAffected & " κωδικοί από τους " & Codes.Count & " που είχαν επιλεχθεί. Γι' αυτούς που ενημερώθηκαν δεν έχει τεθεί η ψηφιακή υπογραφή στην σωστή τιμή." & If(String.IsNullOrEmpty(ErrMessage), "", vbCrLf & ErrMessage), vbExclamation)
                 End If
             Else
                 MsgBox("Πρέπει να ενεργοποιήσετε τουλάχιστον ένα πεδίο. Δεν εφαρμόστηκε καμία αλλαγή.", vbInformation)
@@ -190,6 +190,6 @@ Public Class pcEditMassive
 
     Private Sub AoristouButton_Click(sender As Object, e As EventArgs) Handles AoristouButton.Click
         'Defined as 31/12/2099
-        ExpireDate.Value = CDate("31/12/2099")
+        ExpireDate.Value = New Date(2099, 12, 31)
     End Sub
 End Class
