@@ -31,7 +31,7 @@ Partial Public Module AccessTools
 
                             tmpS = "Όλες οι ιδιότητες του πεδίου " & FieldsNames(0) & vbNewLine
 
-                            For i = 1 To TableOrQueryDef.Fields(FieldsNames(0)).Properties.Count - 1
+                            For i = 0 To TableOrQueryDef.Fields(FieldsNames(0)).Properties.Count - 1
 
                                 Try
                                     ' Some properties throw when their value is read. The catch
