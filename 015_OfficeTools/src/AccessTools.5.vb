@@ -12,9 +12,9 @@ Partial Public Module AccessTools
     Public Sub ShowAllFormReportControlProperties(aApp As Object, FormReportName As String, ControlName As String, fr As FormReport, Optional InArea As FormReportAreas = FormReportAreas.AllAreas)
         'Will show all properties of a form/report control.
         Try
-            ' Existence is checked over all areas, whatever InArea is. The section lookup below
-            ' still uses InArea.
-            If FormReportControlExists(aApp, FormReportName, ControlName, fr, FormReportAreas.AllAreas) Then
+            ' Existence is checked in InArea, the same area the section lookup below
+            ' uses.
+            If FormReportControlExists(aApp, FormReportName, ControlName, fr, InArea) Then
                 Dim obji, x, ctrl
                 Dim s As String = ""
                 obji = Nothing : x = ""
@@ -114,6 +114,7 @@ Partial Public Module AccessTools
             If FormReportExists(aApp, FormReportName, s, fr, False) Then
                 ' WasOpen ensures that only a form/report opened here is closed again.
                 Dim WasOpen As Boolean = True
+                Try
                 If IsFormReportOpen(aApp, s, fr) = False Then
                     WasOpen = False
                     If fr = FormReport.Form Then
@@ -136,6 +137,8 @@ Partial Public Module AccessTools
                         End If
                     Next
                     If AllControlsExist = True Then CheckAccessFormReportControlsExist = True
+                End If
+                Finally
                     If WasOpen = False Then
                         If fr = FormReport.Form Then
                             acW.DoCmd.Close(2, s, 2)
@@ -143,7 +146,7 @@ Partial Public Module AccessTools
                             acW.DoCmd.Close(3, s, 2)
                         End If
                     End If
-                End If
+                End Try
             End If
             acW = Nothing
         Catch ex As Exception
@@ -160,6 +163,7 @@ Partial Public Module AccessTools
             Dim s As String = ""
             If FormReportExists(aApp, FormReportName, s, fr, False) Then
                 Dim WasOpen As Boolean = True
+                Try
                 If IsFormReportOpen(aApp, s, fr) = False Then
                     WasOpen = False
                     If fr = FormReport.Form Then
@@ -182,6 +186,8 @@ Partial Public Module AccessTools
                         End If
                     Next
                     If AllControlsDoNotExist = True Then CheckAccessFormReportControlsDoNotExist = True
+                End If
+                Finally
                     If WasOpen = False Then
                         If fr = FormReport.Form Then
                             acW.DoCmd.Close(2, s, 2)
@@ -189,7 +195,7 @@ Partial Public Module AccessTools
                             acW.DoCmd.Close(3, s, 2)
                         End If
                     End If
-                End If
+                End Try
             End If
             acW = Nothing
         Catch ex As Exception
