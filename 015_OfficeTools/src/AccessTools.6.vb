@@ -42,6 +42,7 @@ Partial Public Module AccessTools
                                 End If
                             End If
 
+                            Try
                             If RecordSourceParam <> "-1" Then
                                 Dim AccessRecordSource As String = GetFormReportProperty(aApp, TempFormReportName, "RecordSource", FormReportAreas.AllAreas, fr)
                                 ' Only spaces are trimmed, so any other surrounding whitespace
@@ -84,6 +85,7 @@ Partial Public Module AccessTools
                             Else
                                 AccessDefaultViewCheck = True
                             End If
+                            Finally
                             If Not InitiallyClosed Then
                                 If fr = FormReport.Form Then
                                     ' Object type 2 is a form and 3 a report. The last argument 2
@@ -94,6 +96,7 @@ Partial Public Module AccessTools
                                     .DoCmd.Close(3, TempFormReportName, 2)
                                 End If
                             End If
+                            End Try
                         Else
                             AccessRecordSourceCheck = True
                             AccessControlsCountCheck = True
@@ -124,6 +127,9 @@ Partial Public Module AccessTools
                     Dim TempFormReportName As String = ""
                     If FormReportExists(aApp, FormReportName, TempFormReportName, fr, False) Then
                         Dim AccessControlsCountCheck As Boolean = False
+                        ' Section must hold the numeric value of a FormReportAreas member.
+                        ' Non-numeric text throws in CInt and yields False before anything is opened.
+                        Dim SectionArea As FormReportAreas = CType(CInt(Section), FormReportAreas)
                         Dim InitiallyClosed As Boolean = True
                         If Not IsFormReportOpen(aApp, TempFormReportName, fr) Then
                             InitiallyClosed = False
@@ -134,9 +140,7 @@ Partial Public Module AccessTools
                             End If
                         End If
 
-                        ' Section must hold the numeric value of a FormReportAreas member.
-                        ' Non-numeric text throws in CInt and yields False.
-                        Dim AccessControlsCount As Integer = GetFormReportControlsCount(aApp, TempFormReportName, fr, CType(CInt(Section), FormReportAreas))
+                        Dim AccessControlsCount As Integer = GetFormReportControlsCount(aApp, TempFormReportName, fr, SectionArea)
                         If ControlsCount = "-2" Then
                             MsgBox("Πλήθος controls (περιοχή : " & Section & "): " & AccessControlsCount, vbInformation)
                         End If
@@ -185,6 +189,7 @@ Partial Public Module AccessTools
                                 .DoCmd.OpenReport(TempFormReportName, 5)
                             End If
                         End If
+                        Try
                         Dim ConditionCheck As Boolean = False
                         ' Listing the control names ends the check here, and ConditionCheck stays
                         ' False.
@@ -246,7 +251,7 @@ Partial Public Module AccessTools
                         If ConditionCheck Then
                             Result = True
                         End If
-
+                        Finally
                         If Not InitiallyClosed Then
                             If fr = FormReport.Form Then
                                 .DoCmd.Close(2, TempFormReportName, 2)
@@ -254,6 +259,7 @@ Partial Public Module AccessTools
                                 .DoCmd.Close(3, TempFormReportName, 2)
                             End If
                         End If
+                        End Try
                     Else
                         ' For a missing object, UserAnswerData is overwritten instead of appended
                         ' to.
@@ -288,6 +294,7 @@ Partial Public Module AccessTools
                                 .DoCmd.OpenReport(TempFormReportName, 5)
                             End If
                         End If
+                        Try
                         Dim ConditionCheck As Boolean = False
                         If ControlsListParam = "-2" Then
                             ShowAllFormReportControlsNames(aApp, TempFormReportName, fr, FormReportAreas.AllAreas)
@@ -336,7 +343,7 @@ Partial Public Module AccessTools
                         If ConditionCheck Then
                             Result = True
                         End If
-
+                        Finally
                         If Not InitiallyClosed Then
                             If fr = FormReport.Form Then
                                 .DoCmd.Close(2, TempFormReportName, 2)
@@ -344,6 +351,7 @@ Partial Public Module AccessTools
                                 .DoCmd.Close(3, TempFormReportName, 2)
                             End If
                         End If
+                        End Try
                     End If
                 End With
                 CheckAccessFormReportControlsPropertySame = Result
