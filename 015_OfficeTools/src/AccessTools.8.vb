@@ -169,7 +169,7 @@ Partial Public Module AccessTools
 		DatasheetGridlinesThemeColorIndex
 		DatasheetForeThemeColorIndex
 		PublishToWeb
-		OrderBy = 32
+		OrderBy
 		Filter
 	End Enum
 
