@@ -63,6 +63,7 @@ Public Module ExcelTools
                     ContentToCheck = ExcelCell.Text
                 ElseIf CellContentToCheck = ExcelCellContents.Value Then
                     ContentToCheck = ExcelCell.Value
+                    If ContentToCheck Is Nothing Then ContentToCheck = ""
                 ElseIf CellContentToCheck = ExcelCellContents.Formula Then
                     ContentToCheck = ExcelCell.Formula
                 ElseIf CellContentToCheck = ExcelCellContents.FormulaR1C1 Then
