@@ -18,6 +18,7 @@ Public Module GeneralTools
                     ' as enabled. The False argument means no error is raised when the value is
                     ' already missing.
                     RegistryKeyTool.DeleteValue("UseOnlineContent", False)
+                    RegistryKeyTool.Close()
                 End If
             ElseIf OfficeVersion = "2010" Or OfficeVersion = "2013" Then
                 ' Version 14.0 keeps the setting under Common\Internet. Other versions reached by
@@ -92,6 +93,8 @@ Public Module GeneralTools
             ' ProgramRegKey is relative to HKEY_CURRENT_USER. A stored value here means the Office
             ' setting was already saved and not yet restored.
             ProgramOnlineContent = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\All", "UseOnlineContent", "Not Found")
+            ' A missing key gives Nothing, which counts as no saved copy.
+            If ProgramOnlineContent Is Nothing Then ProgramOnlineContent = "Not Found"
             ' Save only when no copy exists, so repeated calls never overwrite the user's first
             ' original value with one this tool has since changed.
             If ProgramOnlineContent = "Not Found" Then
@@ -130,6 +133,8 @@ Public Module GeneralTools
             OfficeActualVersion = WindowsTools.GeneralWindowsTools.GetOfficeVersion("Software\GartaNix", "OfficeVersion", True, True)
             OfficeActualVersion = OfficeActualVersion.Split("|")(0).Trim
             ProgramOnlineContent = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\All", "UseOnlineContent", "Not Found")
+            ' A missing key gives Nothing, which counts as no saved copy.
+            If ProgramOnlineContent Is Nothing Then ProgramOnlineContent = "Not Found"
             If ProgramOnlineContent = "Not Found" Then
                 ' Nothing was saved, so the Office value did not exist before. Deleting it returns
                 ' to that state.
@@ -137,17 +142,20 @@ Public Module GeneralTools
                     RegistryKeyTool = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\12.0\Common\Internet\", True)
                     If RegistryKeyTool IsNot Nothing Then
                         RegistryKeyTool.DeleteValue("UseOnlineContent", False)
+                        RegistryKeyTool.Close()
                     End If
                 ElseIf OfficeVersion = "2010" Or OfficeVersion = "2013" Then
                     If OfficeActualVersion = "14.0" Then
                         RegistryKeyTool = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & OfficeActualVersion & "\Common\Internet\", True)
                         If RegistryKeyTool IsNot Nothing Then
                             RegistryKeyTool.DeleteValue("UseOnlineContent", False)
+                            RegistryKeyTool.Close()
                         End If
                     Else
                         RegistryKeyTool = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & OfficeActualVersion & "\Common\HelpViewer\", True)
                         If RegistryKeyTool IsNot Nothing Then
                             RegistryKeyTool.DeleteValue("UseOnlineContent", False)
+                            RegistryKeyTool.Close()
                         End If
                     End If
                 End If
@@ -169,6 +177,7 @@ Public Module GeneralTools
                 RegistryKeyTool = My.Computer.Registry.CurrentUser.OpenSubKey(ProgramRegKey & "\Options\All", True)
                 If RegistryKeyTool IsNot Nothing Then
                     RegistryKeyTool.DeleteValue("UseOnlineContent", False)
+                    RegistryKeyTool.Close()
                 End If
             End If
 
