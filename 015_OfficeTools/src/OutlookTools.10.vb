@@ -218,6 +218,7 @@ endProc:
         If RegKey IsNot Nothing Then
             ' An Integer value is stored as a DWORD.
             RegKey.SetValue("ShowBcc", 1)
+            RegKey.Close()
         End If
 
     End Sub   '----------------------------------------------------------------------------------------------------------------------------------- ''
@@ -230,6 +231,7 @@ endProc:
         RegKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & OfficeVersion & "\Outlook\Preferences", True)
         If RegKey IsNot Nothing Then
             RegKey.SetValue("ShowBcc", 0)
+            RegKey.Close()
         End If
     End Sub   '----------------------------------------------------------------------------------------------------------------------------------- ''
     '_________________________________________________________________________________________________________________________________________________
@@ -303,8 +305,8 @@ endProc:
 
             For Each oView In oViews
                 ' ViewType 0 is a table view. Every table view with either name is applied. The
-                ' first name is compared after ToLower, the second as written.
-                If oView.ViewType = 0 AndAlso (oView.Name.ToLower = "προεπισκόπηση" Or oView.Name = "preview") Then
+                ' names are compared after ToLower.
+                If oView.ViewType = 0 AndAlso (oView.Name.ToLower = "προεπισκόπηση" Or oView.Name.ToLower = "preview") Then
                     oView.Apply
                 End If
             Next
