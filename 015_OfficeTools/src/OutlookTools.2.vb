@@ -361,6 +361,7 @@ Partial Public Class OutlookTools
                 If DebugMode Then
                     MsgBox("CopyFolderOP (" & ErrLocation & "): " & ex.Message, MsgBoxStyle.Information, "Outlook Automation")
                 End If
+                Throw
 
             End If
         End Try
