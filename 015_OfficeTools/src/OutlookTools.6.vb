@@ -208,7 +208,7 @@ olLoadContactsList_error:
             If olApp Is Nothing Then Exit Sub
             myfolder = olApp.GetNamespace("MAPI").Folders("Προσωπικοί Φάκελοι").Folders(FolderName)
             olTask = olApp.CreateItem(Outlook.OlItemType.olDistributionListItem)
-            olTask = myfolder.Items.Find("[FullName] = " & ContactsListName)
+            olTask = myfolder.Items.Find("[FullName] = """ & ContactsListName & """")
             If Not olTask Is Nothing Then olTask.Delete()
         Catch ex As Exception
             MsgBox("olDeleteContactsList : " & ex.Message, MsgBoxStyle.Exclamation)
