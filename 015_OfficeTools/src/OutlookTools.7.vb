@@ -186,13 +186,18 @@ ErrHndl:
 
         eMailFolder = fldPrimary.Folders(FolderName)
 
+        Dim mailFound As Boolean = False
         For Each eMailItem In eMailFolder.Items
             If eMailItem.Subject = MailSubject Then
-                MsgBox("Mail Found", vbInformation, "Outlook Automation")
-            Else
-                MsgBox("Mail Not Found", vbInformation, "Outlook Automation")
+                mailFound = True
+                Exit For
             End If
         Next
+        If mailFound Then
+            MsgBox("Mail Found", vbInformation, "Outlook Automation")
+        Else
+            MsgBox("Mail Not Found", vbInformation, "Outlook Automation")
+        End If
         Exit Sub
 ErrHndl:
         MsgBox("olSearchMail : " & Err.Description, vbInformation, "Outlook Automation")
@@ -258,15 +263,18 @@ ErrHndl:
             ' Logon and Logoff bracket the send, so the MAPI session is open while the message
             ' goes out.
             olNamespace.Logon
-            ' The Redemption SafeMailItem wraps the new Outlook item, and the fields below are set
-            ' through that wrapper, so the send goes through Redemption rather than the plain
-            ' Outlook item.
-            olSafeMail.item = olNewMailItem
-            olSafeMail.To = MailTo
-            olSafeMail.Subject = MailSubject
-            olSafeMail.body = MailBody
-            olSafeMail.send
-            olNamespace.Logoff
+            Try
+                ' The Redemption SafeMailItem wraps the new Outlook item, and the fields below are set
+                ' through that wrapper, so the send goes through Redemption rather than the plain
+                ' Outlook item.
+                olSafeMail.item = olNewMailItem
+                olSafeMail.To = MailTo
+                olSafeMail.Subject = MailSubject
+                olSafeMail.body = MailBody
+                olSafeMail.send
+            Finally
+                olNamespace.Logoff
+            End Try
 
             olNamespace = Nothing
             olNewMailItem = Nothing
