@@ -27,18 +27,20 @@ Partial Public Class OutlookTools
                 smMsg = CreateObject("Redemption.SafeMailItem")
 
                 olNs.Logon()
+                Try
+                    smMsg = olMi
+                    smMsg = olApp.CreateItemFromTemplate(Path, fTarge)
 
-                smMsg = olMi
-                smMsg = olApp.CreateItemFromTemplate(Path, fTarge)
+                    If UnRead = True Then
+                        smMsg.UnRead = True
+                    End If
 
-                If UnRead = True Then
-                    smMsg.UnRead = True
-                End If
-
-                smMsg.BodyFormat = 1
-                smMsg.Save()
-                smMsg.Move(fTarge)
-                olNs.Logoff()
+                    smMsg.BodyFormat = 1
+                    smMsg.Save()
+                    smMsg.Move(fTarge)
+                Finally
+                    olNs.Logoff()
+                End Try
 
                 olNs = Nothing
                 olMi = Nothing
@@ -155,18 +157,19 @@ Partial Public Class OutlookTools
                 Dim smMsg As Object = CreateObject("Redemption.SafeMailItem")
 
                 olNs.Logon()
+                Try
+                    smMsg.item = olMi
+                    smMsg.To = MailTo
+                    smMsg.Subject = MailSubject
+                    smMsg.body = MailBody
+                    smMsg.BodyFormat = Outlook.OlBodyFormat.olFormatHTML
 
-                smMsg.item = olMi
-                smMsg.To = MailTo
-                smMsg.Subject = MailSubject
-                smMsg.body = MailBody
-                smMsg.BodyFormat = Outlook.OlBodyFormat.olFormatHTML
+                    smMsg.Save()
 
-                smMsg.Save()
-
-                smMsg.UnRead = False
-
-                olNs.Logoff()
+                    smMsg.UnRead = False
+                Finally
+                    olNs.Logoff()
+                End Try
 
                 olNs = Nothing
                 olMi = Nothing
@@ -193,7 +196,9 @@ Partial Public Class OutlookTools
 
         olMi = olApp.CreateItem(Outlook.OlItemType.olMailItem)
 
-        For Each olMi In olApp.GetNamespace("MAPI").Folders("Προσωπικοί Φάκελοι").Folders(FolderName).Items()
+        Dim olItems As Object = olApp.GetNamespace("MAPI").Folders("Προσωπικοί Φάκελοι").Folders(FolderName).Items()
+        For i As Integer = olItems.Count To 1 Step -1
+            olMi = olItems.Item(i)
             If olMi.Subject = MailSubject Then
                 olMi.Delete()
             End If
