@@ -26,7 +26,7 @@ Partial Public Class OutlookTools
         ' This store name is written with a lowercase second word, unlike the other lookups. A
         ' folder returns True only when it holds zero items.
         MailFolder = olApp.GetNamespace("MAPI").Folders("Προσωπικοί φάκελοι").Folders(FolderName)
-        Dim oFolder = olApp.ActiveExplorer.currentFolder
+        Dim oFolder = If(olApp.ActiveExplorer Is Nothing, Nothing, olApp.ActiveExplorer.currentFolder)
         If Not MailFolder.Items.Count = 0 Then
             Exit Function
         End If
@@ -159,12 +159,14 @@ ErrorHandler:
             ' If the Preferences key is missing, OpenSubKey gives Nothing and GetValue throws,
             ' so the result is ErrorGettingStatus. A missing ReplyStyle value counts as
             ' IncludeInitialMessageText.
-            Dim ReplyStyleValue = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" + OfficeVersion + "\Outlook\Preferences").GetValue("ReplyStyle")
+            Using PrefsKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" + OfficeVersion + "\Outlook\Preferences")
+            Dim ReplyStyleValue = PrefsKey.GetValue("ReplyStyle")
             If ReplyStyleValue IsNot Nothing Then
                 Return CType(ReplyStyleValue, MailReplyOrForwardStatues)
             Else
                 Return MailReplyOrForwardStatues.IncludeInitialMessageText
             End If
+            End Using
 
         Catch ex As Exception
             Return MailReplyOrForwardStatues.ErrorGettingStatus
@@ -189,12 +191,14 @@ ErrorHandler:
             Try
                 ' Same registry rules as ReplyStyle: a missing key gives ErrorGettingStatus,
                 ' and a missing value gives IncludeInitialMessageText.
-                Dim ForwardStyleValue = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" + OfficeVersion + "\Outlook\Preferences").GetValue("ForwardStyle")
+                Using PrefsKey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" + OfficeVersion + "\Outlook\Preferences")
+                Dim ForwardStyleValue = PrefsKey.GetValue("ForwardStyle")
                 If ForwardStyleValue IsNot Nothing Then
                     Return CType(ForwardStyleValue, MailReplyOrForwardStatues)
                 Else
                     Return MailReplyOrForwardStatues.IncludeInitialMessageText
                 End If
+                End Using
             Catch ex As Exception
                 Return MailReplyOrForwardStatues.ErrorGettingStatus
             End Try
@@ -222,11 +226,12 @@ ErrorHandler:
                 Item1.Item = MailData
                 If Item1.To = MailTo Then
                     ' AttNo is a 1-based position in Attachments. An item with fewer than
-                    ' AttNo attachments raises an error that ends the loop, so the result is
-                    ' whatever earlier items already set.
-                    Att = MailData.Attachments.Item(MailData.Attachments.Item(AttNo).Index)
-                    If Att.Filename = AttachmentName Then
-                        CheckMailAttachment = True
+                    ' AttNo attachments is skipped.
+                    If MailData.Attachments.Count >= AttNo Then
+                        Att = MailData.Attachments.Item(MailData.Attachments.Item(AttNo).Index)
+                        If Att.Filename = AttachmentName Then
+                            CheckMailAttachment = True
+                        End If
                     End If
                 End If
             End If
