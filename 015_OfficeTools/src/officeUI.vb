@@ -174,6 +174,7 @@ Public Module officeUI
                 skey = My.Computer.Registry.CurrentUser.OpenSubKey(ProgramRegKey & "\Options\" & OfficeApp, True)
                 If skey IsNot Nothing Then
                     skey.DeleteValue("QuickAccessToolbarStyle", False)
+                    skey.Close()
                 End If
             Else
                 ' With no saved copy, Office's own value is removed so Office falls back to its
@@ -181,6 +182,7 @@ Public Module officeUI
                 skey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & tmpString & "\Common\Toolbars\" & OfficeApp, True)
                 If Not skey Is Nothing Then
                     skey.DeleteValue("QuickAccessToolbarStyle", False)
+                    skey.Close()
                 End If
 
             End If
@@ -208,11 +210,13 @@ Public Module officeUI
                 skey = My.Computer.Registry.CurrentUser.OpenSubKey(ProgramRegKey & "\Options\" & OfficeApp, True)
                 If skey IsNot Nothing Then
                     skey.DeleteValue("AllowSelectionFloaties", False)
+                    skey.Close()
                 End If
             Else
                 skey = My.Computer.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Office\" & tmpString & "\Common\Toolbars\" & OfficeApp, True)
                 If Not skey Is Nothing Then
                     skey.DeleteValue("AllowSelectionFloaties", False)
+                    skey.Close()
                 End If
             End If
         Catch ex As Exception
@@ -226,7 +230,7 @@ Public Module officeUI
             tmpString = tmpString.Split("|")(0).Trim
             ' The save happens only if no copy exists yet, so the first captured state is kept
             ' across repeated calls.
-            If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\" & OfficeApp, "AllowSelectionFloaties", "") = "" Then
+            If CStr(My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\" & OfficeApp, "AllowSelectionFloaties", "")) = "" Then
                 Dim ValueToRestore As String = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Microsoft\Office\" & tmpString & "\Common\Toolbars\" & OfficeApp, "AllowSelectionFloaties", "")
                 If ValueToRestore <> "" Then
                     My.Computer.Registry.SetValue("HKEY_CURRENT_USER\" & ProgramRegKey & "\Options\" & OfficeApp, "AllowSelectionFloaties", Int(Val(ValueToRestore)), RegistryValueKind.DWord)
@@ -709,7 +713,7 @@ Public Module officeUI
                 tmpString = "Not Found"
                 'overwrite the value if it exists
             End If
-            If tmpString = "Not Found" Then
+            If tmpString Is Nothing OrElse tmpString = "Not Found" Then
                 'store the data only if not set
                 RegKeyPath = "HKEY_CURRENT_USER\" & RegKeyPath
                 ' The value is always stored as a string, whatever form the data had before.
@@ -736,6 +740,7 @@ Public Module officeUI
         Try
             ' When absent, DataRetrived holds the text "Not Found", not an empty string.
             DataRetrived = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\" & RegKeyPath, RegValueName, "Not Found")
+            If DataRetrived Is Nothing Then DataRetrived = "Not Found"
             Dim RetValue As Boolean
             If DataRetrived <> "Not Found" Then
                 RetValue = True
@@ -749,6 +754,7 @@ Public Module officeUI
                 skey = My.Computer.Registry.CurrentUser.OpenSubKey(RegKeyPath, True)
                 If skey IsNot Nothing Then
                     skey.DeleteValue(RegValueName, False)
+                    skey.Close()
                 End If
             End If
             Return RetValue
