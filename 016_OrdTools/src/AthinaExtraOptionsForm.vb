@@ -127,8 +127,8 @@ Public Class AthinaExtraOptionsForm : Inherits frmTools.BaseResizerForm
     End Sub
 
     Private Sub AthinaExtraOptionsForm_Load(sender As Object, e As System.EventArgs) Handles MyBase.Load
-        ' Any exception stops the setup at that point. Later controls keep their designer state
-        ' and only a message is shown.
+        ' Any exception stops the setup at that point. Later controls keep their designer state,
+        ' a message is shown and the OK button is disabled.
         Try
             ' Binding replaces the designer's item list. When a table is missing, the designer
             ' items stay as the fallback and no ValueMember is set.
@@ -357,6 +357,7 @@ Public Class AthinaExtraOptionsForm : Inherits frmTools.BaseResizerForm
 
         Catch ex As Exception
             MsgBox("AthinaExtraOptionsForm_Load : " & ex.Message, MsgBoxStyle.Exclamation)
+            Me.OkButton.Enabled = False
         End Try
 
     End Sub
