@@ -60,7 +60,8 @@ Partial Public Class OrdersPaymentsMonitorForm
 	End Function
 
 	''' <summary>
-	''' Keeps only digits, commas and spaces, so "12, 7;a9" becomes "12, 79". Nothing gives "".
+	''' Keeps only digits, commas and spaces, then joins the numbers with commas, so "12, 7;a9"
+	''' becomes "12,79". Nothing gives "NULL", so an IN list of it matches no ID.
 	''' </summary>
 	Private Function OnlyIdsList(oText As String) As String
 		Dim oRes As String = ""
@@ -69,7 +70,8 @@ Partial Public Class OrdersPaymentsMonitorForm
 				If (oChar >= "0"c AndAlso oChar <= "9"c) OrElse oChar = ","c OrElse oChar = " "c Then oRes = oRes & oChar
 			Next
 		End If
-		Return oRes
+		oRes = String.Join(",", oRes.Split({","c, " "c}, StringSplitOptions.RemoveEmptyEntries))
+		Return If(oRes = "", "NULL", oRes)
 	End Function
 
 	Private Sub OrdersPaymentsMonitorForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -335,9 +337,6 @@ Partial Public Class OrdersPaymentsMonitorForm
 					' up.
 					oSelect1 = oSelect1 & "(SELECT CONCAT(`AccountName`, ' ', DATE_FORMAT(`DeclaredDT`, '%e/%c/%Y'), ' ', `Sum`, '€  Κέντρο : ', `cboClientID`) as `PaymentView`, p.`ID`, p.`DeclaredDT`, p.`Sum`, p.`cboPayMethodID`, ord.`cboClientID`, null as `PostalName`, a.`AccountName`, a.`IBAN` FROM `garnero_sales`.`tblPayments` as p INNER JOIN `garnero_sales`.`tblPayMethods` as pm ON p.`cboPayMethodID` = pm.`ID` INNER JOIN `garnero_sales`.`tblPaymentsBank` as pb ON pb.`cboPaymentID` = p.`ID` INNER JOIN `garnero_sales`.`tblAccounts` as a ON pb.`cboAccountID` = a.`ID` INNER JOIN `garnero_sales`.`tblPaymentsOrders` as po ON p.`ID` = po.`cboPaymentsID` INNER JOIN `garnero_sales`.`tblOrders` as ord ON po.`cboOrdersID` = ord.`ID` WHERE p.`Sum` > 0 AND `cboPayMethodID` = 1 AND `IsFuturePayment` = 0 " & ConfirmationsWhere & DatesWhere & PaymentsCentersResult & ") UNION "
 				ElseIf oDataS("ID") = OrdersTools.PayMethods.Postal Then
-				ElseIf oDataS("ID") <> OrdersTools.PayMethods.Paypal AndAlso
-					oDataS("ID") <> OrdersTools.PayMethods.CreditCard AndAlso
-					oDataS("ID") = OrdersTools.PayMethods.ClientCredit Then
 					oSelect1 = oSelect1 & "(SELECT CONCAT(`PostalName`, ' ', DATE_FORMAT(`DeclaredDT`, '%e/%c/%Y'), ' ', `Sum`, '€  Κέντρο : ', `cboClientID`) as `PaymentView`, p.`ID`, p.`DeclaredDT`, p.`Sum`, p.`cboPayMethodID`, ord.`cboClientID`, pb.`PostalName`, null as `AccountName`, null as `IBAN` FROM `garnero_sales`.`tblPayments` as p INNER JOIN `garnero_sales`.`tblPayMethods` as pm ON p.`cboPayMethodID` = pm.`ID` INNER JOIN `garnero_sales`.`tblPaymentsPostal` as pb ON pb.`cboPaymentID` = p.`ID` INNER JOIN `garnero_sales`.`tblPaymentsOrders` as po ON p.`ID` = po.`cboPaymentsID` INNER JOIN `garnero_sales`.`tblOrders` as ord ON po.`cboOrdersID` = ord.`ID` WHERE `cboPayMethodID` = 2 AND `IsFuturePayment` = 0 " & ConfirmationsWhere & DatesWhere & PaymentsCentersResult & ") UNION "
 				End If
 
