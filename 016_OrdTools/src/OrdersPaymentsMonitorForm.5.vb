@@ -195,7 +195,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                                 Dim anw2 = MsgBox("Πατήστε Ναι ώστε να γίνει προσπάθεια ν' ακυρωθούν οι τελευταίες παραγγελίες αυτού του πελάτη μέχρι το ύψος του πιστωτικού υπολοίπου που λείπει και κατόπιν να γίνει και η ακύρωση της παραγγελίας του ίδιου του πιστωτικού υπολοίπου. Πατήστε Όχι ώστε να γίνει μόνο η ακύρωση της παραγγελίας του πιστωτικού υπολοίπου χωρίς να γίνει προσπάθεια για ακύρωση άλλων παραγγελιών που έγιναν με την χρήση του πιστωτικού υπολοίπου.", MsgBoxStyle.YesNo, "Πως θέλετε να γίνει η ακύρωση")
                                 If anw2 = MsgBoxResult.Yes Then
                                     'Get all credit-based orders of this user and cancel them up to the point they reach the amount needed
-                                    SQLStr = "SELECT `ID`, `NetSum`, `FPA`, `InvoiceNeeded` FROM `garnero_sales`.`tblOrders` as `ord` WHERE `ord`.`CreditUsed` = 1 AND `ord`.`cboClientID` = " & ClientID & " ORDER BY `OrderActivatedDT` DESC"
+                                    SQLStr = "SELECT `ID`, `NetSum`, `FPA`, `InvoiceNeeded` FROM `garnero_sales`.`tblOrders` as `ord` WHERE `ord`.`CreditUsed` = 1 AND IFNULL(`ord`.`OrderCancelled`, 0) = 0 AND `ord`.`cboClientID` = " & ClientID & " ORDER BY `OrderActivatedDT` DESC"
                                     ' This query is not given myConn or myTrans, unlike
                                     ' CancelOrder below, which receives both.
                                     Dim MustCancelOrdersTable As DataTable = myServ.GetDataTable(SQLStr, Nothing, ErrStr, False, -1, False)
