@@ -119,6 +119,7 @@ Partial Public Class OrdersPaymentsMonitorForm
                         ' is counted separately from AllConfirmedOK.
                         If myServ.TransactionStart(myConn, myTrans, ErrMsg) Then
                             TransactionInProgress = True
+                            Dim PaymentOK As Boolean = True
                             If OrdersTbl IsNot Nothing Then
                                 For Each r As DataRow In OrdersTbl.Rows
                                     'Π'ρώτα εκτελούμε τις παραγγελίες και έπειτα ενημερώνουμε την επεβαίωση των πληρωμών.
@@ -127,16 +128,18 @@ Partial Public Class OrdersPaymentsMonitorForm
                                         If Not OrdersTools.UpdateOrderStatus(r("OrderID"), False, OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed, myServ, myConn, myTrans) Then
                                             MsgBox("Σφάλμα κατά την ενημέρωση των στοιχείων της παραγγελίας. Η ενέργεια ακυρώθηκε, δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                                             AllConfirmedOK = False
+                                            PaymentOK = False
                                             Exit For
                                         End If
                                     Else
                                         MsgBox("Σφάλμα κατά την εκτέλεση της παραγγελίας. Η ενέργεια ακυρώθηκε, δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                                         AllConfirmedOK = False
+                                        PaymentOK = False
                                         Exit For
                                     End If
                                 Next r
                                 'Τώρα ενημερώνουμε τις πληρωμές
-                                If AllConfirmedOK Then
+                                If PaymentOK Then
                                     ' The accuracy value on screen at click time is stored with
                                     ' every payment confirmed in this run.
                                     Stmt = "UPDATE `garnero_sales`.`tblPayments` SET `IsConfirmed` = '1', `ConfirmedDT` = now(), `ConfirmedAccuracy` = '" & CStr(ConfirmedAccuracy.Value) & "' " &
@@ -151,21 +154,31 @@ Partial Public Class OrdersPaymentsMonitorForm
                                             ConfirmedPayments += 1
                                         Else
                                             AllConfirmedOK = False
+                                            RollbackTransaction(myConn, myTrans)
                                             MsgBox("Σφάλμα κατά τον τερματισμό της επιβεβαίωσης της πληρωμής με ID = " & CStr(PaymentID) & ". Οι παραγγελίες που εκτελέστηκαν ακυρώθηκαν.", MsgBoxStyle.Exclamation)
                                         End If
                                     Else
                                         MsgBox("Σφάλμα κατά την ενημέρωση της πληρωμής με ID = " & CStr(PaymentID) & ". Οι παραγγελίες που εκτελέστηκαν ακυρώθηκαν.", MsgBoxStyle.Exclamation)
                                         AllConfirmedOK = False
+                                        RollbackTransaction(myConn, myTrans)
+                                        TransactionInProgress = False
                                         ' This leaves the loop over payments, not just over
                                         ' orders. Payments still checked after it are not
                                         ' attempted.
                                         Exit For
                                     End If
+                                Else
+                                    RollbackTransaction(myConn, myTrans)
                                 End If
+                            Else
+                                MsgBox("Σφάλμα κατά την επιβεβαίωση της πληρωμής με ID = " & CStr(PaymentID) & ". Καμία από τις παραγγελίες τις δεν εκτελέστηκε. | " & ErrMsg, MsgBoxStyle.Exclamation)
+                                AllConfirmedOK = False
+                                RollbackTransaction(myConn, myTrans)
                             End If
                             TransactionInProgress = False
                         Else
                             MsgBox("Σφάλμα κατά την επιβεβαίωση της πληρωμής με ID = " & CStr(PaymentID) & ". Καμία από τις παραγγελίες τις δεν εκτελέστηκε. | " & ErrMsg, MsgBoxStyle.Exclamation)
+                            AllConfirmedOK = False
                         End If
                     Next i
                     If AllConfirmedOK Then
@@ -189,12 +202,24 @@ Partial Public Class OrdersPaymentsMonitorForm
                 ' Only the transaction open when the exception was raised is rolled back. Payments
                 ' committed before it are not undone.
                 If TransactionInProgress Then
-                    myTrans.Rollback()
+                    RollbackTransaction(myConn, myTrans)
                 End If
                 MsgBox("ConfirmSelectedPayments_Click : " & ex.Message & " - Έγινε rollback.", MsgBoxStyle.Critical)
             End Try
             Me.Cursor = Cursors.Default
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Rolls back and closes a payment's transaction. ExecuteSqlCommand, GetDataTable and the
+    ''' OrdersTools methods may have rolled it back already, and then a second Rollback throws.
+    ''' </summary>
+    Private Sub RollbackTransaction(ByVal myConn As MySqlConnection, ByVal myTrans As MySqlTransaction)
+        Try
+            myTrans.Rollback()
+        Catch
+        End Try
+        myConn.Close()
     End Sub
 
     Private Sub OrdersList_SelectedValueChanged(sender As Object, e As EventArgs) Handles OrdersList.SelectedValueChanged
