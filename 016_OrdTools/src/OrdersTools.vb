@@ -455,9 +455,8 @@ Public Module OrdersTools
             ' runs. An executed but never activated order runs only to be activated, at a level
             ' above OnlyCreate. An activated order with a ValidUntilDT is temporarily active and
             ' may run again at CreateAndActivateTemporary or higher. An activated order without
-            ' ValidUntilDT is final and never runs again. ExecuteClientCreditOrder and
-            ' ExecuteStudentPacketOrder have no state check of their own, so this check is what
-            ' keeps them from adding credit or a packet a second time.
+            ' ValidUntilDT is final and never runs again. ExecuteClientCreditOrder has no state
+            ' check of its own, so this check is what keeps it from adding credit a second time.
             If Not OrderAndTypeRow("OrderExecuted") Then
                 ExecuteAllowed = True
             ElseIf OrderAndTypeRow("OrderExecuted") AndAlso IsDBNull(OrderAndTypeRow("OrderActivatedDT")) AndAlso (ExecuteLevel > OrderExecuteLevels.OnlyCreate) Then
@@ -479,6 +478,8 @@ Public Module OrdersTools
             If ExecuteAllowed Then
                 If OrderAndTypeRow("cboOrderTypesID") = OrdersTypes.Credit Then
                     rValue = ExecuteClientCreditOrder(OrderAndTypeRow, mySQLServerHost, mySQLUsers, mySQLUsersPasswords, myServ, myConn, myTrans)
+                    ' A credit order is always final, so no ValidUntilDT is stored for it.
+                    ValidUntilDT = Nothing
                 ElseIf OrderAndTypeRow("cboOrderTypesID") = OrdersTypes.StudentPacket Then
                     rValue = ExecuteStudentPacketOrder(OrderAndTypeRow, ExecuteLevel, mySQLServerHost, mySQLUsers, mySQLUsersPasswords, myServ, myConn, myTrans)
                 ElseIf OrderAndTypeRow("cboOrderTypesID") = OrdersTypes.SingleStudentPrepaid Then
@@ -648,8 +649,8 @@ Public Module OrdersTools
 
     ''' <summary>
     ''' Creates the prepaid packet the order paid for. OnlyCreate inserts nothing and reports
-    ''' success, so the packet appears only when the order runs above OnlyCreate, and every such run
-    ''' inserts a new packet row.
+    ''' success, so the packet appears only when the order runs above OnlyCreate, and only the first
+    ''' such run, before the order is activated, inserts the packet row.
     ''' </summary>
     Public Function ExecuteStudentPacketOrder(OrderAndTypeRow As DataRow, ExecuteLevel As OrderExecuteLevels, mySQLServerHost As String, mySQLUsers As String, mySQLUsersPasswords As String,
                                               ByRef myS As mySQLServer, ByRef myConn As MySqlConnection, ByRef myTrans As MySqlTransaction) As Boolean
@@ -666,7 +667,7 @@ Public Module OrdersTools
             If OrdDataTable IsNot Nothing Then
                 Dim ParamRow As DataRow = OrdDataTable.Rows(0)
 
-                If ExecuteLevel > OrderExecuteLevels.OnlyCreate Then
+                If ExecuteLevel > OrderExecuteLevels.OnlyCreate AndAlso IsDBNull(OrderAndTypeRow("OrderActivatedDT")) Then
                     ' UsersLeft and HoursLeft start equal to TotalUsers and TotalHours, e.g. 10
                     ' and 200. Single-student orders later take one user and their HoursBought
                     ' from them.
@@ -1464,6 +1465,7 @@ Public Module OrdersTools
                         If ParamRow("cboProductCodesGlobalID") > 0 Then
                             Dim tmpValidUntil As Date
                             Dim tmpMaxHours As Integer
+                            Dim CodeDataOK As Boolean = True
                             ' A new code that was only created gets its HoursLimit back unchanged.
                             ' When fully activated it runs Duration days from its first activation
                             ' if there was one.
@@ -1534,6 +1536,7 @@ Public Module OrdersTools
 
                                 Else
                                     MsgBox("Ο κωδικός με ID = " & ParamRow("cboProductCodesGlobalID") & " που ζητήσατε να ανανεωθεί δεν υπάρχει.", MsgBoxStyle.Exclamation)
+                                    CodeDataOK = False
                                 End If
                             End If
                             ' The same one second and six hours are added as on first execution.
@@ -1541,7 +1544,7 @@ Public Module OrdersTools
                             tmpValidUntil = tmpValidUntil.AddSeconds(1)
                             tmpValidUntil = tmpValidUntil.AddHours(6)
                             mySql = "UPDATE `garnero_athina`.`tblProductCodesGlobal` SET `HoursLimit` = @HoursLimit, `ExpireDate` = @ExpireDate WHERE `ID` = @prcoID"
-                            If cMan.UpdateProductCode(ParamRow("cboProductCodesGlobalID"), mySql, myS.GetParamArrayList("@HoursLimit", tmpMaxHours, "@ExpireDate", myOrdDT.ConvertDateTimeToMySQL(tmpValidUntil),
+                            If CodeDataOK AndAlso cMan.UpdateProductCode(ParamRow("cboProductCodesGlobalID"), mySql, myS.GetParamArrayList("@HoursLimit", tmpMaxHours, "@ExpireDate", myOrdDT.ConvertDateTimeToMySQL(tmpValidUntil),
                                                                                                                         "@prcoID", ParamRow("cboProductCodesGlobalID")),
                                                                                                                         myS, myConn, myTrans) Then
                                 rValue = True
