@@ -102,7 +102,7 @@ Public Class PayDetailsForm
                 ' Credit is offered only when the credit method is allowed, every order allows
                 ' credit and the balance covers the whole total.
                 If AllData.Tables(WhichAllowedPayMethodsTable).Select("ID = " & OrdersTools.PayMethods.ClientCredit).Count = 1 Then
-                    If AllData.Tables("tblOrderAndType").Select("CanBePaidWithCredit = 0").Count = 0 Then
+                    If AllData.Tables("tblOrderAndType").Select("CanBePaidWithCredit = 0").Count = 0 AndAlso AllData.Tables("tblClientsPaymentsOptions").Rows.Count > 0 Then
                         Dim fClientCredit As Single = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditSum", False)
                         Dim fOrderSum As Single = AllData.Tables("tblOrders_Sum").Rows(0).Item("OrdersSum")
                         If fClientCredit >= fOrderSum Then
@@ -115,7 +115,7 @@ Public Class PayDetailsForm
                 If bCanBeFreelyPaidWithCredit Then
                     WhatNextLabel.Text = "Το πιστωτικό σας υπόλοιπο επαρκεί για την πληρωμή αυτών των παραγγελιών και θα γίνει η πληρωμή τους με την χρήση του." & vbNewLine &
                         "Με την καταχώρηση της πληρωμής όλα τα προϊόντα των παραγγελιών που επιλέξατε θα δημιουργηθούν και θα είναι άμεσα ενεργά."
-                Else
+                ElseIf AllData.Tables("tblClientsPaymentsOptions").Rows.Count > 0 Then
                     Dim OrdersConfirmStart As Integer = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPayment", False)
                     Dim CreditDaysBefore As Integer = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPayment", False)
                     ' Strategies 0 to 3 each have their own text. Any other value leaves
@@ -202,6 +202,7 @@ Public Class PayDetailsForm
             Dim OrdersTypeCreditStrategiesMissing As Boolean, OrdersClientCanPayWithCredit As Boolean = False
             ' From here until TransactionEnd, every read and write uses myConnection and myTrans.
             If myServ.TransactionStart(myConnection, myTrans, Str) Then
+                Dim TransactionEnded As Boolean = False
                 Dim PayWhenConfirmed As Integer
                 Dim PayCreditDaysBefore As Integer
                 If PayMethodIDSelected = OrdersTools.PayMethods.ClientCredit Then
@@ -225,8 +226,12 @@ Public Class PayDetailsForm
                         End If
                     End If
                 Else
-                    PayWhenConfirmed = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPayment", False)
-                    PayCreditDaysBefore = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPayment", False)
+                    ' A client without a payment options row keeps strategy 0: nothing runs before
+                    ' the payment is confirmed.
+                    If AllData.Tables("tblClientsPaymentsOptions").Rows.Count > 0 Then
+                        PayWhenConfirmed = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditStrategyOnOrderPayment", False)
+                        PayCreditDaysBefore = gDBTools.GetFieldValueIfNotDBNull(AllData.Tables("tblClientsPaymentsOptions").Rows(0), "CreditDaysOnOrderPayment", False)
+                    End If
                     ' Methods other than credit always go on to execute the orders.
                     OrdersTypeCreditStrategiesMissing = True
                 End If
@@ -335,6 +340,7 @@ Public Class PayDetailsForm
                                     ' The email and closing the form follow only after a
                                     ' successful commit.
                                     If iQueryResults > 0 AndAlso myServ.TransactionEnd(myConnection, myTrans, Str) Then
+                                        TransactionEnded = True
                                         Dim Body As String = "<!DOCTYPE html><html><head></head><body style=""font-family: Arial, sans - serif; font-size:  14px; line-height: 1.6; color: #333;"">"
                                         Body &= "<p style=""font-size: 16px; font-weight: bold;"">Κέντρο : " & cboClientID
                                         If PayMethodIDSelected = OrdersTools.PayMethods.BankAccount Then 'Κατάθεση Σε Τραπεζικό λογαριασμό
@@ -367,6 +373,16 @@ Public Class PayDetailsForm
                     MsgBox("Το πιστωτικό υπόλοιπό σας δεν επαρκεί για την πληρωμή των παραγγελιών που επιλέξατε. Κλείστε το παράθυρο και δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                 Else
                     MsgBox("Σφάλμα κατά την εύρεση της πιστωτική πολιτικής. Κλείστε το παράθυρο και δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
+                End If
+                ' Every path that did not commit rolls back here. ExecuteSqlCommand, GetDataTable
+                ' and the OrdersTools methods may have rolled back already, and then a second
+                ' Rollback throws.
+                If Not TransactionEnded Then
+                    Try
+                        myTrans.Rollback()
+                    Catch
+                    End Try
+                    myConnection.Close()
                 End If
             End If
         Else
