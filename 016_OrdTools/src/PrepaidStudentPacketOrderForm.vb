@@ -393,13 +393,23 @@ Public Class PrepaidStudentPacketOrderForm
                         End If
                     End If
                 Catch ex As Exception
-                    ' The rollback only happens on an exception, and only once TransactionStart
-                    ' has succeeded.
+                    ' The rollback only happens once TransactionStart has succeeded.
                     If TransactionStarted Then
                         'Rollback Transaction
                         mySQLTransaction.Rollback()
+                        TransactionStarted = False
                     End If
                     MsgBox("Σφάλμα κατά την τοποθέτηση της παραγγελίας. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
+                Finally
+                    If TransactionStarted AndAlso Not Me.OrderPlacedOk Then
+                        Try
+                            mySQLTransaction.Rollback()
+                        Catch
+                        End Try
+                    End If
+                    If mySQLConnection IsNot Nothing Then
+                        mySQLConnection.Close()
+                    End If
                 End Try
             End If
         End If
