@@ -151,9 +151,9 @@ Public Class SchoolStudentsServiceOrderForm
                     ' rows stop the order.
                     If Me.OrderDS.Tables("tblClientsPaymentsOptions").Rows.Count = 1 Then
 
+                        Dim myTrans As MySqlTransaction = Nothing
+                        Dim myConn As MySqlConnection = Nothing
                         Try
-                            Dim myTrans As MySqlTransaction = Nothing
-                            Dim myConn As MySqlConnection = Nothing
                             Dim ErrMessage As String = ""
                             Dim CommandText As String = ""
 
@@ -291,6 +291,14 @@ Public Class SchoolStudentsServiceOrderForm
 
                         Catch ex As Exception
                             MsgBox("OrderPlacement_Click : " & ex.Message, MsgBoxStyle.Critical)
+                        Finally
+                            If Not Me.OrderPlacedOk Then
+                                Try
+                                    If Not (myTrans Is Nothing) Then myTrans.Rollback()
+                                Catch
+                                End Try
+                                If Not (myConn Is Nothing) AndAlso myConn.State <> ConnectionState.Closed Then myConn.Close()
+                            End If
                         End Try
                     Else
                         ' This is the same outcome as in AllDataLoaded when the payments row count
@@ -403,6 +411,10 @@ Public Class SchoolStudentsServiceOrderForm
                         Me.CostPerDay = CDbl(Me.OrderDS.Tables("tblSchoolStudentsServicesCostInfo").Rows(0).Item("CostPerDay"))
                         Me.cboSchoolStudentsServicesID = CInt(Me.OrderDS.Tables("tblSchoolStudentsServices").Rows(0).Item("ID"))
 
+                        ' 0 follows the client's NoInvoiceClient setting, 1 always invoices and 2
+                        ' never invoices. Any other value leaves curOrderNeedsInvoice as it was.
+                        Me.InvoiceOverride = GetFieldValueIfNotDBNull(Me.OrderDS.Tables("tblSchoolStudentsServices").Rows(0), "InvoiceOverride", True)
+
                         Me.myResizer.ThreadSafeControls.SetMinimum(Me.DurationDays, CDec(Me.OrderDS.Tables("tblSchoolStudentsServices").Rows(0).Item("MinDuration")))
                         ' The price and expiry labels are filled by DurationDays_ValueChanged,
                         ' which runs when this value changes.
@@ -413,10 +425,6 @@ Public Class SchoolStudentsServiceOrderForm
                         ' the duration, in DurationStep increments up to the designer maximum of
                         ' 10000.
                         Me.FreeDurationSet = CBool(Me.OrderDS.Tables("tblSchoolStudentsServices").Rows(0).Item("FreeDurationSet"))
-
-                        ' 0 follows the client's NoInvoiceClient setting, 1 always invoices and 2
-                        ' never invoices. Any other value leaves curOrderNeedsInvoice as it was.
-                        Me.InvoiceOverride = GetFieldValueIfNotDBNull(Me.OrderDS.Tables("tblSchoolStudentsServices").Rows(0), "InvoiceOverride", True)
 
                     Else
                         MsgBox("Προσοχή δεν υποστηρίζονται ακόμα περισσότερα από ένα πακέτα συνδρομών για την υπηρεσία των School μαθητών.", MsgBoxStyle.Critical)
