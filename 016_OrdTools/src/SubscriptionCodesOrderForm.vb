@@ -152,7 +152,7 @@ Public Class SubscriptionCodesOrderForm
                                "-----------------------------------" & vbNewLine
                 For Each CodeListRow As DataRow In AllData.Tables("tblProductCodesGlobal").Rows
                     'Προσδιορίζει το curSubscriptionNetCost και το προσθέτει στην τελική τιμή
-                    If Not IsDBNull(CodeListRow("cboAvailableSubscriptionsID")) AndAlso Not IsDBNull(CodeListRow("cboAvailableSubscriptionsID")) Then
+                    If Not IsDBNull(CodeListRow("cboAvailableSubscriptionsID")) AndAlso Not IsDBNull(CodeListRow("CostPerCode")) Then
                         ' This is the per-code price without VAT, rounded to 2 decimals. Example:
                         ' CostPerCode -1, CostPerDay 0.5, Duration 30 gives 15.00.
                         CodeListRow("curSubscriptionNetCost") = Math.Round(CalcCurSubscriptionNetCost(CodeListRow("CostPerCode"), CodeListRow("CostPerDay"), CodeListRow("CostPerHour"), CodeListRow("CostPerDayPerHour"), CodeListRow("Duration"), CodeListRow("HoursLimit")), 2)
@@ -524,7 +524,8 @@ Public Class SubscriptionCodesOrderForm
                         Me.curClientWantsInvoice = Not AllData.Tables("tblClientsPaymentsOptions").Rows(0)("NoInvoiceClient")
 
                         'Φόρτωση των προϊόντων που προσφέρονται με την παρούσα συνδρομή.
-                        Dim SubscriptionProductsForGrid As DataTable = AllData.Tables("tblAvailableSubscriptionsProducts").Select("cboAvailableSubscriptionsID = " & CurSubscriptionRow(0)("cboAvailableSubscriptionsID"), "ViewOrder Asc").CopyToDataTable
+                        Dim SubscriptionProductsRows() As DataRow = AllData.Tables("tblAvailableSubscriptionsProducts").Select("cboAvailableSubscriptionsID = " & CurSubscriptionRow(0)("cboAvailableSubscriptionsID"), "ViewOrder Asc")
+                        Dim SubscriptionProductsForGrid As DataTable = If(SubscriptionProductsRows.Length > 0, SubscriptionProductsRows.CopyToDataTable, AllData.Tables("tblAvailableSubscriptionsProducts").Clone)
                         If SubscriptionProductsForGrid Is Nothing = False Then
                             If SubscriptionProductsForGrid.Rows.Count > 0 Then
                                 Dim curSubProductsListStr As String = ""
@@ -823,6 +824,16 @@ Public Class SubscriptionCodesOrderForm
                             ' started.
                             If TransactionCheckPoint1 Then theSqlTransaction.Rollback()
                             MsgBox("Σφάλμα κατά την τοποθέτηση της παραγγελίας. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
+                        Finally
+                            ' An uncommitted transaction is rolled back and the connection is
+                            ' released on every path.
+                            If TransactionCheckPoint1 AndAlso Not OrderPlacedOk Then
+                                Try
+                                    theSqlTransaction.Rollback()
+                                Catch
+                                End Try
+                            End If
+                            If theSqlConnection IsNot Nothing Then theSqlConnection.Close()
                         End Try
                     End If
                 End If
