@@ -151,6 +151,7 @@ Public Class Session
         Dim d As DateTime
         If Me.SessionIsActive = True Then
             'Διαδικασία λήξης κάθε ανοιχτού session part
+            Me.WaitIfSessionIsBeingUpdated()
             UpdateActivePartSessions(Nothing, False, True, d)
             ' This is cleared even when the update above was skipped or failed. The end date
             ' returned in d is not used.
@@ -180,10 +181,14 @@ Public Class Session
         Dim ret As Boolean = False
         ' When another update is in progress, this returns False at once and saves nothing.
         ' WaitIfSessionIsBeingUpdated waits on this flag.
-        If UpdateActivePartSessionsRunning = False Then
-            SyncLock Me
+        Dim canRunUpdate As Boolean = False
+        SyncLock Me
+            If UpdateActivePartSessionsRunning = False Then
                 UpdateActivePartSessionsRunning = True
-            End SyncLock
+                canRunUpdate = True
+            End If
+        End SyncLock
+        If canRunUpdate = True Then
             Try
                 Me.SessionState.SessionEndDTUtc = Me.onDT.GetOnlineDateTime(False, False, 0, Me.UseOnlyWebPageForOnlineTime)
                 ' The end time must be later than the newest part's start. If the clock has not
@@ -311,6 +316,9 @@ Public Class Session
                         SessionEndDate = Me.SessionState.SessionEndDTUtc
                         ret = True
                     Else
+                        For i As Integer = 1 To PartSessionsToEndCount
+                            Me.ActiveSessionParts.RemoveAt(Me.ActiveSessionParts.Count - 1)
+                        Next
                         SessionEndDate = Me.SessionState.SessionEndDTUtc
                         ret = True
                         ErrorMessage = "UpdateActivePartSessions (2) : " & rm
