@@ -135,7 +135,9 @@ Public Class SessionManager
         End Get
 
         Set(value As Long)
-            mySession.IdleSecondsOnCurrentPartSession = value
+            SyncLock (Me)
+                mySession.IdleSecondsOnCurrentPartSession = value
+            End SyncLock
         End Set
     End Property
     ''' <summary>
@@ -244,11 +246,11 @@ Public Class SessionManager
     ''' stops the background loop, so ImmediateExit is true after a normal end too.
     ''' </summary>
     Public Sub EndSession()
-        mySession.EndSession()
-
         SyncLock (Me)
             ImmediateExit = True   'Θα σταματήσει το thread που ανανεώνει.
         End SyncLock
+
+        mySession.EndSession()
     End Sub
 
     ' Begin Part Session Interfaces 
@@ -543,6 +545,7 @@ Public Class SessionManager
         If cboTestID IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "cboTestID", cboTestID)
         If cboEnotitaID IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "cboEnotitaID", cboEnotitaID)
         If QuestionErrorState IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "QuestionErrorState", QuestionErrorState)
+        If TotalVideoDurationSecs IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "TotalVideoDurationSecs", TotalVideoDurationSecs)
         If SecsVideoWasPlaying IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "SecsVideoWasPlaying", SecsVideoWasPlaying)
         If SecsVideoWasPaused IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "SecsVideoWasPaused", SecsVideoWasPaused)
         If SecsVideoWasNotFocused IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(QuestionAnswerVideoRow, "SecsVideoWasNotFocused", SecsVideoWasNotFocused)
@@ -593,6 +596,7 @@ Public Class SessionManager
         If cboTestID IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "cboTestID", cboTestID)
         If cboEnotitaID IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "cboEnotitaID", cboEnotitaID)
         If QuestionErrorState IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "QuestionErrorState", QuestionErrorState)
+        If TotalVideoDurationSecs IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "TotalVideoDurationSecs", TotalVideoDurationSecs)
         If SecsVideoWasPlaying IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "SecsVideoWasPlaying", SecsVideoWasPlaying)
         If SecsVideoWasPaused IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "SecsVideoWasPaused", SecsVideoWasPaused)
         If SecsVideoWasNotFocused IsNot Nothing Then mySession.UpdateActiveExtendedPartSessionRow(myAnswerVideoRow, "SecsVideoWasNotFocused", SecsVideoWasNotFocused)
@@ -855,6 +859,7 @@ Public Class SessionManager
                 ' the wait, so no update runs after EndSession.
                 If ImmediateExitDueToErrorProblems = False And skipThisLevel = True Then
                     SyncLock (Me)
+                        If ImmediateExit = True Then Exit Do
                         System.Diagnostics.Debug.WriteLine(CStr(UpdateSessionCounter) & " - Start")
                         If Not UpdateSession() Then
                             UpdateErrorsCounter += 1
