@@ -29,10 +29,12 @@ End Class
 
 Public MustInherit Class SessionPartsThreads
     Private WithEvents ThreadTimer As Timers.Timer
+    Private myContext As Threading.SynchronizationContext
     Public myASP As CommonSessionTypes.ActiveSessionPart
     Friend MustOverride Sub TimerTick()
     Public Sub New(ByRef myASP As CommonSessionTypes.ActiveSessionPart, Optional ByVal TickInterval As Integer = 1000, Optional ByVal ImmediateStartTimer As Boolean = True)
         Me.myASP = myASP
+        myContext = Threading.SynchronizationContext.Current
         ThreadTimer = New Timers.Timer(TickInterval)
 
         If ImmediateStartTimer Then
@@ -55,6 +57,14 @@ Public MustInherit Class SessionPartsThreads
     ''' every interval until StopTimer.
     ''' </summary>
     Sub TimerHanlder() Handles ThreadTimer.Elapsed
+        If myContext IsNot Nothing Then
+            myContext.Post(AddressOf RunTick, Nothing)
+        Else
+            TimerTick()
+        End If
+    End Sub
+
+    Private Sub RunTick(ByVal state As Object)
         TimerTick()
     End Sub
 End Class
