@@ -43,7 +43,7 @@ Public Class AssignTeachersToStudentsForm
         Set(ByVal value As ArrayList)
             ' Assigning a new list empties the previous one first, so any caller still holding the
             ' old ArrayList sees it cleared.
-            If Not _UsersIDs Is Nothing Then
+            If Not _UsersIDs Is Nothing AndAlso Not _UsersIDs Is value Then
                 _UsersIDs.Clear()
             End If
             _UsersIDs = value
