@@ -459,7 +459,7 @@ Public Class CreateEditUsernameForm
             If FormMode = FormModes.CreateMode Then
                 '# Αν είναι τσεκαρισμένο το CreateProductCode
                 If CreateProductCode.Checked Then
-                    Dim f As New SelectProductWithEnotitaForm(EnotitesSelected, True, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
+                    Using f As New SelectProductWithEnotitaForm(EnotitesSelected, True, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
                     Dim retValue As Boolean = False
 
                     '# DEMO
@@ -520,6 +520,7 @@ Public Class CreateEditUsernameForm
                             pc.Dispose()
                         End If
                     End If
+                    End Using
                 End If
 
                 ' CreateUser runs whether or not a product code was produced above; retValue is
@@ -560,7 +561,7 @@ Public Class CreateEditUsernameForm
                         ExistingUsername = Username.Text
                         ExistinguID = sID
                         ExistinguRealID = uRealID
-                        ExistingcboKodikosKentrou = CInt(Me.cboKodikosKentrou.Text)
+                        ExistingcboKodikosKentrou = cboKodikosKentrou
 
                         Me.SetFormAccordingToFormMode()
                     Else
@@ -653,6 +654,14 @@ Public Class CreateEditUsernameForm
                             MsgBox("Σφάλμα κατά την ολοκλήρωση της ενημέρωσης του λογαριασμού. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                         End If
                     End If
+                Else
+                    ' UpdateUser may have rolled ta back already, when its write failed.
+                    Try
+                        ta.Rollback()
+                    Catch exRollback As InvalidOperationException
+                    End Try
+                    cn.Close()
+                    MsgBox("Σφάλμα κατά την ενημέρωση του μαθητή. " & sm.GetErrorMessage, MsgBoxStyle.Exclamation)
                 End If
 
                 Me.Enabled = True
@@ -663,6 +672,7 @@ Public Class CreateEditUsernameForm
             ' Any exception rolls back everything done under ta, including codes created in this
             ' click.
             If ta IsNot Nothing Then ta.Rollback()
+            Me.Enabled = True
             MsgBox("CreateSaveUser_Click : " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
     End Sub
