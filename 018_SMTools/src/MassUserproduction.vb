@@ -127,7 +127,9 @@ Public Class MassUserProduction
                     Else
                         GroupMasterUserID = 0
                     End If
-                    If mySM.CopyUser(UserCreationData, Records, Name, SurName, Phone, UserName, Password, ExpireDate.Value, ProductCode, GroupMasterUserID) = True Then
+                    If Me.UseUsernamesInExcel.Checked = True AndAlso UserName = "" Then
+                        ' No account for a row with an empty username cell; the message above reports it.
+                    ElseIf mySM.CopyUser(UserCreationData, Records, Name, SurName, Phone, UserName, Password, ExpireDate.Value, ProductCode, GroupMasterUserID) = True Then
                         ' The bar moves only on a successful copy. Failed rows are reported by
                         ' message box and the loop goes on.
                         Me.ProductionProgress.Value += 1
@@ -190,9 +192,8 @@ Public Class MassUserProduction
 
 
     Private Sub AoristouButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AoristouButton.Click
-        ' The string is converted to a date using the current culture, which has to read it day
-        ' first.
-        Me.ExpireDate.Value = "31/12/2099"
+        ' The date is built from its parts, so it does not depend on the current culture.
+        Me.ExpireDate.Value = New Date(2099, 12, 31)
     End Sub
 
     Private Sub CreateExcelPrototype_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CreateExcelPrototype.Click
@@ -219,10 +220,12 @@ Public Class MassUserProduction
         Dim idx As Integer
         If Not Me.myExcel Is Nothing Then
             ' Workbooks are closed without saving.
-            For idx = 1 To Me.myExcel.Workbooks.Count
+            For idx = Me.myExcel.Workbooks.Count To 1 Step -1
                 Me.myExcel.Workbooks(idx).Close(False)
             Next
             Me.myExcel.Quit()
+            Me.myExcel = Nothing
+            Me.MainOptions.Enabled = False
         End If
     End Sub
     Private Sub SelectExcelFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelectExcelFile.Click
