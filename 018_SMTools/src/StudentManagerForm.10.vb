@@ -128,9 +128,13 @@ Partial Public Class StudentManagerForm
                     If (myCurName <> "") AndAlso (myCurSurName <> "") Then
 
                         myCurIDKentrouString = myExcel.Range("D" & myCurRow).Text
-                        ' An empty or non-numeric centre cell makes CInt throw, and nothing inside
-                        ' this loop catches it.
-                        myCurIDKentrou = CInt(myCurIDKentrouString)
+                        ' An empty or non-numeric centre cell is taken as -1, so the row is skipped
+                        ' below.
+                        Try
+                            myCurIDKentrou = CInt(myCurIDKentrouString)
+                        Catch ex As Exception
+                            myCurIDKentrou = -1
+                        End Try
                         myCurEidosLogariasmou = myExcel.Range("E" & myCurRow).Text
 
                         ' A negative centre ID or an empty account type skips the row and writes
@@ -263,7 +267,7 @@ Partial Public Class StudentManagerForm
         If (myExcel IsNot Nothing) Then
             Dim myBookCount As Integer = myExcel.Workbooks.Count
 
-            For myIndex As Integer = 1 To myBookCount
+            For myIndex As Integer = myBookCount To 1 Step -1
                 myExcel.Workbooks(myIndex).Close(False)
             Next
 
