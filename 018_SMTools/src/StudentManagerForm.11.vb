@@ -150,7 +150,7 @@ Partial Public Class StudentManagerForm
                 curError = ""
                 CompletionText = ""
                 For i = 0 To StudentsGrid.SelectedRows.Count - 1
-                    intStudentRealIDs(i) = StudentsGrid.SelectedRows(i).Cells.Item("RealID").Value & ","
+                    intStudentRealIDs(i) = StudentsGrid.SelectedRows(i).Cells.Item("RealID").Value
                     CompletionText &= "Student Real ID : " & intStudentRealIDs(i) & vbNewLine
                     Dim myConn As MySqlConnection = Nothing
                     Dim myTrans As MySqlTransaction = Nothing
