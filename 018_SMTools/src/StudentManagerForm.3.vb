@@ -29,8 +29,8 @@ Partial Public Class StudentManagerForm
                  & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`," _
                  & " tblUsers.ID, tblUsers.cboKodikosKentrou as KentroID, SpecialCategory, StudentClass, OtherInfo, FirstSyncDate as AccountCreated FROM tblUsers" _
                  & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
-                 & " WHERE tblUsers.cboKodikosKentrou = @cbokk" & condString & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
-                 & " GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
+                 & " WHERE tblUsers.cboKodikosKentrou = @cbokk AND (tblVisits.ID IS NULL OR tblVisits.ID = (SELECT MAX(lv.ID) FROM tblVisits lv WHERE lv.cboStudentID = tblUsers.ID AND lv.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" & condString & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
+                 & " ORDER BY mytemptable.LastSession DESC"
 
         Dim errstr As String = ""
 
@@ -99,7 +99,7 @@ Partial Public Class StudentManagerForm
                              & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`," _
                              & " tblUsers.ID, tblUsers.cboKodikosKentrou as KentroID, OtherInfo, SpecialCategory, StudentClass," _
                              & " FirstSyncDate as AccountCreated FROM tblUsers" _
-                             & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
+                             & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" _
                              & " WHERE (tblUsers.cboKodikosKentrou = @cbokk) " _
                              & "AND (tblUsers.UserName LIKE @searchstr OR tblUsers.Name LIKE @searchstr OR tblUsers.SurName LIKE @searchstr OR tblUsers.Phones LIKE @searchstr OR tblUsers.OtherInfo LIKE @searchstr OR tblUsers.SpecialCategory LIKE @searchstr OR tblUsers.StudentClass LIKE @searchstr)" _
                              & condString _
@@ -114,7 +114,7 @@ Partial Public Class StudentManagerForm
                              & " DATEDIFF(STR_TO_DATE(tblUsers.EndDate, '%d/%m/%Y'), STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y')) as TotalDays, DATEDIFF(NOW(), tblVisits.VisitEnd) AS DaysInActive," _
                              & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`," _
                              & " tblUsers.ID, OtherInfo, SpecialCategory, StudentClass, FirstSyncDate as AccountCreated FROM tblUsers" _
-                             & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
+                             & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" _
                              & " WHERE (tblUsers.UserName LIKE @searchstr OR tblUsers.Name LIKE @searchstr OR tblUsers.SurName LIKE @searchstr OR tblUsers.Phones LIKE @searchstr OR tblUsers.OtherInfo LIKE @searchstr OR tblUsers.SpecialCategory LIKE @searchstr OR tblUsers.StudentClass LIKE @searchstr)" _
                              & condString _
                              & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
@@ -129,7 +129,7 @@ Partial Public Class StudentManagerForm
                          & " STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y') as BeginDate, STR_TO_DATE(tblUsers.ExpireDate, '%d/%m/%Y') as ExpireDate," _
                          & "DATEDIFF(STR_TO_DATE(tblUsers.EndDate, '%d/%m/%Y'), STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y')) as TotalDays, DATEDIFF(NOW(), tblVisits.VisitEnd) AS DaysInActive," _
                          & " tblUsers.SpecialCategory, tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated FROM tblUsers" _
-                         & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
+                         & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" _
                          & " WHERE (tblUsers.UserName LIKE @searchstr OR tblUsers.Name LIKE @searchstr OR tblUsers.SurName LIKE @searchstr OR tblUsers.Phones LIKE @searchstr OR tblUsers.OtherInfo LIKE @searchstr OR tblUsers.SpecialCategory LIKE @searchstr) " _
                          & condString _
                          & "AND ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = " & uid & " AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & uid & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & uid & " AND Selection=0) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & uid & " AND Selection = 0))))" _
@@ -177,7 +177,7 @@ Partial Public Class StudentManagerForm
                      & " STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y') as BeginDate, STR_TO_DATE(tblUsers.ExpireDate, '%d/%m/%Y') as ExpireDate," _
                      & " DATEDIFF(STR_TO_DATE(tblUsers.EndDate, '%d/%m/%Y'), STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y')) as TotalDays, DATEDIFF(NOW(), tblVisits.VisitEnd) AS DaysInActive, StudentClass," _
                      & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated FROM tblUsers" _
-                     & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " & condString _
+                     & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " & condString _
                      & "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
                      & " GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
 
@@ -192,7 +192,7 @@ Partial Public Class StudentManagerForm
                      & "(SELECT tblUsers.cboKodikosKentrou as KentroID, Name, SurName, Phones, UserName, Password, tblUsers.TotalHours, MaxHours, StudentType,(not Suspend AND not Finished AND not Stopped) as Active, tblVisits.VisitEnd AS LastSession," _
                      & " STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y') as BeginDate, STR_TO_DATE(tblUsers.ExpireDate, '%d/%m/%Y') as ExpireDate,DATEDIFF(STR_TO_DATE(tblUsers.EndDate, '%d/%m/%Y'), STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y')) as TotalDays, DATEDIFF(NOW(), tblVisits.VisitEnd) AS DaysInActive, StudentClass," _
                      & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated FROM tblUsers" _
-                     & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
+                     & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" _
                      & " WHERE " & condString & "((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = " & uid & " AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & uid & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & uid & " AND Selection=0) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & uid & " AND Selection = 0))))" _
                      & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
                      & " GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
