@@ -44,7 +44,7 @@ Partial Public Class StudentManagerForm
                             "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, " & _
                             "tblUsers.cboKodikosKentrou as KentroID, StudentClass, " & _
                             "OtherInfo, RealID, FirstSyncDate as AccountCreated " & _
-                            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " & _
+                            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " & _
                             "WHERE tblUsers.cboKodikosKentrou = @cbokk " & _
                             "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 " & _
                             "WHERE DaysInActive >= @daysinactive AND HasAccess = TRUE"
@@ -61,7 +61,7 @@ Partial Public Class StudentManagerForm
                             "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, " & _
                             "OtherInfo, " & _
                             "RealID, FirstSyncDate as AccountCreated " & _
-                            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " & _
+                            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " & _
                             "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 " & _
                             "WHERE DaysInActive >= @daysinactive AND HasAccess = TRUE"
                 mydt = myS.GetDataTable(mySQLStr, myS.GetParamArrayList("@daysinactive", CStr(daysInactive)), errmsg)
@@ -81,10 +81,10 @@ Partial Public Class StudentManagerForm
                         "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, " & _
                         "OtherInfo, " & _
                         "RealID, FirstSyncDate as AccountCreated " & _
-                        "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " & _
+                        "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " & _
                         "WHERE ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = " & tmpint & " AND Selection=1) " & _
                         "OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN " & _
-                        "(SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & tmpint & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & tmpint & " AND Selection=0)) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & tmpint & " AND Selection = 0))) " & _
+                        "(SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & tmpint & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & tmpint & " AND Selection=0) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & tmpint & " AND Selection = 0)))) " & _
                         "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 " & _
                         "WHERE DaysInActive >= @daysinactive AND HasAccess = TRUE AND TotalHours < MaxHours AND ExpireDate > CURDATE()"
             mydt = myS.GetDataTable(mySQLStr, myS.GetParamArrayList("@daysinactive", CStr(daysInactive)), errmsg)
