@@ -48,7 +48,7 @@ Partial Public Class StudentManagerForm
                 "OtherInfo, " +
                 "RealID, " +
                 "FirstSyncDate as AccountCreated " +
-            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+            "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
             "WHERE tblUsers.cboKodikosKentrou = @cbokk " +
             "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable " +
         "GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 WHERE " +
@@ -83,7 +83,7 @@ Partial Public Class StudentManagerForm
                         "OtherInfo, " +
                         "RealID, " +
                         "FirstSyncDate as AccountCreated " +
-                "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+                "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
                 "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable " +
                 "GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 WHERE " +
                     "DaysInActive <= @daysinactive AND " +
@@ -117,11 +117,11 @@ Partial Public Class StudentManagerForm
                 "OtherInfo, " +
                 "RealID, " +
                 "FirstSyncDate as AccountCreated " +
-                "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+                "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
                 "WHERE ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = @userappid AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = @userappid AND Selection=1))) " +
-                "AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = @userappid AND Selection=0)) " +
+                "AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = @userappid AND Selection=0) " +
                     "OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE " +
-                    " cboUsersID = @userappid AND Selection = 0))) " +
+                    " cboUsersID = @userappid AND Selection = 0)))) " +
                 "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable " +
             "GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC) as t2 WHERE " +
                 "DaysInActive <= @daysinactive AND " +
@@ -180,7 +180,7 @@ Partial Public Class StudentManagerForm
                     "OtherInfo, " +
                     "RealID, " +
                     "FirstSyncDate as AccountCreated " +
-                "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+                "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
                 "INNER JOIN tblConcurrentUserNames ON tblUsers.UserName = tblConcurrentUserNames.UserName " +
                 "WHERE (tblUsers.cboKodikosKentrou = @cbokk) " +
                     "ORDER BY UserName ASC, tblVisits.ID DESC)" +
@@ -214,7 +214,7 @@ Partial Public Class StudentManagerForm
                              "OtherInfo, " +
                              "RealID, " +
                              "FirstSyncDate as AccountCreated " +
-                         "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+                         "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
                          "INNER JOIN tblConcurrentUserNames ON tblUsers.UserName = tblConcurrentUserNames.UserName " +
                          "ORDER BY UserName ASC, tblVisits.ID DESC)" +
                          " as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
@@ -247,12 +247,12 @@ Partial Public Class StudentManagerForm
                     "OtherInfo, " +
                     "RealID, " +
                     "FirstSyncDate as AccountCreated " +
-                "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " +
+                "FROM tblUsers INNER JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " +
                 "INNER JOIN tblConcurrentUserNames ON tblUsers.UserName = tblConcurrentUserNames.UserName " +
                 "WHERE ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = @userappid AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = @userappid AND Selection=1))) " +
-                "AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = @userappid AND Selection=0)) " +
+                "AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = @userappid AND Selection=0) " +
                 "OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE " +
-                " cboUsersID = @userappid AND Selection = 0))) " +
+                " cboUsersID = @userappid AND Selection = 0)))) " +
                 "ORDER BY tblUsers.UserName ASC, tblVisits.ID DESC)" +
                 " as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
             CurrentStudentsDT = myS.GetDataTable(mySQL, myS.GetParamArrayList("@userappid", UserAppID), myerr, False, -1, False, Nothing, Nothing)
