@@ -227,6 +227,14 @@ Partial Public Class StudentManagerForm
                         ' An error for one student is shown and the loop moves on to the next.
                         MsgBox("StudentInstructionsPDF_Click (error) : " & ex.Message, MsgBoxStyle.Exclamation)
 
+                    Finally
+                        Try
+                            If edDoc.Documents.Count > 0 Then
+                                edDoc.Documents(1).Close(0)
+                            End If
+                        Catch exClose As Exception
+                        End Try
+
                     End Try
 
                 End If
