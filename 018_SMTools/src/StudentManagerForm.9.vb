@@ -155,7 +155,7 @@ Partial Public Class StudentManagerForm
                 & "tblUsers.FrozenDT as `Ημ Παγώματος`, " _
                 & "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, " _
                 & "tblUsers.ID, tblUsers.cboKodikosKentrou as KentroID, SpecialCategory, StudentClass, OtherInfo, FirstSyncDate as AccountCreated " _
-                & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " _
+                & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits AS v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " _
                 & "WHERE FirstSyncDate >= DATE_SUB(CURDATE(), INTERVAL '" & LastCreatedDaysLimit.Value & "' DAY) AND " & SqlNotShow & " tblUsers.cboKodikosKentrou = @cbokk " _
                 & "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable " _
                 & "GROUP BY mytemptable.UserName " _
@@ -183,7 +183,7 @@ Partial Public Class StudentManagerForm
                 & "tblUsers.FrozenDT as `Ημ Παγώματος`, " _
                 & "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, " _
                 & "tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated " _
-                & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " _
+                & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits AS v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " _
                 & "WHERE " & SqlNotShow & "FirstSyncDate >= DATE_SUB(CURDATE(), INTERVAL '" & LastCreatedDaysLimit.Value & "' DAY) " _
                 & "ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable " _
                 & "GROUP BY mytemptable.UserName " _
@@ -213,9 +213,9 @@ Partial Public Class StudentManagerForm
             & "tblUsers.FrozenDT as `Ημ Παγώματος`, " _
             & "tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, " _
             & "tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated " _
-            & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou) " _
+            & "FROM tblUsers LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits AS v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou)) " _
             & "WHERE FirstSyncDate >= DATE_SUB(CURDATE(), INTERVAL '" & LastCreatedDaysLimit.Value & "' DAY) AND " & SqlNotShow _
-            & " ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = " & UserID & " AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & UserID & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & UserID & " AND Selection=0)) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & UserID & " AND Selection = 0)))" _
+            & " ((RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID  = " & UserID & " AND Selection=1) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = " & UserID & " AND Selection=1))) AND NOT (RealID IN (SELECT cboStudentRealID FROM garnero_applications.tblGMUser_SingleStudentsSelect WHERE cboUsersID = " & UserID & " AND Selection=0) OR RealID IN (SELECT RealID FROM garnero_athina.tblUsers WHERE cboKodikosKentrou IN (SELECT cboCenterCode FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE  cboUsersID = " & UserID & " AND Selection = 0))))" _
             & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC" _
             }
             Sql = String.Concat(AllUsersSql)
