@@ -147,6 +147,7 @@ Public Class c_CorrectionsBaseForm
         Catch ex As Exception
             MsgBox("SubmitButton_Click (error) : " & ex.Message, MsgBoxStyle.Exclamation)
             SubmitButton.Enabled = True
+            SubmitButton.Text = "Submit Corrections"
         End Try
 
         ' This runs on success, failure and exception alike, so the close box always comes back.
