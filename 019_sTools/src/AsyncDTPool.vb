@@ -48,6 +48,7 @@ Public Class AsyncDTPool
     Private StopSignal As Boolean = False
     Private MaxQueue As Integer
     Private DataTransactionCount As Integer
+    Private CurrentDataTransactionID As Integer
 
     Private DataTransactionInProgress As Boolean
     Private StopAfterAllTransactionsAreComplete As Boolean = False
@@ -193,7 +194,7 @@ Public Class AsyncDTPool
 
         DataTransactionInProgress = False
         ' The loop ends at once on StopSignal, or, when stopping after completion, as soon as the
-        ' queue has no entries left.
+        ' queue has no entries left and no request is running.
         Do
 
             If Not PoolPaused Then
@@ -206,8 +207,10 @@ Public Class AsyncDTPool
                         SyncLock Me
                             NumberOfTries = 0
                             dataTransaction = DTQueue.Dequeue
+                            CurrentDataTransactionID = dataTransaction.DataTransactionID
                         End SyncLock
                     End If
+                    AskedToRepeat = False
 
                     If dataTransaction.TransactionType = TransactionTypes.SelectData Then
 
@@ -275,16 +278,16 @@ Public Class AsyncDTPool
 
             End If
 
-        Loop Until StopSignal Or (StopAfterAllTransactionsAreComplete And DTQueue.Count = 0)
+        Loop Until StopSignal Or (StopAfterAllTransactionsAreComplete And DTQueue.Count = 0 And Not DataTransactionInProgress)
 
     End Sub
 
     Public Function IsDataTransactionComplete(ByVal DataTransactionID As Integer) As Boolean
         ' IDs are handed out as 1, 2, 3 and run in queue order, so completion is judged only
-        ' against the last ID issued. The queue itself is not inspected.
-        If DataTransactionCount > DataTransactionID Then
+        ' against the last ID taken from the queue. The queue itself is not inspected.
+        If CurrentDataTransactionID > DataTransactionID Then
             IsDataTransactionComplete = True
-        ElseIf DataTransactionCount = DataTransactionID Then
+        ElseIf CurrentDataTransactionID = DataTransactionID Then
 
             If DataTransactionInProgress Then
                 IsDataTransactionComplete = False
@@ -293,7 +296,7 @@ Public Class AsyncDTPool
             End If
 
         Else
-            '--DataTransactionsCount < DataTransactionID ....you have asked a transaction which was not sent to pool.
+            '--CurrentDataTransactionID < DataTransactionID ....you have asked a transaction which has not started yet.
             IsDataTransactionComplete = False
         End If
 
