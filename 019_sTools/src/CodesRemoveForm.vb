@@ -45,7 +45,7 @@ Public Class CodesRemoveForm
                     End If
                 Next
                 CodesInstalledRadCheckedListBox.DataSource = AvPrs
-                CodesInstalledRadCheckedListBox.DataMember = "ProductName"
+                CodesInstalledRadCheckedListBox.DisplayMember = "ProductName"
                 CodesInstalledRadCheckedListBox.ValueMember = "ProductCodeID"
             Else
                 If ExitIfNoCode Then
@@ -67,10 +67,12 @@ Public Class CodesRemoveForm
                 For i As Integer = 0 To CodesInstalledRadCheckedListBox.CheckedItems.Count - 1
                     Dim aItem As Telerik.WinControls.UI.ListViewDataItem = CodesInstalledRadCheckedListBox.CheckedItems(i)
                     Using registryKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(GartaNixMainKey & "\AvailableProducts", Microsoft.Win32.RegistryKeyPermissionCheck.ReadWriteSubTree)
-                        ' Item text is the product name plus the 12-character suffix " (" + five
+                        ' Item text is the product name, possibly with the 12-character suffix " (" + five
                         ' code characters + " ...)", so "Prod (ABCDE ...)" yields the registry
                         ' value name "Prod".
-                        registryKey.DeleteValue(aItem.Text.Substring(0, aItem.Text.Length - 12))
+                        Dim valueName As String = aItem.Text
+                        If valueName.Length >= 12 AndAlso valueName.EndsWith(" ...)") Then valueName = valueName.Substring(0, valueName.Length - 12)
+                        registryKey.DeleteValue(valueName)
                     End Using
                 Next
                 ' Reloads with False, so once the last code is removed the list is hidden and the
