@@ -4,7 +4,7 @@ Public Class ProductDynamicSelector
     Inherits BaseResizerForm
 
     ''' <summary>
-    ''' Stays 0 until an icon is clicked; FormClosing refuses to close while it is 0 or less.
+    ''' Stays 0 until an icon is clicked; FormClosing refuses a user close while it is 0 or less and icons are shown.
     ''' </summary>
     Public ProductSelected As Integer
 
@@ -14,6 +14,7 @@ Public Class ProductDynamicSelector
     Private ProductsLinksTitles() As String
     Private ProductsImages() As String
     Private ProductsImagesOvr() As String
+    Private HasIcons As Boolean
     Public Sub New()
         MyBase.New(50, False)
 
@@ -119,6 +120,7 @@ Public Class ProductDynamicSelector
                     End If
 
                     ProductsIconsList.AddIcon(New IconForList(ProductsIDs(i), ProductsTitles(i), ProductImage, ProductImageOvr))
+                    HasIcons = True
 
                 End If
 
@@ -129,6 +131,7 @@ Public Class ProductDynamicSelector
 
         Catch ex As Exception
             ' Any failure ends loading here; icons already added stay in the list.
+            HasIcons = False
             MsgBox("ProductDynamicSelector : " & ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
@@ -137,7 +140,7 @@ Public Class ProductDynamicSelector
 
 
     Private Sub ProductDynamicSelector_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If ProductSelected <= 0 Then
+        If ProductSelected <= 0 AndAlso HasIcons AndAlso e.CloseReason = System.Windows.Forms.CloseReason.UserClosing Then
             e.Cancel = True
             ' TopMost is dropped so the message box is not hidden behind this form, then restored.
             TopMost = False
