@@ -259,11 +259,13 @@ Partial Public Class Security
                     SetProductFoldersInRegistry = True
                 End If
             End If
+            If appkey IsNot Nothing Then appkey.Close()
 
         Else
             MsgBox("Η εγκατάσταση της πλατφόρμας δεν έγινε σωστά γιατί λείπουν τιμές από το μητρώο των Windows. Δεν μπορεί να γίνει η εγκατάσταση του κωδικού")
             SetProductFoldersInRegistry = False
         End If
+        If key IsNot Nothing Then key.Close()
         ' Deleting the product subkey on failure removes the stored folder values, so the next
         ' call takes the new-install path. When the platform key is missing, FolderRegKey is still
         ' "" and nothing is deleted.
