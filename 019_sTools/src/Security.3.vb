@@ -281,6 +281,7 @@ Partial Public Class Security
 
                     RetFlag = True
                 End If
+                Conn.Close()
             End If
 
             If ShowProgressInfo Then
@@ -319,8 +320,9 @@ Partial Public Class Security
             If RowsEffected = 1 Then
                 SessionStarted = False
                 ' OpenSubKey is called with write access because DeleteValue needs it.
-                Dim rKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(GartaNixMainKey, True)
-                rKey.DeleteValue("ActiveCodeSession")
+                Using rKey As Microsoft.Win32.RegistryKey = My.Computer.Registry.CurrentUser.OpenSubKey(GartaNixMainKey, True)
+                    rKey.DeleteValue("ActiveCodeSession")
+                End Using
                 EndedSuccessfull = True
             End If
             curProductSessionEnded = True
