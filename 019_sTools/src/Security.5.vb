@@ -394,6 +394,7 @@ Partial Public Class Security
                                         IsAthinaFolderOK = True
                                     End If
                                 End If
+                                GartaNixMainKeyRegistryKey.Close()
                                 If IsAthinaFolderOK Then
                                     SetupParams.Add("TempFolder", SetupParams("AthinaFolder").ToString & "\Temp")
                                     SetupParams.Add("AppUpdateFolder", SetupParams("AthinaFolder").ToString & "\AppUpdates")
@@ -420,6 +421,7 @@ Partial Public Class Security
                                             DefaultFoldersSet = True
                                         End If
                                     End If
+                                    If ProgramRegKeyRegistryKey IsNot Nothing Then ProgramRegKeyRegistryKey.Close()
 
                                     If Not DefaultFoldersSet Then
                                         ' Runs only when the product key or any of its three
@@ -451,6 +453,7 @@ Partial Public Class Security
                                         Else
                                             _Success = False
                                         End If
+                                        ProgramRegKeyRegistryKey.Close()
 
                                         ' Depends on WorkFolder having been added by
                                         ' SetLocalFolder.
@@ -462,7 +465,7 @@ Partial Public Class Security
 
                                     step_ = "12"
                                     SetupParams.Add("AthinaKey", Enc.DecryptString("ENCRYPTED_KEY_PLACEHOLDER", False))
-                                    _Success = True
+                                    _Success = ProgramRegKeyRegistryKey IsNot Nothing
 
                                     step_ = "12.1"
                                     GetAllProduct_Params(InternalProductCodeInfoDataRec("avID"))
