@@ -387,6 +387,7 @@ Partial Public Class Security
                     ' One connection serves every read in the loop. If it cannot be opened,
                     ' nothing is loaded.
                     If Not cnn Is Nothing Then
+                        Try
                         For Each r As DataRow In MyDT.Rows
                             sqlStr = "SELECT * FROM " & r("TABLE_NAME")
                             MyDS = myServer.GetDataTable(sqlStr, Nothing, ErrStr, False, -1, False, cnn, Nothing)
@@ -417,6 +418,9 @@ Partial Public Class Security
                             End If
                             Console.WriteLine(Now() & " : " & "Loaded [ " & r("TABLE_NAME") & " ]")
                         Next r
+                        Finally
+                            cnn.Dispose()
+                        End Try
                     Else
                         IsOk = False
                         ErrorMessage = "GetAllGPApp_Params : Error opening the connection to mySQL server."
