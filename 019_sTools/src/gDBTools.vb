@@ -21,17 +21,20 @@ Public Module gDBTools
 
       For Each myCol As DataColumn In dtToSearch.Columns
         If myCol.DataType Is GetType(System.String) Then
-          strToDT &= myCol.ColumnName & " LIKE '*" & SafeStr & "*' OR "
+          strToDT &= "[" & myCol.ColumnName.Replace("\", "\\").Replace("]", "\]") & "] LIKE '*" & SafeStr & "*' OR "
         ElseIf myCol.DataType Is GetType(System.Int32) Then
           If IsNumeric(SearchStr) Then
             ' Val yields a Double, and assigning it to Integer rounds, so "2.6" matches 3.
-            IntVal = Val(SearchStr)
-            strToDT &= myCol.ColumnName & " = " & IntVal & " OR "
+            NumVal = Val(SearchStr)
+            If Math.Round(NumVal) >= Integer.MinValue AndAlso Math.Round(NumVal) <= Integer.MaxValue Then
+              IntVal = NumVal
+              strToDT &= "[" & myCol.ColumnName.Replace("\", "\\").Replace("]", "\]") & "] = " & IntVal & " OR "
+            End If
           End If
         ElseIf myCol.DataType Is GetType(System.Double) Then
           If IsNumeric(SearchStr) Then
             NumVal = Val(SearchStr)
-            strToDT &= myCol.ColumnName & " = " & NumVal & " OR "
+            strToDT &= "[" & myCol.ColumnName.Replace("\", "\\").Replace("]", "\]") & "] = " & NumVal.ToString("R", System.Globalization.CultureInfo.InvariantCulture) & " OR "
           End If
         End If
       Next
