@@ -139,7 +139,8 @@ Public Class mySQLDataLoader
             ' its previous value.
             If (Not myDS Is Nothing) And (TableLoadmySQLStatements.Count > 0) Then
                 StopDataLoad = False
-                DataLoadStatus = DataLoadStatues.NotStarted
+                myServ.ForceNoRetry = False
+                DataLoadStatus = DataLoadStatues.DataLoading
                 DataThread = New System.Threading.Thread(AddressOf DataLoadThread)
                 DataThread.Start()
             End If
@@ -166,8 +167,12 @@ Public Class mySQLDataLoader
 
                 Console.WriteLine("!!!!!!!!!! Thread was still alive, I had to abort > " & Now)
                 ' The abort surfaces as ThreadAbortException in DataLoadThread. That catch only
-                ' logs, so status and myDS stay as they were when the abort hit.
+                ' logs, so the status is set to LoadAborted here, and myDS stays as it was when
+                ' the abort hit.
                 DataThread.Abort()
+                SyncLock Me
+                    DataLoadStatus = DataLoadStatues.LoadAborted
+                End SyncLock
             End If
         End If
     End Sub
@@ -176,8 +181,6 @@ Public Class mySQLDataLoader
         If IsUsagePasswordOk() Then
             SyncLock Me
                 DataLoadStatus = DataLoadStatues.DataLoading
-                StopDataLoad = False
-                myServ.ForceNoRetry = False
             End SyncLock
             Dim ErrorDetails As String = ""
             If Not myDS Is Nothing Then
@@ -205,9 +208,10 @@ Public Class mySQLDataLoader
                                 End SyncLock
                                 If RemoveDataAlreadyDownloadedOnError Then
                                     SyncLock Me
-                                        ' Tables already added go with the disposed DataSet, and
-                                        ' the wait functions then return False because myDS is
-                                        ' Nothing.
+                                        ' Tables already added are removed before the DataSet is
+                                        ' disposed, and the wait functions then return False
+                                        ' because myDS is Nothing.
+                                        RemoveLoadedTables(i)
                                         myDS.Dispose()
                                         myDS = Nothing
                                     End SyncLock
@@ -224,6 +228,7 @@ Public Class mySQLDataLoader
                             End SyncLock
                             If RemoveDataAlreadyDownloadedOnError Then
                                 SyncLock Me
+                                    RemoveLoadedTables(i)
                                     myDS.Dispose()
                                     myDS = Nothing
                                 End SyncLock
@@ -280,14 +285,8 @@ Public Class mySQLDataLoader
                 Dim ErrorDetails As String = ""
                 If Not myDS Is Nothing Then
                     Try
-                        ' The old table is removed before the query runs. While a reload is in
-                        ' progress, and after one fails, the table is absent from myDS.
-                        If myDS.Tables.Contains(DataTableName) Then
-                            SyncLock Me
-                                myDS.Tables(DataTableName).Clear()
-                                myDS.Tables.Remove(DataTableName)
-                            End SyncLock
-                        End If
+                        ' The old table stays in myDS while the query runs and is replaced only
+                        ' when the reload succeeds.
                         RaiseEvent DataTableReloadStart(DataTableName)
                         ' This runs synchronously on the caller's thread, so the caller is blocked
                         ' until the query returns.
@@ -295,6 +294,10 @@ Public Class mySQLDataLoader
                         If Not StopDataLoad Then
                             If Not dt Is Nothing Then
                                 SyncLock Me
+                                    If myDS.Tables.Contains(DataTableName) Then
+                                        myDS.Tables(DataTableName).Clear()
+                                        myDS.Tables.Remove(DataTableName)
+                                    End If
                                     dt.TableName = TableNames(i)
                                     myDS.Tables.Add(dt)
                                 End SyncLock
@@ -373,5 +376,11 @@ Public Class mySQLDataLoader
             Return False
         End If
     End Function
+
+    Private Sub RemoveLoadedTables(ByVal Count As Integer)
+        For j As Integer = 0 To Count - 1
+            If myDS.Tables.Contains(TableNames(j)) Then myDS.Tables.Remove(TableNames(j))
+        Next
+    End Sub
 
 End Class
