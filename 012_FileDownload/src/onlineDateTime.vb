@@ -272,7 +272,7 @@ Public Class onlineDateTime
             Dim serverIP As IPHostEntry
             Dim serverAddress As String
             Dim remoteEndpoint As IPEndPoint
-            Dim sck As UdpClient
+            Dim sck As UdpClient = Nothing
             Dim rcvData() As Byte
             Dim rcvInt As UInt64
             Dim rcvFraz As UInt64
@@ -377,6 +377,9 @@ Public Class onlineDateTime
                         ' Any failure moves to the next server, and the Exit For below stops after
                         ' the first success.
                         Continue For
+                    Finally
+                        If sck IsNot Nothing Then sck.Close()
+                        sck = Nothing
                     End Try
                     Exit For
                 Next
