@@ -175,6 +175,7 @@ Public Class UsersGlobalManagerForm
             Dim frmParams As dbOnlineControls.dbEnDataGridForm
             frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLApplication, "", "garnero_applications", "tblGMUser_Params", "cboUsersID = " & curcboUsersID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
             frmParams.ShowDialog()
+            frmParams.Dispose()
         Else
             MsgBox("Επιλέξτε έναν χρήστη πρώτα.", MsgBoxStyle.Information)
         End If
@@ -184,6 +185,7 @@ Public Class UsersGlobalManagerForm
             Dim frmParams As dbOnlineControls.dbEnDataGridForm
             frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLApplication, "", "garnero_applications", "tblGMUser_CM_Params", "cboUsersID = " & curcboUsersID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
             frmParams.ShowDialog()
+            frmParams.Dispose()
         Else
             MsgBox("Επιλέξτε έναν χρήστη πρώτα.", MsgBoxStyle.Information)
         End If
@@ -193,6 +195,7 @@ Public Class UsersGlobalManagerForm
             Dim frmParams As dbOnlineControls.dbEnDataGridForm
             frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLApplication, "", "garnero_applications", "tblGMUser_SM_Params", "cboUsersID = " & curcboUsersID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
             frmParams.ShowDialog()
+            frmParams.Dispose()
         Else
             MsgBox("Επιλέξτε έναν χρήστη πρώτα.", MsgBoxStyle.Information)
         End If
@@ -202,6 +205,7 @@ Public Class UsersGlobalManagerForm
             Dim frmParams As dbOnlineControls.dbEnDataGridForm
             frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLApplication, "", "garnero_applications", "tblGMUser_CentersAdmin", "cboUsersID = " & curcboUsersID, True, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
             frmParams.ShowDialog()
+            frmParams.Dispose()
         Else
             MsgBox("Επιλέξτε έναν χρήστη πρώτα.", MsgBoxStyle.Information)
         End If
@@ -219,6 +223,7 @@ Public Class UsersGlobalManagerForm
                 ' value differently.
                 frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLSales, "", "garnero_sales", "tblClientsPaymentsOptions", "cboClientID = " & ClientID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
                 frmParams.ShowDialog()
+                frmParams.Dispose()
             Else
                 MsgBox("Σφάλμα κατά την εύρεση του ID του πελάτη.", MsgBoxStyle.Exclamation)
             End If
@@ -234,6 +239,7 @@ Public Class UsersGlobalManagerForm
                 Dim frmParams As dbOnlineControls.dbEnDataGridForm
                 frmParams = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLData, "", "garnero_athina", "tblGPApp_CenterParams_General", "cboKodikosKentrouID = " & ClientID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
                 frmParams.ShowDialog()
+                frmParams.Dispose()
             Else
                 MsgBox("Σφάλμα κατά την εύρεση του ID του πελάτη.", MsgBoxStyle.Exclamation)
             End If
@@ -249,6 +255,7 @@ Public Class UsersGlobalManagerForm
                 Dim frmBeacon As dbOnlineControls.dbEnDataGridForm
                 frmBeacon = New dbOnlineControls.dbEnDataGridForm(sTools.mySQLServer.mySQLServers.mySQLData, "", "garnero_athina", "tblClients_NeedBeacon", "cboCenterCode = " & ClientID, False, True, True, 0, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
                 frmBeacon.ShowDialog()
+                frmBeacon.Dispose()
             Else
                 MsgBox("Σφάλμα κατά την εύρεση του ID του πελάτη.", MsgBoxStyle.Exclamation)
             End If
@@ -266,6 +273,7 @@ Public Class UsersGlobalManagerForm
         If (curcboUsersID > 0) And (ClientID >= 0) Then
             Dim frm As New OrderSystemSetForm(ClientID, curcboUsersID, mySQLServerHost, mySQLUsers, mySQLUsersPasswords)
             frm.ShowDialog()
+            frm.Dispose()
         End If
 
     End Sub
