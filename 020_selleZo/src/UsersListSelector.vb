@@ -28,16 +28,20 @@ Public Class UsersListSelector
                 ' fields is listed once.
                 sqlStr = "(SELECT `u`.`ID`, CONCAT (`u`.`LastName`, ' ', `u`.`FirstName`, '(', `u`.`Username`, ')') as `DisplayName` FROM `garnero_applications`.`tblUsers` as `u` INNER JOIN `garnero_applications`.`tblGMUser_CentersAdmin` as `ca` ON `u`.`ID` = `ca`.`cboUsersID` INNER JOIN `garnero_athina`.`tblClients` as `c` ON `c`.`ID` = `ca`.`cboCenterCode` WHERE `c`.`TitleDec` LIKE '%" & _
                          searchStr & "%') UNION (SELECT ID, CONCAT (`LastName`, ' ', `FirstName`, '(', `Username`, ')') as `DisplayName` FROM `garnero_applications`.`tblUsers` WHERE `FirstName` LIKE '%" & searchStr & "%' OR `LastName` " & _
-                         "LIKE '%" & searchStr & "%' OR `Username` LIKE '%" & searchStr & "%' OR `Password` LIKE '%" & searchStr & "%' OR `Phone` LIKE '%" & searchStr & "%' OR `email` LIKE '%" & searchStr & "%' OR `DeactivationReason` LIKE '%" & searchStr & "%' ORDER BY LastName)"
+                         "LIKE '%" & searchStr & "%' OR `Username` LIKE '%" & searchStr & "%' OR `Phone` LIKE '%" & searchStr & "%' OR `email` LIKE '%" & searchStr & "%' OR `DeactivationReason` LIKE '%" & searchStr & "%' ORDER BY LastName)"
             End If
         Else
             Dim usersStr As String = ""
             For Each id As Integer In Me.DefaultClientsID
                 usersStr = usersStr & id & ","
             Next
-            ' Drops the trailing comma. An empty DefaultClientsID leaves usersStr empty, so Length
-            ' - 1 is -1 and Substring throws.
-            usersStr = usersStr.Substring(0, usersStr.Length - 1)
+            ' Drops the trailing comma. An empty DefaultClientsID leaves usersStr empty, so NULL
+            ' is used and the query returns no rows.
+            If usersStr <> "" Then
+                usersStr = usersStr.Substring(0, usersStr.Length - 1)
+            Else
+                usersStr = "NULL"
+            End If
 
             sqlStr = "SELECT `ID`, CONCAT (`LastName`, ' ', `FirstName`, '(', `Username`, ')') as `DisplayName` FROM `tblUsers` WHERE `ID` IN (" & usersStr & ") ORDER BY `DisplayName`"
         End If
