@@ -61,11 +61,10 @@ Public Class FileTools
             End If
 
             ' Create an instance of StreamWriter to write text to a file.
-            Dim sw As StreamWriter = New StreamWriter(FullFilePath, False, EncodingToUse)
-            ' Write to the file using the Write method.
-            sw.Write(StringToSave)
-            ' Close the StreamWriter
-            sw.Close()
+            Using sw As StreamWriter = New StreamWriter(FullFilePath, False, EncodingToUse)
+                ' Write to the file using the Write method.
+                sw.Write(StringToSave)
+            End Using
         Catch ex As Exception
             ' Errors are shown to the user and never thrown, so the caller cannot tell that the
             ' save failed.
@@ -85,10 +84,9 @@ Public Class FileTools
         Dim TextToReturn As String = ""
         Try
             If My.Computer.FileSystem.FileExists(FullFilePath) = True Then
-                Dim sr As System.IO.StreamReader
-                sr = New StreamReader(FullFilePath, EncodingToUse)
-                TextToReturn = sr.ReadToEnd()
-                sr.Close()
+                Using sr As System.IO.StreamReader = New StreamReader(FullFilePath, EncodingToUse)
+                    TextToReturn = sr.ReadToEnd()
+                End Using
             Else
                 MsgBox("GetStringFromTextFile : Το αρχείο " & FullFilePath & " δεν υπάρχει.", MsgBoxStyle.Exclamation)
             End If
