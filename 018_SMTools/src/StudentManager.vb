@@ -356,7 +356,11 @@ Public Class StudentManager
             UserFields = ConvertRowToHashTable(uDataTable.Rows(0))
             If UserFields IsNot Nothing Then
                 UserEnotites = myS.GetDataTable("SELECT * FROM `" & tblEnotitesUsers & "` WHERE `cboUserID` = @uid AND `cboKodikosKentrou` = @cboKodikosKentrou ORDER BY `cboEnotitaID`", myS.GetParamArrayList("@uid", UserFields("ID"), "@cboKodikosKentrou", UserFields("cboKodikosKentrou")), mysErr, False)
-                GetUserData = True
+                If UserEnotites IsNot Nothing Then
+                    GetUserData = True
+                Else
+                    ErrorMessage = "Δεν ήταν δυνατό να διαβαστούν οι ενότητες του μαθητή. " & mysErr
+                End If
             Else
                 ErrorMessage = "Δεν ήταν δυνατό να διαβαστούν τα δεδομένα του μαθητή."
             End If
@@ -406,6 +410,7 @@ Public Class StudentManager
                 myS0 = myServ
             End If
             If DeleteAllUserEnotites(ExistingUserID, ExistingcboKodikosKentrou, myS0, myConn, myTrans) Then
+                If StudentEnotites.Rows.Count = 0 Then Return True
                 ' Changes every chosen enotita for the student
                 Dim id2 As String
                 id2 = Enc.EncryptString(0)
@@ -1071,7 +1076,7 @@ Public Class StudentManager
             Dim mysErr As String = ""
             Dim mysqlstr As String
             Dim rowsAffected As Integer
-            mysqlstr = "UPDATE tblUsers SET TotalHours = 0, TotalDays = 0, StartDate = '31/12/2099', EndDate = '1/1/1990', ID3 = '" & Enc.EncryptString(0) & "' WHERE UserName = @username"
+            mysqlstr = "UPDATE tblUsers SET TotalHours = 0, TotalDays = 0, StartDate = '31/12/2099', EndDate = '1/1/1900', ID3 = '" & Enc.EncryptString(0) & "' WHERE UserName = @username"
             rowsAffected = myS.ExecuteSqlCommand(mysqlstr, myS.GetParamArrayList("@username", UserName), mysErr)
             If rowsAffected = 1 Then
                 ResetUser = True
@@ -1113,6 +1118,7 @@ Public Class StudentManager
                     If rowsAffected > 0 Then IsEmpty = False
                 End If
             Next
+            DeleteStudentGrades = True
             If IsEmpty Then
                 MsgBox("Οι βαθμολογίες του μαθητή ήταν ήδη κενές και δεν χρειάστηκε να γίνει διαγραφή", MsgBoxStyle.Information)
             Else
