@@ -242,6 +242,7 @@ Public Class SpecialQueriesForm
                 Next
             Else
                 For Each xlrow In DataGridDisplay.Rows
+                    If xlrow.IsNewRow Then Continue For
                     RowCount = RowCount + 1
                     ColCount = 1
                     For Each xlCell In xlrow.Cells

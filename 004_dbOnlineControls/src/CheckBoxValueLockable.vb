@@ -98,8 +98,12 @@ Public Class CheckBoxValueLockable
         End Get
         Set(ByVal value As Image)
             _LockedImage = value
-            If _LockedImage IsNot Nothing Then
-                LockCheckBox.Image = _LockedImage
+            If _LockedImage IsNot Nothing AndAlso LockCheckBox.Checked Then
+                If myResizer Is Nothing Then
+                    LockCheckBox.Image = _LockedImage
+                Else
+                    myResizer.ChangeCheckBoxImage(LockCheckBox.Name, _LockedImage, CheckPanel)
+                End If
                 Invalidate()
             End If
         End Set

@@ -63,12 +63,11 @@ Public Class dbManyToManySelectorCustomBase
 
     Private Sub dbManyToManySelectorCustomBase_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         Dim pen As New System.Drawing.SolidBrush(System.Drawing.Color.DarkBlue)
-        Dim g As System.Drawing.Graphics = Me.CreateGraphics()
+        Dim g As System.Drawing.Graphics = e.Graphics
         ' With the designer sizes this is 14 + 39 + 2 = 55, just above the list at 59.
         Dim y As Integer = Me.SaveSelection.Top + Me.SaveSelection.Height + 2
         g.FillRectangle(pen, New Rectangle(0, y, Me.Width, 2))
         pen.Dispose()
-        g.Dispose()
     End Sub
 
     Public Sub SetupSelection(PivotID As Integer)
