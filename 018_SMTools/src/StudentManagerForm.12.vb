@@ -28,7 +28,7 @@ Partial Public Class StudentManagerForm
                  & " STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y') as BeginDate, STR_TO_DATE(tblUsers.ExpireDate, '%d/%m/%Y') as ExpireDate," _
                  & " DATEDIFF(STR_TO_DATE(tblUsers.EndDate, '%d/%m/%Y'), STR_TO_DATE(tblUsers.StartDate, '%d/%m/%Y')) as TotalDays, DATEDIFF(NOW(), tblVisits.VisitEnd) AS DaysInActive, StudentClass," _
                  & " tblUsers.IsFrozen as `Παγωμένος`, tblUsers.FrozenDT as `Ημ Παγώματος`, tblUsers.DaysLeftWhenFrozen as `Μέρες μετά το ξεπάγωμα`, tblUsers.ID, OtherInfo, RealID, FirstSyncDate as AccountCreated FROM tblUsers" _
-                 & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou)" _
+                 & " LEFT JOIN tblVisits ON (tblUsers.ID = tblVisits.cboStudentID AND tblUsers.cboKodikosKentrou = tblVisits.cboKodikosKentrou AND tblVisits.ID = (SELECT MAX(v2.ID) FROM tblVisits v2 WHERE v2.cboStudentID = tblUsers.ID AND v2.cboKodikosKentrou = tblUsers.cboKodikosKentrou))" _
                  & " WHERE tblUsers.IsFrozen <> 0" & condString _
                  & " ORDER BY UserName ASC, tblVisits.ID DESC) as mytemptable" _
                  & " GROUP BY mytemptable.UserName ORDER BY mytemptable.LastSession DESC"
