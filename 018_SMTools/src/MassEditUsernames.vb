@@ -2,8 +2,8 @@ Imports sTools
 
 Public Class MassEditUsernames
     ''' <summary>
-    ''' Keys are the RealID values used in the WHERE clause; each value's .value is the name shown
-    ''' in the list.
+    ''' Keys are the grid's RealID cells, whose .Value is used in the WHERE clause; each value's
+    ''' .Value is the name shown in the list.
     ''' </summary>
     Public UserNames As Hashtable
     Public ProductCodes As Hashtable
