@@ -109,9 +109,9 @@ Public Class CreditOrderForm
                 ' payment policy row for this client.
                 If OrderDS.Tables("tblClientsPaymentsOptions").Rows.Count = 1 Then
 
+                    Dim conn As MySqlConnection = Nothing
+                    Dim trans As MySqlTransaction = Nothing
                     Try
-                        Dim conn As MySqlConnection = Nothing
-                        Dim trans As MySqlTransaction = Nothing
                         Dim errMsg As String = ""
                         Dim lastSQLExecuted As String = ""
 
@@ -162,6 +162,14 @@ Public Class CreditOrderForm
 
                     Catch ex As Exception
                         MsgBox("OrderPlacement_Click : " & ex.Message, vbCritical)
+                    Finally
+                        If Not OrderPlacedOk Then
+                            Try
+                                If Not (trans Is Nothing) Then trans.Rollback()
+                            Catch
+                            End Try
+                            If Not (conn Is Nothing) AndAlso conn.State <> ConnectionState.Closed Then conn.Close()
+                        End If
                     End Try
 
                 Else

@@ -132,9 +132,9 @@ Public Class CustomGUIServiceOrderForm
                     ' the order.
                     If OrderDS.Tables("tblClientsPaymentsOptions").Rows.Count = 1 Then
 
+                        Dim ServerConnection As MySqlConnection = Nothing
+                        Dim ServerTrans As MySqlTransaction = Nothing
                         Try
-                            Dim ServerConnection As MySqlConnection = Nothing
-                            Dim ServerTrans As MySqlTransaction = Nothing
                             Dim FctErrStr As String = ""
                             Dim SqlStr As String = ""
                             Dim ServerToUse As New mySQLServer(mySQLServerHost, mySQLUsers, mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", mySQLServer.mySQLServers.mySQLServer1, False)
@@ -270,6 +270,14 @@ Public Class CustomGUIServiceOrderForm
                             End If
                         Catch ex As Exception
                             MsgBox("OrderPlacement_Click : " & ex.Message, vbCritical)
+                        Finally
+                            If Not OrderPlacedOk Then
+                                Try
+                                    If Not (ServerTrans Is Nothing) Then ServerTrans.Rollback()
+                                Catch
+                                End Try
+                                If Not (ServerConnection Is Nothing) AndAlso ServerConnection.State <> ConnectionState.Closed Then ServerConnection.Close()
+                            End If
                         End Try
 
                     Else
