@@ -29,29 +29,6 @@ Public Class DbMaintainanceTests
         Return Server.GetDataTable(Sql).Rows(0)(0)
     End Function
 
-    ' While it runs, closes every window that Match accepts, whichever thread shows it, keeping what
-    ' Text reads of it.
-    Private Shared Function Closing(Match As Func(Of Form, Boolean), Text As Func(Of Form, String), Seen As List(Of String)) As IDisposable
-        Dim Closed As New HashSet(Of Form)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each w In Application.OpenForms.Cast(Of Form)().ToList()
-                                   If w.Visible AndAlso Match(w) AndAlso Closed.Add(w) Then
-                                       w.Invoke(Sub()
-                                                    Seen.Add(Text(w))
-                                                    w.Close()
-                                                End Sub)
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
-        Return t
-    End Function
-
-    Private Shared Function ClosingMsgBoxes(Seen As List(Of String)) As IDisposable
-        Return Closing(Function(w) w.GetType().Name = "MessageBoxForm", AddressOf MessageText, Seen)
-    End Function
-
     ' The records check: each of its counts finds the seeded faults and a lesson of no session
     ' (red where one is worth attention), TotalHoursCalc is recalculated between the two
     ' hours-difference counts, and a check's "Εμφάνιση" shows its rows.
@@ -132,17 +109,26 @@ Public Class DbMaintainanceTests
     End Sub
 
     ' A stored query picked, edited and saved in tblGM_SpecialQueries, then run: the grid shows its rows,
-    ' which the export shows in Excel.
+    ' which the export shows in Excel. A query of no description, picked after it, shows none.
     <Fact>
     Public Sub StoredQueryIsSavedAndRun()
-        Dim frm = Open(Of SpecialQueriesForm)("SpecialQueries")
+        Dim frm As SpecialQueriesForm
+        Athina.ExecuteSqlCommand("INSERT INTO `tblGM_SpecialQueries` (`ID`, `Title`, `Description`) VALUES (2, 'Χωρίς περιγραφή', NULL)")
+        Try
+            frm = Open(Of SpecialQueriesForm)("SpecialQueries")
+        Finally
+            Athina.ExecuteSqlCommand("DELETE FROM `tblGM_SpecialQueries` WHERE `ID` = 2")
+        End Try
         Dim Selector = Find(Of ComboBox)(frm, "SpQuerySelector")
-        Selector.SelectedIndex = -1
-        Selector.SelectedValue = 1
         Dim Sql = "SELECT `UserName` FROM `tblUsers` WHERE `cboKodikosKentrou` = 200 ORDER BY `UserName`"
-        Find(Of TextBox)(frm, "SqlCommand").Text = Sql
         Dim Seen As New List(Of String)
         Using ClosingMsgBoxes(Seen)
+            Selector.SelectedIndex = -1
+            Selector.SelectedValue = 1
+            Selector.SelectedValue = 2
+            Assert.Equal("", Find(Of TextBox)(frm, "SpQueryDescription").Text)
+            Selector.SelectedValue = 1
+            Find(Of TextBox)(frm, "SqlCommand").Text = Sql
             Find(Of Button)(frm, "SaveChanges").PerformClick()
             Find(Of Button)(frm, "DisplayQueryButton").PerformClick()
             Find(Of Button)(frm, "ExportToExcelButton").PerformClick()
@@ -157,9 +143,10 @@ Public Class DbMaintainanceTests
         Assert.Equal({"UserName", "maint_home", "maint_over"}, {Sheet(1, 1), Sheet(2, 1), Sheet(6, 1)})
     End Sub
 
-    ' The return of the hours left on expired home-student orders: in test mode the calculation shows
-    ' the order's hours (10 bought, 1.5 used, counted 2) and writes nothing; then it writes them, and
-    ' the return credits them to the centre's packet once.
+    ' The return of the hours left on expired home-student orders: listed before its calculation, the
+    ' order shows its session; in test mode the calculation shows the order's hours (10 bought, 1.5
+    ' used, counted 2) and writes nothing; then it writes them, and the return credits them to the
+    ' centre's packet once.
     <Fact>
     Public Sub HomeReturnHoursComputesInTestModeThenReturnsThem()
         Dim frm = Open(Of HomeReturnHoursForm)("HomeResellerReturnHours")
@@ -167,6 +154,13 @@ Public Class DbMaintainanceTests
         Dim Order = "SELECT `HoursCalculated`, `HoursToReturn`, `HoursReturnedToPacket` FROM `tblOrdersStudents` WHERE `ID` = 900"
         Dim Seen As New List(Of String)
         Using ClosingMsgBoxes(Seen)
+            Find(Of Button)(frm, "ShowOrdersWithReturnOptionButton").PerformClick()
+            Grid.CurrentCell = Grid.Rows.Cast(Of DataGridViewRow).Single(Function(r) CInt(r.Cells("osID").Value) = 900).Cells(0)
+            Find(Of Button)(frm, "ShowVisitsButton").PerformClick()
+            Dim Sessions = Application.OpenForms.OfType(Of dbOnlineControls.QueryPresenterForm)().Last()
+            Assert.Equal(1, CType(Find(Of DataGridView)(Sessions, "DataGridDisplay").DataSource, DataTable).Rows.Count)
+            Sessions.Close()
+
             Find(Of Button)(frm, "CalcReturnHours").PerformClick()
             Dim Calculated = CType(Grid.DataSource, DataTable).Select("osID = 900").Single()
             Assert.Equal({8.0, 8.5, 1.5}, {CDbl(Calculated("HoursToReturn")), CDbl(Calculated("HoursBalance")), CDbl(Calculated("RealHoursCalculated"))})

@@ -90,6 +90,22 @@ Public Class DbOnlineControlsTests
         WaitLoaded(frm)
         Assert.Equal({"Bravo", "Gamma", "Delta"}, Names())
         frm.Close()
+
+        ' A contact whose school (an integer) is left empty is stored with school 0, and no box shows.
+        Dim Contacts = OpenGrid("tblSchoolsContacts", 20)
+        Dim Seen As New List(Of String)
+        Try
+            Using ClosingMsgBoxes(Seen)
+                TypeNameAndSave("Anna")
+                Find(Of Button)(Contacts, "NewRecord").PerformClick()
+            End Using
+            WaitLoaded(Contacts)
+            Assert.Empty(Seen)
+            Assert.Equal(0, CInt(Athina.GetDataTable("SELECT cboSchoolID FROM tblSchoolsContacts WHERE Name = 'Anna'").Rows(0)(0)))
+        Finally
+            Athina.ExecuteSqlCommand("DELETE FROM tblSchoolsContacts WHERE Name = 'Anna'")
+            Contacts.Close()
+        End Try
     End Sub
 
     <Fact>

@@ -2,6 +2,29 @@
 ' UI thread, which keeps ticking inside the modal loop; and pumps that thread while a background
 ' load finishes.
 Public Module Dialogs
+    ' While it runs, closes every window that Match accepts, whichever thread shows it, keeping what
+    ' Text reads of it.
+    Public Function Closing(Match As Func(Of Form, Boolean), Text As Func(Of Form, String), Seen As List(Of String)) As IDisposable
+        Dim Closed As New HashSet(Of Form)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               For Each w In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If w.Visible AndAlso Match(w) AndAlso Closed.Add(w) Then
+                                       w.Invoke(Sub()
+                                                    Seen.Add(Text(w))
+                                                    w.Close()
+                                                End Sub)
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Return t
+    End Function
+
+    Public Function ClosingMsgBoxes(Seen As List(Of String)) As IDisposable
+        Return Closing(Function(w) w.GetType().Name = "MessageBoxForm", AddressOf MessageText, Seen)
+    End Function
+
     ' Runs Act once on the first shown form that Match accepts.
     Public Sub WhenShown(Match As Func(Of Form, Boolean), Act As Action(Of Form))
         Dim t As New Timer With {.Interval = 100}

@@ -96,59 +96,66 @@ Public Class OrdToolsTests
     End Sub
 
     ' Credit bought (J1), paid by bank transfer (J7: sales are e-mailed) and confirmed by the sales
-    ' department (J11): only then is the credit added.
-    <Fact>
-    Public Sub ACreditOrderPaidByBankIsAddedOnceTheSalesDepartmentConfirmsIt()
-        SetCredit(0)
-        Using frm = Shown(New CreditOrderForm(Client, f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords), "OrderPlacement")
-            Find(Of NumericUpDown)(frm, "CreditSum").Value = 150
-            PlaceOrder(frm)
-        End Using
-        Dim order = LastOrder(OrdersTools.OrdersTypes.Credit)
-        Assert.Equal(OrdersTools.OrderStatuses.HolePaymentPending, CType(order("OrderStatus"), OrdersTools.OrderStatuses))
-        Assert.Equal(150.0, f.Value("SELECT `CreditToAdd` FROM `tblOrdersClientCredit` WHERE `cboOrdersID` = " & order("ID")))
+    ' department (J11): only then is the credit added. With the credit type active before confirmation
+    ' and the centre's payment strategy 2, it is added for a while at the declaration, and not again.
+    <Theory>
+    <InlineData(0, 0)>
+    <InlineData(1, 2)>
+    Public Sub ACreditOrderPaidByBankIsAddedOnceTheSalesDepartmentConfirmsIt(ActivatedBeforeConfirm As Integer, StrategyOnPayment As Integer)
+        f.Sales.ExecuteSqlCommand("UPDATE `tblOrdersTypes` SET `CanBeActivatedBeforeConfirm` = " & ActivatedBeforeConfirm & " WHERE `ID` = " & OrdersTools.OrdersTypes.Credit)
+        Try
+            SetCredit(0, , StrategyOnPayment)
+            Using frm = Shown(New CreditOrderForm(Client, f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords), "OrderPlacement")
+                Find(Of NumericUpDown)(frm, "CreditSum").Value = 150
+                PlaceOrder(frm)
+            End Using
+            Dim order = LastOrder(OrdersTools.OrdersTypes.Credit)
+            Assert.Equal(OrdersTools.OrderStatuses.HolePaymentPending, CType(order("OrderStatus"), OrdersTools.OrderStatuses))
+            Assert.Equal(150.0, f.Value("SELECT `CreditToAdd` FROM `tblOrdersClientCredit` WHERE `cboOrdersID` = " & order("ID")))
 
-        Using frm As New PayDetailsForm({CStr(order("ID"))}, Client, f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords)
-            frm.Show()
-            Find(Of RadioButton)(frm, "pm_" & OrdersTools.PayMethods.BankAccount).Checked = True
-            Assert.Equal(150D, Find(Of NumericUpDown)(frm, "Sum").Value)
-            Find(Of ComboBox)(frm, "BanksList").SelectedIndex = 0
-            AnswerMsgBox(Nothing, "OK")
-            Click(frm, "DeclarePayment")
-            Assert.True(frm.PaymentDeclared)
-        End Using
-        Assert.Equal(OrdersTools.OrderStatuses.HolePaymentDoneButNotConfirmed, CType(LastOrder(OrdersTools.OrdersTypes.Credit)("OrderStatus"), OrdersTools.OrderStatuses))
-        Dim payment = f.Sales.GetDataTable("SELECT p.* FROM `tblPayments` p INNER JOIN `tblPaymentsOrders` po ON po.`cboPaymentsID` = p.`ID` INNER JOIN `tblPaymentsBank` pb ON pb.`cboPaymentID` = p.`ID` WHERE po.`cboOrdersID` = " & order("ID")).Rows(0)
-        Assert.Equal(150.0, payment("Sum"))
-        Assert.False(CBool(payment("IsConfirmed")))
-        Dim mail = Assert.Single(f.Smtp.Received().Where(Function(m) m.Contains("X-RcptTo: orders@gartanix.test")))
-        Dim body = Text.Encoding.UTF8.GetString(Convert.FromBase64String(mail.Substring(mail.IndexOf(vbLf & vbLf))))
-        Assert.Contains("pID=" & payment("ID") & """", body)
-        Assert.Contains("150€", body)
-        Assert.Equal(0.0, Credit())
+            Using frm As New PayDetailsForm({CStr(order("ID"))}, Client, f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords)
+                frm.Show()
+                Find(Of RadioButton)(frm, "pm_" & OrdersTools.PayMethods.BankAccount).Checked = True
+                Assert.Equal(150D, Find(Of NumericUpDown)(frm, "Sum").Value)
+                Find(Of ComboBox)(frm, "BanksList").SelectedIndex = 0
+                AnswerMsgBox(Nothing, "OK")
+                Click(frm, "DeclarePayment")
+                Assert.True(frm.PaymentDeclared)
+            End Using
+            Assert.Equal(OrdersTools.OrderStatuses.HolePaymentDoneButNotConfirmed, CType(LastOrder(OrdersTools.OrdersTypes.Credit)("OrderStatus"), OrdersTools.OrderStatuses))
+            Dim payment = f.Sales.GetDataTable("SELECT p.* FROM `tblPayments` p INNER JOIN `tblPaymentsOrders` po ON po.`cboPaymentsID` = p.`ID` INNER JOIN `tblPaymentsBank` pb ON pb.`cboPaymentID` = p.`ID` WHERE po.`cboOrdersID` = " & order("ID")).Rows(0)
+            Assert.Equal(150.0, payment("Sum"))
+            Assert.False(CBool(payment("IsConfirmed")))
+            Dim body = f.Smtp.Received().Where(Function(m) m.Contains("X-RcptTo: orders@gartanix.test")).Select(Function(m) Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Substring(m.IndexOf(vbLf & vbLf))))).Single(Function(b) b.Contains("pID=" & payment("ID") & """"))
+            Assert.Contains("150€", body)
+            Assert.Equal(150.0 * ActivatedBeforeConfirm, Credit())
 
-        Using frm As New OrdersPaymentsMonitorForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, f.App)
-            frm.Show()
-            Dim methods = Find(Of CheckedListBox)(frm, "PayMethods")
-            PumpUntil(Function() methods.CheckedItems.Count > 0)
-            Find(Of TabControl)(frm, "OrdersTabs").SelectedTab = Find(Of TabPage)(frm, "PaymentsTabPage")
-            Find(Of CheckBox)(frm, "NotConfirmedPayments").Checked = True
-            Find(Of CheckBox)(frm, "ConfirmedPayments").Checked = False
-            Click(frm, "ShowPayments")
-            Dim payments = Find(Of CheckedListBox)(frm, "PaymentsList")
-            For i = 0 To payments.Items.Count - 1
-                payments.SetItemChecked(i, CInt(CType(payments.Items(i), DataRowView)("ID")) = CInt(payment("ID")))
-            Next
-            Dim Seen As New List(Of String)
-            AnswerMsgBox(Seen, "Yes", "OK")
-            Click(frm, "ConfirmSelectedPayments")
-            Assert.Equal(2, Seen.Count)
-        End Using
-        Assert.Equal(150.0, Credit())
-        order = LastOrder(OrdersTools.OrdersTypes.Credit)
-        Assert.Equal(OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed, CType(order("OrderStatus"), OrdersTools.OrderStatuses))
-        Assert.True(CBool(order("OrderExecuted")))
-        Assert.True(CBool(f.Value("SELECT `IsConfirmed` FROM `tblPayments` WHERE `ID` = " & payment("ID"))))
+            Using frm As New OrdersPaymentsMonitorForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, f.App)
+                frm.Show()
+                Dim methods = Find(Of CheckedListBox)(frm, "PayMethods")
+                PumpUntil(Function() methods.CheckedItems.Count > 0)
+                Find(Of TabControl)(frm, "OrdersTabs").SelectedTab = Find(Of TabPage)(frm, "PaymentsTabPage")
+                Find(Of CheckBox)(frm, "NotConfirmedPayments").Checked = True
+                Find(Of CheckBox)(frm, "ConfirmedPayments").Checked = False
+                Click(frm, "ShowPayments")
+                Dim payments = Find(Of CheckedListBox)(frm, "PaymentsList")
+                For i = 0 To payments.Items.Count - 1
+                    payments.SetItemChecked(i, CInt(CType(payments.Items(i), DataRowView)("ID")) = CInt(payment("ID")))
+                Next
+                Dim Seen As New List(Of String)
+                AnswerMsgBox(Seen, "Yes", "OK")
+                Click(frm, "ConfirmSelectedPayments")
+                Assert.Equal(2, Seen.Count)
+            End Using
+            Assert.Equal(150.0, Credit())
+            order = LastOrder(OrdersTools.OrdersTypes.Credit)
+            Assert.Equal(OrdersTools.OrderStatuses.HolePaymentDoneAndConfirmed, CType(order("OrderStatus"), OrdersTools.OrderStatuses))
+            Assert.True(CBool(order("OrderExecuted")))
+            Assert.True(CBool(f.Value("SELECT `IsConfirmed` FROM `tblPayments` WHERE `ID` = " & payment("ID"))))
+        Finally
+            SetCredit(0)
+            f.Sales.ExecuteSqlCommand("UPDATE `tblOrdersTypes` SET `CanBeActivatedBeforeConfirm` = 0 WHERE `ID` = " & OrdersTools.OrdersTypes.Credit)
+        End Try
     End Sub
     ' A packet of prepaid students paid from the credit (J2), a new student taken from it (J3) and,
     ' once that account has expired, its renewal (J3): each order executes as it is placed.

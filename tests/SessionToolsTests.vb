@@ -59,4 +59,20 @@ Public Class SessionToolsTests
         sm.EndSession()
         Assert.True(sm.ImmediateExit)
     End Sub
+
+    ' The answer video of a question and the student's own answer video, one after the other: the
+    ' total duration that the platform sets on each while it plays is stored with its part.
+    <Fact>
+    Public Sub SessionManagerStoresTheDurationSetOnTheAnswerVideos()
+        Dim sm As New SessionManager(Athina, 13, 7003, 3, 0, 12000, 0, 0, "2.1", "Linux", "", "", "1600x1000", 60, True, 1, "mylesson_ldb", False)
+        sm.StartSession()
+        Dim Answer = sm.StartQuestionAnswerVideoSessionInLevel(SessionPartPositionOptions.bUnderCurrent, "Answer 321", 321, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+        sm.SetQuestionAnswerVideoSessionExtendedData(Answer.ExtendedPartSessionRow, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 95, Nothing, Nothing, Nothing, Nothing)
+        Dim Mine = sm.StartmyAnswerVideoSessionInLevel(SessionPartPositionOptions.cNextToCurrent, "My answer 321", 321, 0, 0, 0, 0, 0, 0, 0, 0, 0, 0)
+        sm.SetmyAnswerVideoSessionExtendedData(Mine.ExtendedPartSessionRow, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, 40, Nothing, Nothing, Nothing, Nothing)
+        sm.EndSession()
+        Assert.True(sm.ErrorMessage = "", sm.ErrorMessage)
+        Assert.Equal(95, Athina.GetDataTable("SELECT TotalVideoDurationSecs FROM tbl_s_SessionsParts_QuestionAnswerVideo WHERE ID = " & Answer.ExtendedPartSessionID).Rows(0)(0))
+        Assert.Equal(40, Athina.GetDataTable("SELECT TotalVideoDurationSecs FROM tbl_s_SessionsParts_myAnswerVideo WHERE ID = " & Mine.ExtendedPartSessionID).Rows(0)(0))
+    End Sub
 End Class
