@@ -181,6 +181,15 @@ Public Class SMToolsTests
         Assert.True(Find(Of TreeView)(frm, "EnotitesTree").Nodes("e1002").Checked)
         TickUnit(frm, 1002, False)
         TickUnit(frm, 1003)
+        ' A username already taken is refused with a message, and the editor is usable again.
+        AddStudent("smtaken")
+        Find(Of TextBox)(frm, "Username").Text = "smtaken"
+        Dim Seen As New List(Of String)
+        AnswerMsgBox(Seen, "OK")
+        Click(frm, "CreateSaveUser")
+        Assert.Equal({"Σφάλμα κατά την ενημέρωση του μαθητή. Το όνομα χρήστη smtaken υπάρχει ήδη και δεν μπορείτε να το χρησιμοποιήσετε. Δεν μπορεί να γίνει η ενημέρωση."}, Seen)
+        Assert.True(frm.Enabled)
+        Find(Of TextBox)(frm, "Username").Text = "smedit"
         Click(frm, "CreateSaveUser")
 
         Dim User = f.Athina.GetDataTable("SELECT * FROM tblUsers WHERE RealID = " & RealID).Rows(0)
@@ -718,7 +727,7 @@ Public Class SMToolsTests
     ' created lately; a search over all students and the whole list.
     <Fact>
     Public Sub ListsAndSearchesStudents()
-        AddStudent("smlist1")
+        Dim Absent = AddStudent("smlist1")
         AddStudent("smlist2", "01/01/2020")
         Dim Online = AddStudent("smlist3")
         Run("UPDATE tblUsers SET FirstSyncDate = DATE_SUB(NOW(), INTERVAL 2 DAY) WHERE UserName = 'smlist1'",
@@ -740,6 +749,18 @@ Public Class SMToolsTests
         Find(Of NumericUpDown)(Manager, "ActiveDaysLimit").Value = 5
         Click(Manager, "StudentsActive")
         Assert.Equal({"smlist3"}, Listed())
+        ' The lists read each student's latest visit: one two days ago, after the 20-day one, makes smlist1 active.
+        Dim Later = f.Athina.ExecuteSqlCommand("INSERT INTO tblVisits (cboStudentID, cboKodikosKentrou, VisitStart, VisitEnd) VALUES (" & Absent & ", " & Centre & ", DATE_SUB(NOW(), INTERVAL 2 DAY), DATE_SUB(NOW(), INTERVAL 2 DAY))", Nothing, "", True)
+        Try
+            Dim Seen As New List(Of String)
+            AnswerMsgBox(Seen, "OK")
+            Click(Manager, "StudentsInActive")
+            Assert.Equal({"Δεν υπάρχουν μαθητές"}, Seen)
+            Click(Manager, "StudentsActive")
+            Assert.Equal({"smlist1", "smlist3"}, Listed())
+        Finally
+            Run("DELETE FROM tblVisits WHERE ID = " & Later)
+        End Try
         Click(Manager, "StudentsOnline")
         Assert.Equal({"smlist3"}, Listed())
         Find(Of NumericUpDown)(Manager, "LastCreatedDaysLimit").Value = 7

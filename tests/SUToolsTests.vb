@@ -41,6 +41,15 @@ Public Class SUToolsTests
         Assert.Equal(Today.AddDays(30).ToString("dd/MM/yyyy"), f.Enc.DecryptString(user("ID2")))
         Assert.Equal(2, srv.GetDataTable("SELECT COUNT(*) FROM `tblEnotitesUsers` WHERE `Visible` <> 0 AND `cboUserRealID` = " & realID).Rows(0)(0))
         Assert.Equal(1, srv.GetDataTable("SELECT COUNT(*) FROM `tblUsersParams_HelpVideos` WHERE `cboUserRealID` = " & realID).Rows(0)(0))
+        ' A student with no units is created, with none.
+        Dim noneID As Integer
+        Try
+            Assert.True(sut.CreateUser("Άννα", "Χωρίς", "", "sunounits", "ab1234", False, False, False, "", "", False, 1, 20, Today.AddDays(30), 7, "", "", Units(), noneID, 0), sut.GetErrorMessage())
+            Assert.Equal(0, srv.GetDataTable("SELECT COUNT(*) FROM `tblEnotitesUsers` WHERE `cboUserRealID` = " & noneID).Rows(0)(0))
+        Finally
+            srv.ExecuteSqlCommand("DELETE FROM `tblUsersParams_HelpVideos` WHERE `cboUserRealID` IN (SELECT `RealID` FROM `tblUsers` WHERE `UserName` = 'sunounits')")
+            srv.ExecuteSqlCommand("DELETE FROM `tblUsers` WHERE `UserName` = 'sunounits'")
+        End Try
         ' The same username is not given twice, and the next one produced for that name differs.
         Assert.False(sut.CreateUser("Νίκος", "Παπαδόπουλος", "", uName, uPass, False, False, False, "", "", False, 1, 20, Today, 7, "", "", Units(11), 0, 0))
         Dim nextName As String = ""
