@@ -72,15 +72,28 @@ Public Class GlobalManagerToolsTests
     End Sub
 
     ' The centre administrator's students button: all of centre 100's students (tblGMUser_CenterStudentsSelect),
-    ' the expired ones too once "hide disabled" is cleared, and no other centre's.
+    ' the expired ones too once "hide disabled" is cleared, and no other centre's; nor, in the inactive, active
+    ' and last created lists, a student made and seen today of a centre excluded for the user (Selection 0).
     <Fact>
     Public Sub StudentManagerListsTheStudentsOfTheUsersCentre()
+        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO garnero_applications.tblGMUser_CenterStudentsSelect (cboUsersID, cboCenterCode, Selection) VALUES (1400, 1600, 0)", "DELETE FROM garnero_applications.tblGMUser_CenterStudentsSelect WHERE cboUsersID = 1400 AND cboCenterCode = 1600")
+        Add(mySQLServer.mySQLServers.garnero_athina, "INSERT INTO tblUsers (ID, UserName, cboKodikosKentrou, TotalHours, MaxHours, ExpireDate, FirstSyncDate) VALUES (1601, 'gm_excluded', 1600, 0, 10, '31/12/2099', NOW()); INSERT INTO tblVisits (cboStudentID, cboKodikosKentrou, VisitStart, VisitEnd) VALUES (1601, 1600, NOW(), NOW())",
+            "DELETE FROM tblVisits WHERE cboStudentID = 1601 AND cboKodikosKentrou = 1600; DELETE FROM tblUsers WHERE UserName = 'gm_excluded'")
         Dim Manager = ClickTool(SignIn("centreadmin", "centreadmin"), "m_StudentManager")
         Find(Of CheckBox)(Manager, "DoNotShowDisabledStudents").Checked = False
         Click(Manager, "AllStudents")
         Dim Grid = Find(Of DataGridView)(Manager, "StudentsGrid")
         Assert.Contains("papadopoulosg", Column(Grid, "UserName"))
         Assert.All(Column(Grid, "KentroID"), Sub(Kentro) Assert.Equal("100", Kentro))
+        ' A list that finds no student says so and keeps the grid's rows.
+        Dim Seen As New List(Of String)
+        Using ClosingMsgBoxes(Seen)
+            For Each List In {"StudentsInActive", "StudentsActive", "StudentsLastCreated"}
+                Click(Manager, List)
+                Assert.DoesNotContain("gm_excluded", Column(Grid, "UserName"))
+            Next
+        End Using
+        Assert.All(Seen, Sub(Message) Assert.Equal("Δεν υπάρχουν μαθητές", Message))
     End Sub
 
     ' The centre administrator's account-type change on the centre's flex Cert students of db/seed.sql: the

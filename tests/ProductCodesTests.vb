@@ -332,9 +332,10 @@ Public Class ProductCodesTests
         Assert.Equal(Menus, Application.OpenForms.OfType(Of GlobalManager.MenuForm)().Count())
     End Sub
 
-    ' G11 create: a product made in the editor is signed, and so is the encrypted parameter made for
-    ' it; the parameter copied to another product through ProductMultiSelector is signed too, once
-    ' the selector's select all, deselect all and cancel have acted.
+    ' G11 create: a product made in the editor, then edited there with computer training ticked, keeps
+    ' the tick and is signed, and so is the encrypted parameter made for it; the parameter copied to
+    ' another product through ProductMultiSelector is signed too, once the selector's select all,
+    ' deselect all and cancel have acted.
     <Fact>
     Public Sub CreatesAProductWithAnEncryptedParameterAndCopiesIt()
         Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
@@ -354,6 +355,11 @@ Public Class ProductCodesTests
             Click(Editor, "SubmitCreateProduct")
             Product = Editor.AvPrEditID
             Assert.True(Product > 0, String.Join("|", Seen))
+            ' Edited at once: computer training ticked and sent.
+            Find(Of CheckBox)(Editor, "ComputerTraining").Checked = True
+            AnswerMsgBox(Seen, "OK")
+            Click(Editor, "SubmitCreateProduct")
+            Assert.True(CBool(Value("SELECT `ComputerTraining` FROM `tblAvailableProducts` WHERE `ID` = " & Product)))
             Click(Editor, "CreateSetupParam")
             Find(Of TextBox)(Editor, "ParamName").Text = "Κλειδί"
             Find(Of TextBox)(Editor, "ParamValue").Text = "Μυστικό"
