@@ -117,14 +117,14 @@ Partial Public Module AccessTools
         Dim PropValue As String
         Dim MatchExact As Boolean
 
-        Dim boop As String
+        Dim PropertiesText As String
         Dim NameOfPropertiesStrToShow As String
 
         Try
             If AppsRC.GetOpenAppObject(aApp, AppsRC.ApplicationsAutomated.Access, False) Then
 
                 If TableDef IsNot Nothing Then
-                    boop = "Ιδιότητες πίνακα " & TableDef.Name & vbCrLf
+                    PropertiesText = "Ιδιότητες πίνακα " & TableDef.Name & vbCrLf
                     If PropertiesNamesStr = "-2" Then ' έλεγχος όλων των ιδιοτήτων του πίνακα (για αντιγραφή από κλειστό αρχείο Access ή κατά τη δημιουργία κλάσης).
                         Dim i As Object
                         ' The loop starts at index 1, so the property at index 0 is never listed.
@@ -148,12 +148,12 @@ Partial Public Module AccessTools
                             If PropValue Is Nothing Then
                                 PropValue = ""
                             End If
-                            boop = boop & TableDef.Properties(i).Name & " : |" & PropValue & "|" & vbCrLf
+                            PropertiesText = PropertiesText & TableDef.Properties(i).Name & " : |" & PropValue & "|" & vbCrLf
                         Next
                     End If
                     If PropertiesNamesStr = "-2" Then
                         NameOfPropertiesStrToShow = "Ιδιότητες Πίνακα : " & TableDef.Name
-                        frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, boop, Nothing)
+                        frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, PropertiesText, Nothing)
                     Else
                         Dim Properties() As String = CheckersLS.StringTools.GetItemsFromString(PropertiesNamesStr, ",", """")
                         Dim ValuesToCheck() As String = CheckersLS.StringTools.GetItemsFromString(PropertiesValuesToCheckStr, ",", """")
@@ -162,12 +162,12 @@ Partial Public Module AccessTools
                             ' outer catch and the whole check returns False.
                             PropToGet = [Enum].Parse(GetType(TablesProperties), Properties(i))
                             PropValue = GetTableProperty(TableDef, PropToGet)
-                            boop = boop & Properties(i) & " : |" & PropValue & "|" & vbCrLf
+                            PropertiesText = PropertiesText & Properties(i) & " : |" & PropValue & "|" & vbCrLf
                         Next
 
                         If PropertiesValuesToCheckStr = "-2" Then
                             NameOfPropertiesStrToShow = "Ιδιότητες Πίνακα : " & TableDef.Name
-                            frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, boop, Nothing)
+                            frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, PropertiesText, Nothing)
                         Else
                             ' A mismatch in counts is reported and returns False. If both lists
                             ' are empty, the function returns False and UserAnswerData stays "".
@@ -237,7 +237,7 @@ Partial Public Module AccessTools
         Dim PropValue As String
         Dim MatchExact As Boolean
 
-        Dim boop As String
+        Dim PropertiesText As String
         Dim NameOfPropertiesStrToShow As String
 
 
@@ -247,7 +247,7 @@ Partial Public Module AccessTools
                 ' when there is no query.
                 MatchCase = MatchCaseStr
                 If QueryDef IsNot Nothing Then
-                    boop = "Ιδιότητες ερωτήματος " & QueryDef.Name & vbCrLf
+                    PropertiesText = "Ιδιότητες ερωτήματος " & QueryDef.Name & vbCrLf
                     If PropertiesNamesStr = "-2" Then ' έλεγχος όλων των ιδιοτήτων του ερωτήματος (για αντιγραφή από κλειστό αρχείο Access ή κατά τη δημιουργία κλάσης).
                         Dim i As Object
                         For i = 1 To QueryDef.Properties.Count - 1
@@ -265,12 +265,12 @@ Partial Public Module AccessTools
                             If PropValue Is Nothing Then
                                 PropValue = ""
                             End If
-                            boop = boop & QueryDef.Properties(i).Name & " : |" & PropValue & "|" & vbCrLf
+                            PropertiesText = PropertiesText & QueryDef.Properties(i).Name & " : |" & PropValue & "|" & vbCrLf
                         Next
                     End If
                     If PropertiesNamesStr = "-2" Then
                         NameOfPropertiesStrToShow = "Ιδιότητες Ερωτήματος : " & QueryDef.Name
-                        frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, boop, Nothing)
+                        frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, PropertiesText, Nothing)
                     Else
                         Dim Properties() As String = CheckersLS.StringTools.GetItemsFromString(PropertiesNamesStr, ",", """")
                         Dim ValuesToCheck() As String = CheckersLS.StringTools.GetItemsFromString(PropertiesValuesToCheckStr, ",", """")
@@ -282,7 +282,7 @@ Partial Public Module AccessTools
                             ' value in list order, joined by "|", and it is set before any
                             ' comparison, so it is the same whether the check passes or fails.
                             UserAnswerData = UserAnswerData & PropValue & "|"
-                            boop = boop & Properties(i) & " : |" & PropValue & "|" & vbCrLf
+                            PropertiesText = PropertiesText & Properties(i) & " : |" & PropValue & "|" & vbCrLf
                         Next
                         ' TrimEnd removes every trailing "|", so trailing empty values leave no
                         ' separator behind.
@@ -290,7 +290,7 @@ Partial Public Module AccessTools
 
                         If PropertiesValuesToCheckStr = "-2" Then
                             NameOfPropertiesStrToShow = "Ιδιότητες Ερωτήματος : " & QueryDef.Name
-                            frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, boop, Nothing)
+                            frmTools.FormTools.MsgBoxEditable(NameOfPropertiesStrToShow, PropertiesText, Nothing)
                         Else
                             If Properties.Count = ValuesToCheck.Count Then
                                 If Properties.Count > 0 Then
