@@ -163,13 +163,7 @@ Public Class CreditOrderForm
                     Catch ex As Exception
                         MsgBox("OrderPlacement_Click : " & ex.Message, vbCritical)
                     Finally
-                        If Not OrderPlacedOk Then
-                            Try
-                                If Not (trans Is Nothing) Then trans.Rollback()
-                            Catch
-                            End Try
-                            If Not (conn Is Nothing) AndAlso conn.State <> ConnectionState.Closed Then conn.Close()
-                        End If
+                        If Not OrderPlacedOk Then OrdersTools.RollbackTransaction(conn, trans)
                     End Try
 
                 Else

@@ -271,13 +271,7 @@ Public Class CustomGUIServiceOrderForm
                         Catch ex As Exception
                             MsgBox("OrderPlacement_Click : " & ex.Message, vbCritical)
                         Finally
-                            If Not OrderPlacedOk Then
-                                Try
-                                    If Not (ServerTrans Is Nothing) Then ServerTrans.Rollback()
-                                Catch
-                                End Try
-                                If Not (ServerConnection Is Nothing) AndAlso ServerConnection.State <> ConnectionState.Closed Then ServerConnection.Close()
-                            End If
+                            If Not OrderPlacedOk Then OrdersTools.RollbackTransaction(ServerConnection, ServerTrans)
                         End Try
 
                     Else

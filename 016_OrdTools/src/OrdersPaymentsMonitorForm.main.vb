@@ -210,18 +210,6 @@ Partial Public Class OrdersPaymentsMonitorForm
         End If
     End Sub
 
-    ''' <summary>
-    ''' Rolls back and closes a payment's transaction. ExecuteSqlCommand, GetDataTable and the
-    ''' OrdersTools methods may have rolled it back already, and then a second Rollback throws.
-    ''' </summary>
-    Private Sub RollbackTransaction(ByVal myConn As MySqlConnection, ByVal myTrans As MySqlTransaction)
-        Try
-            myTrans.Rollback()
-        Catch
-        End Try
-        myConn.Close()
-    End Sub
-
     Private Sub OrdersList_SelectedValueChanged(sender As Object, e As EventArgs) Handles OrdersList.SelectedValueChanged
         ' The discount controls are enabled only while at least one order is selected.
         DiscountGroup.Enabled = OrdersList.SelectedItems.Count > 0

@@ -16,6 +16,18 @@ Public Module OrdersTools
     Public ErrorMessage As String
     Public DebugMode As Boolean
 
+    ''' <summary>
+    ''' Rolls back and closes an order's transaction. ExecuteSqlCommand, GetDataTable and the
+    ''' OrdersTools methods may have rolled it back already, and then a second Rollback throws.
+    ''' </summary>
+    Public Sub RollbackTransaction(ByVal myConn As MySqlConnection, ByVal myTrans As MySqlTransaction)
+        Try
+            If myTrans IsNot Nothing Then myTrans.Rollback()
+        Catch
+        End Try
+        If myConn IsNot Nothing Then myConn.Close()
+    End Sub
+
 #Region "enums"
 
     ''' <summary>

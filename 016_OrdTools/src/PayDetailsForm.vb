@@ -374,16 +374,8 @@ Public Class PayDetailsForm
                 Else
                     MsgBox("Σφάλμα κατά την εύρεση της πιστωτική πολιτικής. Κλείστε το παράθυρο και δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                 End If
-                ' Every path that did not commit rolls back here. ExecuteSqlCommand, GetDataTable
-                ' and the OrdersTools methods may have rolled back already, and then a second
-                ' Rollback throws.
-                If Not TransactionEnded Then
-                    Try
-                        myTrans.Rollback()
-                    Catch
-                    End Try
-                    myConnection.Close()
-                End If
+                ' Every path that did not commit rolls back here.
+                If Not TransactionEnded Then OrdersTools.RollbackTransaction(myConnection, myTrans)
             End If
         Else
             MsgBox("Δεν ήταν δυνατό να διαβαστούν τα δεδομένα των παραγγελιών. Παρακαλώ δοκιμάστε να καταχωρήσετε ξανά την πληρωμή.", MsgBoxStyle.Exclamation)

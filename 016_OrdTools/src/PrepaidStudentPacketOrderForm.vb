@@ -401,12 +401,7 @@ Public Class PrepaidStudentPacketOrderForm
                     End If
                     MsgBox("Σφάλμα κατά την τοποθέτηση της παραγγελίας. Δοκιμάστε ξανά.", MsgBoxStyle.Exclamation)
                 Finally
-                    If TransactionStarted AndAlso Not Me.OrderPlacedOk Then
-                        Try
-                            mySQLTransaction.Rollback()
-                        Catch
-                        End Try
-                    End If
+                    If TransactionStarted AndAlso Not Me.OrderPlacedOk Then OrdersTools.RollbackTransaction(mySQLConnection, mySQLTransaction)
                     If mySQLConnection IsNot Nothing Then
                         mySQLConnection.Close()
                     End If

@@ -292,13 +292,7 @@ Public Class SchoolStudentsServiceOrderForm
                         Catch ex As Exception
                             MsgBox("OrderPlacement_Click : " & ex.Message, MsgBoxStyle.Critical)
                         Finally
-                            If Not Me.OrderPlacedOk Then
-                                Try
-                                    If Not (myTrans Is Nothing) Then myTrans.Rollback()
-                                Catch
-                                End Try
-                                If Not (myConn Is Nothing) AndAlso myConn.State <> ConnectionState.Closed Then myConn.Close()
-                            End If
+                            If Not Me.OrderPlacedOk Then OrdersTools.RollbackTransaction(myConn, myTrans)
                         End Try
                     Else
                         ' This is the same outcome as in AllDataLoaded when the payments row count

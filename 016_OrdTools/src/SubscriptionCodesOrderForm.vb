@@ -827,12 +827,7 @@ Public Class SubscriptionCodesOrderForm
                         Finally
                             ' An uncommitted transaction is rolled back and the connection is
                             ' released on every path.
-                            If TransactionCheckPoint1 AndAlso Not OrderPlacedOk Then
-                                Try
-                                    theSqlTransaction.Rollback()
-                                Catch
-                                End Try
-                            End If
+                            If TransactionCheckPoint1 AndAlso Not OrderPlacedOk Then OrdersTools.RollbackTransaction(theSqlConnection, theSqlTransaction)
                             If theSqlConnection IsNot Nothing Then theSqlConnection.Close()
                         End Try
                     End If
