@@ -476,12 +476,7 @@ Public Class RecordsDataCheckForm
     Private Sub stExceededMaxHours_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stExceededMaxHours_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsExceededMaxHoursDT Is Nothing Then
-            If dbm_mylessons.GetStudentsExceededMaxHours(StudentsExceededMaxHoursDT) < 0 Then
-                MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-                Exit Sub
-            End If
-        End If
+        If StudentsExceededMaxHoursDT Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetStudentsExceededMaxHours(StudentsExceededMaxHoursDT)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(StudentsExceededMaxHoursDT)
         ' ShowDialog blocks this form until the grid is closed, so only one result grid is open at
         ' a time.
@@ -492,10 +487,7 @@ Public Class RecordsDataCheckForm
     Private Sub stTotalHoursInvalid_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles stTotalHoursInvalid_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsTotalHoursInvalid Is Nothing AndAlso dbm_mylessons.GetStudentsTotalHoursInvalid(StudentsTotalHoursInvalid) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If StudentsTotalHoursInvalid Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetStudentsTotalHoursInvalid(StudentsTotalHoursInvalid)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(StudentsTotalHoursInvalid)
         DisplayForm.ShowDialog()
 
@@ -504,10 +496,7 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidVisitStartEnd_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidVisitStartEnd_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidVisitStartEnd Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidVisitStartEnd(SessionsInvalidVisitStartEnd) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If SessionsInvalidVisitStartEnd Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetSessionsInvalidVisitStartEnd(SessionsInvalidVisitStartEnd)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidVisitStartEnd)
         DisplayForm.ShowDialog()
 
@@ -516,10 +505,7 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidTotalHours_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidTotalHours_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidTotalHours Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidTotalHours(SessionsInvalidTotalHours) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If SessionsInvalidTotalHours Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetSessionsInvalidTotalHours(SessionsInvalidTotalHours)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidTotalHours)
         DisplayForm.ShowDialog()
 
@@ -528,10 +514,7 @@ Public Class RecordsDataCheckForm
     Private Sub SessionsInvalidTotalHoursTotalSecondsDiff_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SessionsInvalidTotalHoursTotalSecondsDiff_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If SessionsInvalidTotalHoursTotalSecondsDiff Is Nothing AndAlso dbm_mylessons.GetSessionsInvalidTotalHoursTotalSecondsDiff(SessionsInvalidTotalHoursTotalSecondsDiff) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If SessionsInvalidTotalHoursTotalSecondsDiff Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetSessionsInvalidTotalHoursTotalSecondsDiff(SessionsInvalidTotalHoursTotalSecondsDiff)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(SessionsInvalidTotalHoursTotalSecondsDiff)
         DisplayForm.ShowDialog()
 
@@ -540,10 +523,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithoutSessions_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithoutSessions_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithoutSessions Is Nothing AndAlso dbm_mylessons.GetLessonsWithoutSessions(LessonsWithoutSessions) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsWithoutSessions Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsWithoutSessions(LessonsWithoutSessions)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsWithoutSessions)
         DisplayForm.ShowDialog()
 
@@ -552,10 +532,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsInvalidStartEndDateTime_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsInvalidStartEndDateTime_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsInvalidStartEndDateTime Is Nothing AndAlso dbm_mylessons.GetLessonsInvalidStartEndDateTime(LessonsInvalidStartEndDateTime) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsInvalidStartEndDateTime Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsInvalidStartEndDateTime(LessonsInvalidStartEndDateTime)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsInvalidStartEndDateTime)
         DisplayForm.ShowDialog()
 
@@ -564,10 +541,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsInvalidTotalSeconds_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsInvalidTotalSeconds_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsInvalidTotalSeconds Is Nothing AndAlso dbm_mylessons.GetLessonsInvalidTotalSeconds(LessonsInvalidTotalSeconds) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsInvalidTotalSeconds Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsInvalidTotalSeconds(LessonsInvalidTotalSeconds)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsInvalidTotalSeconds)
         DisplayForm.ShowDialog()
 
@@ -576,10 +550,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsZeroTotalSeconds_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsZeroTotalSeconds_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsZeroTotalSeconds Is Nothing AndAlso dbm_mylessons.GetLessonsZeroTotalSeconds(LessonsZeroTotalSeconds) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsZeroTotalSeconds Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsZeroTotalSeconds(LessonsZeroTotalSeconds)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsZeroTotalSeconds)
         DisplayForm.ShowDialog()
 
@@ -588,10 +559,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithOutEnotita_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithOutEnotita_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithOutEnotita Is Nothing AndAlso dbm_mylessons.GetLessonsWithOutEnotita(LessonsWithOutEnotita) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsWithOutEnotita Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsWithOutEnotita(LessonsWithOutEnotita)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsWithOutEnotita)
         DisplayForm.ShowDialog()
 
@@ -599,10 +567,7 @@ Public Class RecordsDataCheckForm
     Private Sub LessonsWithOutSubCategory_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LessonsWithOutSubCategory_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If LessonsWithOutSubCategory Is Nothing AndAlso dbm_mylessons.GetLessonsWithOutSubCategory(LessonsWithOutSubCategory) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If LessonsWithOutSubCategory Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetLessonsWithOutSubCategory(LessonsWithOutSubCategory)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(LessonsWithOutSubCategory)
         DisplayForm.ShowDialog()
 
@@ -617,10 +582,7 @@ Public Class RecordsDataCheckForm
 
         'Ενημερώνω τους μαθητές για τους οποίους υπάρχει διαφορά ανάμεσα στο TotalHours και στο TotalHoursCalc
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If dbm_mylessons.GetStudentsWithHoursDiff(StudentsWithHoursDiff) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If Not QueryRan(dbm_mylessons.GetStudentsWithHoursDiff(StudentsWithHoursDiff)) Then Exit Sub
         ' Shows the rows just fetched, which replace anything the last "Check All" left in
         ' StudentsWithHoursDiff.
         Dim DisplayForm As New GridDisplayForm(StudentsWithHoursDiff)
@@ -632,10 +594,7 @@ Public Class RecordsDataCheckForm
 
         'Ενημερώνω τα κέντρα που έχουν μαθητές που ακόμα χρησιμοποιούν παλιές άδειες και όχι την καινούργια global.
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτά τα κέντρα
-        If KentraWithStudentsStillWorkingOldPlatform Is Nothing AndAlso dbm_mylessons.GetKentraWithStudentsStillWorkingOldPlatform(KentraWithStudentsStillWorkingOldPlatform) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If KentraWithStudentsStillWorkingOldPlatform Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetKentraWithStudentsStillWorkingOldPlatform(KentraWithStudentsStillWorkingOldPlatform)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(KentraWithStudentsStillWorkingOldPlatform)
         DisplayForm.ShowDialog()
 
@@ -644,10 +603,7 @@ Public Class RecordsDataCheckForm
     Private Sub StudentsStillWorkingOldPlatform_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StudentsStillWorkingOldPlatform_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτούς τους μαθητές
-        If StudentsStillWorkingOldPlatform Is Nothing AndAlso dbm_mylessons.GetStudentsStillWorkingOldPlatform(StudentsStillWorkingOldPlatform) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If StudentsStillWorkingOldPlatform Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetStudentsStillWorkingOldPlatform(StudentsStillWorkingOldPlatform)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(StudentsStillWorkingOldPlatform)
         DisplayForm.ShowDialog()
 
@@ -672,13 +628,16 @@ Public Class RecordsDataCheckForm
     Private Sub StudentsWithTotalHoursWithoutVisits_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StudentsWithTotalHoursWithoutVisits_Button.Click
 
         'Ανοίγω μια φόρμα που θα εμφανίζει αυτές τις εγγραφές
-        If StudentsWithTotalHoursWithoutVisits Is Nothing AndAlso dbm_mylessons.GetStudentsWithTotalHoursWithoutVisits(StudentsWithTotalHoursWithoutVisits) < 0 Then
-            MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
-            Exit Sub
-        End If
+        If StudentsWithTotalHoursWithoutVisits Is Nothing AndAlso Not QueryRan(dbm_mylessons.GetStudentsWithTotalHoursWithoutVisits(StudentsWithTotalHoursWithoutVisits)) Then Exit Sub
         Dim DisplayForm As New GridDisplayForm(StudentsWithTotalHoursWithoutVisits)
         DisplayForm.ShowDialog()
 
     End Sub
+
+    ' True when a check's query ran; else its error is shown.
+    Private Function QueryRan(ByVal Result As Integer) As Boolean
+        If Result < 0 Then MsgBox(dbm_mylessons.GetErrorMessage, MsgBoxStyle.Exclamation)
+        Return Result >= 0
+    End Function
 
 End Class
