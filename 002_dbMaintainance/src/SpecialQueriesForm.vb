@@ -97,7 +97,7 @@ Public Class SpecialQueriesForm
         Try
             Dim stSql, stResult As String
             Dim nQueryID As Integer
-            Dim SelectedGroupIndicesBuffer() As String ' Θα γραφτύν αν αλλάξουν οι εγγραφές του tblGM_SpecialQueries εσκεμμένα
+            Dim SelectedGroupNamesBuffer() As String ' Θα γραφτύν αν αλλάξουν οι εγγραφές του tblGM_SpecialQueries εσκεμμένα
             Dim nResultCode As Integer
             Dim x As Integer
             SaveChanges.Enabled = False
@@ -106,11 +106,11 @@ Public Class SpecialQueriesForm
             ' The group selection is saved before the update because LoadQueries rebinds
             ' GroupsListBox and drops it. The groups are restored by name, and a group that no
             ' longer exists after the save is skipped.
-            ReDim SelectedGroupIndicesBuffer(GroupsListBox.SelectedIndices.Count - 1)
+            ReDim SelectedGroupNamesBuffer(GroupsListBox.SelectedIndices.Count - 1)
             If GroupsListBox.SelectedItems.Count > 0 Then
-                ReDim SelectedGroupIndicesBuffer(GroupsListBox.SelectedIndices.Count - 1)
+                ReDim SelectedGroupNamesBuffer(GroupsListBox.SelectedIndices.Count - 1)
                 For x = 0 To GroupsListBox.SelectedIndices.Count - 1
-                    SelectedGroupIndicesBuffer(x) = GroupsListBox.GetItemText(GroupsListBox.SelectedItems(x))
+                    SelectedGroupNamesBuffer(x) = GroupsListBox.GetItemText(GroupsListBox.SelectedItems(x))
                 Next
             End If
             stSql = "UPDATE `tblGM_SpecialQueries` SET `Title`=@curTitle,`Description`=@curDescription,`SqlStr`=@curSqlStr, `sqGroup` = @sqGroup WHERE `ID` = @curID"
@@ -121,13 +121,14 @@ Public Class SpecialQueriesForm
             ' are and shows stResult.
             If nResultCode = 1 Then
                 LoadQueries()
-                If Not SelectedGroupIndicesBuffer Is Nothing Then
-                    If SelectedGroupIndicesBuffer.Count > 0 Then
-                        For x = 0 To SelectedGroupIndicesBuffer.Count - 1
+                If Not SelectedGroupNamesBuffer Is Nothing Then
+                    If SelectedGroupNamesBuffer.Count > 0 Then
+                        For x = 0 To SelectedGroupNamesBuffer.Count - 1
                             ' FormIsLoading is already false here, so each SetSelected runs
                             ' GroupsListBox_SelectedIndexChanged and refilters the query list by
                             ' the restored groups.
-                            If GroupsListBox.FindStringExact(SelectedGroupIndicesBuffer(x)) >= 0 Then GroupsListBox.SetSelected(GroupsListBox.FindStringExact(SelectedGroupIndicesBuffer(x)), True)
+                            Dim GroupIndex As Integer = GroupsListBox.FindStringExact(SelectedGroupNamesBuffer(x))
+                            If GroupIndex >= 0 Then GroupsListBox.SetSelected(GroupIndex, True)
                         Next
                     End If
                 End If
