@@ -122,20 +122,16 @@ Public Class dbEnDataGrid
     End Sub
 
     Private Sub LoadDataInGrid()
-        ' Launch it in a separate thread
+        ' Launch it in a separate thread. While a load is still running, this one waits on the
+        ' shared lock and then reads the current query.
         If LoadThread Is Nothing OrElse Not LoadThread.IsAlive Then
             myDataGridView.Enabled = False
             LoadingLabel.Visible = True
             Me.Refresh()
             Thread.Sleep(10)
-
-            LoadThread = New Thread(AddressOf LoadDataInGridThread)
-            LoadThread.Start()
-        Else
-            ' A load is still running; queue another one that waits on the shared lock and reads the current query
-            LoadThread = New Thread(AddressOf LoadDataInGridThread)
-            LoadThread.Start()
         End If
+        LoadThread = New Thread(AddressOf LoadDataInGridThread)
+        LoadThread.Start()
     End Sub
 
     Private Sub LoadDataInGridThread()
