@@ -111,6 +111,13 @@ Public Class FileDownloadTests
         Dim cancelled As Boolean
         Assert.True(fd.FTPDownloadFile("a.txt", "/dl", "a.txt", local, FtpFileDownloader.DownloadMethods.ReplaceLocalFileAlways, False, cancelled, False, False), fd.ErrorMessage)
         Assert.Equal("alpha", File.ReadAllText(Path.Combine(local, "a.txt")))
+
+        ' A file that the server refuses fails the folder tree, even when a later subfolder downloads.
+        S.AddFile("tree/sub/b.txt", "beta")
+        Process.Start("chmod", "600 " & S.AddFile("tree/refused.txt", "r")).WaitForExit()
+        Dim tree = NewLocalFolder(), count As Integer
+        Assert.False(NewFtp("/tree").DownloadEntireFolderTree(tree, cancelled, False, False, Nothing, True, False, False, Nothing, count))
+        Assert.Equal("beta", File.ReadAllText(Path.Combine(tree, "sub", "b.txt")))
     End Sub
 
     ' As AppData syncs the essentials folder: the FTP list says what to fetch, HTTP fetches it, the
@@ -133,6 +140,9 @@ Public Class FileDownloadTests
         Assert.False(File.Exists(Path.Combine(local, "stale.txt")))
         Assert.False(Directory.Exists(Path.Combine(local, "gone")))
         Assert.Equal(2, count)
+        ' A file gone online leaves the local copy as it was.
+        Assert.False(fd.FTPDownloadFile("gone.txt", "/ess", "one.txt", local, FtpFileDownloader.DownloadMethods.ReplaceLocalFileAlways, False, cancelled, False, False))
+        Assert.Equal("1", File.ReadAllText(Path.Combine(local, "one.txt")))
 
         ' A second sync finds nothing newer online and fetches nothing.
         count = 0

@@ -626,7 +626,7 @@ Public Class FtpFileDownloader
         If RemoteFullHTTPPath.Contains("https:") = True Then
             ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12
         Else
-            ServicePointManager.SecurityProtocol = SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls12 Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls
         End If
 
         RemoteFullHTTPPath = HttpUtility.UrlEncode(RemoteFullHTTPPath, System.Text.Encoding.GetEncoding(HTTPUrlEncoding_)).Replace("+", "%20")
@@ -1125,6 +1125,7 @@ Public Class FtpFileDownloader
                 responseFTP = CType(FTPReq.GetResponse, FtpWebResponse)
 
                 If responseFTP.StatusCode = FtpStatusCode.FileActionOK Then Success = True Else retries = retries + 1
+                responseFTP.Close()
             Catch ex As Exception
                 retries = retries + 1
                 ErrorMessage = "FTPDeleteFile : " & ex.Message
@@ -1152,6 +1153,7 @@ Public Class FtpFileDownloader
                 responseFTP = CType(FTPReq.GetResponse, FtpWebResponse)
 
                 If responseFTP.StatusCode = FtpStatusCode.FileActionOK Then Success = True Else retries = retries + 1
+                responseFTP.Close()
             Catch ex As Exception
                 retries = retries + 1
                 ErrorMessage = "FTPRenameFile : " & ex.Message
@@ -1183,6 +1185,7 @@ Public Class FtpFileDownloader
                         responseFTP = CType(FTPReq.GetResponse, FtpWebResponse)
 
                         If responseFTP.StatusCode = FtpStatusCode.PathnameCreated Then Success = True Else retries = retries + 1
+                        responseFTP.Close()
                     Catch webex As WebException
                         Console.WriteLine(CType(webex.Response, FtpWebResponse).StatusCode)
                         If CType(webex.Response, FtpWebResponse).StatusCode = 550 Then  'folder already exists
@@ -1499,21 +1502,26 @@ Public Class FtpFileDownloader
                                     TotalKBDownloaded += CurrentLength / 1024 + 1
                                 End If
                                 Console.WriteLine(Now() & ": Διαγραφή παλιού αρχείου και μετονομασία νέου που κατέβηκε (έναρξη)" & remoteFileName)
-                                If My.Computer.FileSystem.FileExists(LocalStoreFileNamePath) Then My.Computer.FileSystem.DeleteFile(LocalStoreFileNamePath)
+                                ' The local file is replaced only by a whole download: not after a stall, a cancel or a
+                                ' failed size lookup (-1), which leave the temp file partial or empty.
+                                Dim HttpDownloadEnded As Boolean = ConnectingToFTP And Not WasCancelled And Not StopFTPDownloadInProgr And TotalFileSize >= 0
+                                If HttpDownloadEnded AndAlso My.Computer.FileSystem.FileExists(LocalStoreFileNamePath) Then My.Computer.FileSystem.DeleteFile(LocalStoreFileNamePath)
 
-                                Dim HttpRenameSuccess As Boolean = True
+                                Dim HttpRenameSuccess As Boolean = HttpDownloadEnded
                                 Dim HttpRenameretries As Integer = 1
                                 Dim RenamingretriesMax As Integer = 3
-                                Do
-                                    Try
-                                        My.Computer.FileSystem.RenameFile(LocalFileNamePathTemp, localFileName)
-                                        HttpRenameSuccess = True
-                                    Catch ex As Exception
-                                        HttpRenameSuccess = False
-                                        Threading.Thread.Sleep(100)
-                                        HttpRenameretries += 1
-                                    End Try
-                                Loop Until HttpRenameSuccess Or HttpRenameretries > RenamingretriesMax
+                                If HttpDownloadEnded Then
+                                    Do
+                                        Try
+                                            My.Computer.FileSystem.RenameFile(LocalFileNamePathTemp, localFileName)
+                                            HttpRenameSuccess = True
+                                        Catch ex As Exception
+                                            HttpRenameSuccess = False
+                                            Threading.Thread.Sleep(100)
+                                            HttpRenameretries += 1
+                                        End Try
+                                    Loop Until HttpRenameSuccess Or HttpRenameretries > RenamingretriesMax
+                                End If
 
                                 If HttpRenameSuccess Then
                                     Dim setcreationdate As Date = Now()
@@ -2637,7 +2645,7 @@ Public Class FtpFileDownloader
                                         MySyncForm.Refresh()
                                     End If
                                 End If
-                                DownloadedSuccefusly = LocalFolderEntireFolderDownloaded
+                                If Not LocalFolderEntireFolderDownloaded Then DownloadedSuccefusly = False
                                 DeleteLocalFolder = Not LocalFolderEntireFolderDownloaded And Not TreeCancelled
                                 NewFtpDL = Nothing
                                 If (TreeCancelled = True) Or (((StopDownloadingOnFail = True) And (DownloadedSuccefusly = False))) Then Exit For
