@@ -119,6 +119,9 @@ Public Class SToolsTests
         Dim row = sqlServer.GetDataTable("SELECT * FROM `tblGM_Beacon` WHERE `ID` = " & id, Nothing, ErrDesc).Rows(0)
         Assert.Equal(New Date(2024, 5, 1, 10, 5, 0), row("LastUpdateDT"))
         Assert.Equal(60, row("LocalTimeMinutesDifference"))
+        ' An insert of two rows gives no single new ID, and it is sent once.
+        Assert.Equal(-1, sqlServer.ExecuteSqlCommand("INSERT INTO `tblGM_Beacon` (`cboCenterCode`) VALUES (8), (8)", Nothing, ErrDesc, True))
+        Assert.Equal(2L, sqlServer.GetDataTable("SELECT COUNT(*) FROM `tblGM_Beacon` WHERE `cboCenterCode` = 8").Rows(0)(0))
     End Sub
 
     <Fact>

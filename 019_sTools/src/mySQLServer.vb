@@ -829,15 +829,16 @@ Public Class mySQLServer
                         TimeOutSeconds = sqlCom.CommandTimeout
                     End If
                     AffectedRows = sqlCom.ExecuteNonQuery()
+                    ' The statement ran, so it is not sent again whatever the result below.
+                    NoRetry = True
                     If ReturnIDInserted Then
                         If SqlStr.ToUpper.Contains("INSERT") Then
                             ' Any result other than exactly one affected row, or a statement
-                            ' without INSERT, leaves success False. The loop then sends the
-                            ' statement again until the window ends and returns -1.
+                            ' without INSERT, leaves success False, and -1 is returned.
                             If AffectedRows = 1 Then
                                 success = True
                                 ' CInt throws for IDs above 2,147,483,647, and the general Catch
-                                ' then treats that as a failed attempt.
+                                ' then treats that as a failure.
                                 ReturnInt = CInt(sqlCom.LastInsertedId)
                             Else
                                 ReturnInt = -1
@@ -1089,7 +1090,7 @@ Public Class mySQLServer
         tempTable = Me.GetDataTable(SqlStr, Params, rm, SuppressMsgBoxOnReturnConnection, TimeOutSeconds)
         ' Merge copies InTable's rows into the newly loaded table, and InTable is left as it was.
         ' TimeOutSeconds is passed on by value, so the caller's variable is not updated.
-        tempTable.Merge(InTable)
+        If tempTable IsNot Nothing Then tempTable.Merge(InTable)
         Return tempTable
     End Function
     Public Function GetAllDataTablesWithNameFormat(ByVal TablesNamesFormat As String, ByVal WhereClauseForEachTable As String) As DataSet
@@ -1396,7 +1397,7 @@ Public Class mySQLServer
                         ElseIf dt.Columns(j).DataType.ToString = "System.Decimal" Then
                             dt.Rows(i)(dt.Columns(j).ColumnName) = 0.0
                         ElseIf dt.Columns(j).DataType.ToString = "System.Byte[]" Then
-                            dt.Rows(i)(dt.Columns(j).ColumnName) = 0
+                            dt.Rows(i)(dt.Columns(j).ColumnName) = New Byte() {}
                         Else
                             MsgBox("Ο τύπος " & dt.Columns(j).DataType.ToString & " δεν έχει οριστεί πως θα διαχειρίζεται όταν είναι null. Βρέθηκε στην στήλη με όνομα " & dt.Columns(j).ColumnName & " του τρέχοντα πίνακα.", MsgBoxStyle.Exclamation)
                         End If
