@@ -244,6 +244,26 @@ Public Class SMToolsTests
         Assert.Equal("1001", Value("SELECT GROUP_CONCAT(cboEnotitaID) FROM tblEnotitesUsers WHERE Visible <> 0 AND cboUserID = " & RealID))
         Assert.Equal("0 1", Value("SELECT CONCAT(VideoLessonsEnabled <> 0, ' ', LessonsVideoAnswersEnabled <> 0) FROM tblUsersAthinaOptions WHERE cboUserRealID = " & RealID))
         Assert.Equal(1L, Value("SELECT COUNT(*) FROM tblUsersEduPlanOptions WHERE cboUserRealID = " & RealID))
+
+        ' A user who is not an administrator changes the message only: the student stays finished.
+        frm.Close()
+        Dim UserParams = f.App.UserLoggedIn.UserAppDS.Tables("tblGMUser_Params")(0)
+        Dim WasAdmin = UserParams("IsAdminUser")
+        UserParams("IsAdminUser") = False
+        Params("EditStudentType") = 2
+        Try
+            Click(Manager, "EditStudent")
+        Finally
+            Params("EditStudentType") = 1
+            UserParams("IsAdminUser") = WasAdmin
+        End Try
+        frm = Opened(Of ClientEditUsernameForm)()
+        Find(Of TextBox)(frm, "StudentMessage").Text = "Lesson moved"
+        AnswerMsgBox(Seen, "OK")
+        Click(frm, "SendChanges")
+        frm.Close()
+        Assert.Equal("Lesson moved", Value("SELECT StudentMessage FROM tblUsers WHERE RealID = " & RealID))
+        Assert.True(CBool(Value("SELECT Finished FROM tblUsers WHERE RealID = " & RealID)))
     End Sub
 
     ' J5: the selected students go with their visits, lessons, units, options and product code.

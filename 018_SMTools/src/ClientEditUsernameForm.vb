@@ -85,16 +85,17 @@ Public Class ClientEditUsernameForm
                     StudentInfo.Text = uR("Name") & " " & uR("SurName") & " (" & UserNameToEdit & ")"
                     StudentMessage.Text = uR("StudentMessage")
                     StudentClass.Text = uR("StudentClass")
+                    ' Finished wins over Stopped when both are set, so exactly one radio
+                    ' button ends up checked. They are loaded for non-admins too, whose save
+                    ' writes the state back unchanged.
+                    If uR("Finished") Then
+                        Finished.Checked = True
+                    ElseIf uR("Stopped") Then
+                        Stopped.Checked = True
+                    Else
+                        StudentActive.Checked = True
+                    End If
                     If IsGMUserAdmin Then
-                        ' Finished wins over Stopped when both are set, so exactly one radio
-                        ' button ends up checked.
-                        If uR("Finished") Then
-                            Finished.Checked = True
-                        ElseIf uR("Stopped") Then
-                            Stopped.Checked = True
-                        Else
-                            StudentActive.Checked = True
-                        End If
                         Dim enotitesLoaded As Boolean = False
                         ' Rows are ordered by unit name once, here. The list box shows them in
                         ' this order, and SendChanges maps list index i back to

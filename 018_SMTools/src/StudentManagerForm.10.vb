@@ -110,6 +110,8 @@ Partial Public Class StudentManagerForm
             ' Row 1 holds the headers, so data starts at row 2.
             Dim myCurRow As Integer = 2
             Dim myCurError As String = ""
+            ' A row that failed may have written part of its records, so then nothing is committed.
+            Dim myRowFailed As Boolean = False
             ' This local object replaces the class field of the same name for the rest of this
             ' block, and it is the one passed into every create call.
             Dim myS As New sTools.mySQLServer(myApp.mySQLServerHost, myApp.mySQLUsers, myApp.mySQLUsersPasswords, "00105105400100104<5<:04Z4<51049", sTools.mySQLServer.mySQLServers.mySQL5, False)
@@ -149,6 +151,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(1)) OrElse (myCurEidosLogariasmou = myEidoiLogariasmou(2)) OrElse
@@ -161,6 +164,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(5)) Then
@@ -169,6 +173,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(6)) Then
@@ -177,6 +182,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(7)) Then
@@ -185,6 +191,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(8)) Then
@@ -193,6 +200,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(9)) Then
@@ -201,6 +209,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             ElseIf (myCurEidosLogariasmou = myEidoiLogariasmou(10)) OrElse (myCurEidosLogariasmou = myEidoiLogariasmou(11)) OrElse
@@ -210,6 +219,7 @@ Partial Public Class StudentManagerForm
                                     myExcel.Range("F" & myCurRow).Formula() = "ok"
                                 Else
                                     myExcel.Range("F" & myCurRow).Formula() = "Σφάλμα κατά την δημιουργία αυτού του χρήστη."
+                                    myRowFailed = True
                                 End If
 
                             Else
@@ -225,16 +235,14 @@ Partial Public Class StudentManagerForm
                     myCurRow = myCurRow + 1
                 Loop Until (myCurName = "") Or (myCurSurName = "")
 
-                ' Every row shares one transaction, which is ended here whatever the per-row
-                ' results were. The success text is written even when some rows show an error in
-                ' column F.
-                If myS.TransactionEnd(myConn, myTrans, myCurError) = True Then
+                ' Every row shares one transaction, which is committed only when no row failed.
+                If Not myRowFailed AndAlso myS.TransactionEnd(myConn, myTrans, myCurError) = True Then
                     myExcel.Range("F" & myCurRow).Formula() = "Όλοι οι λογαριασμοί δημιουργήθηκαν με επιτυχία"
                 Else
                     MsgBox("Σφάλμα κατά την ολοκλήρωση του transaction. Κανένας λογαριασμός δεν δημιουργήθηκε. Σφάλμα : " & myCurError, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
-                    ' The commit failed, so the rollback is what keeps the message's claim that no
-                    ' account was created.
-                    myTrans.Rollback()
+                    ' A row or the commit failed, so the rollback is what keeps the message's claim
+                    ' that no account was created. A failed write may have rolled it back already.
+                    OrdTools.OrdersTools.RollbackTransaction(myConn, myTrans)
                 End If
             Else
                 MsgBox("Σφάλμα στην έναρξη του transaction, δεν δημιουργήθηκε κανένας λογαριασμός : " & myCurError, MsgBoxStyle.Exclamation Or MsgBoxStyle.OkOnly)
