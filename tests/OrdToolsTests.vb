@@ -277,9 +277,18 @@ Public Class OrdToolsTests
         Assert.True(CBool(centre("SchoolUsersEnabled")))
         Assert.Equal(YearOn, CDate(centre("SchoolUsersEnabledUntilDT")).Date)
 
-        Using frm = Shown(New CustomGUIServiceOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client), "OrderPlacement")
-            PlaceOrder(frm)
-        End Using
+        ' The service's invoice setting overrides a centre that takes no invoice: the price has VAT.
+        f.Sales.ExecuteSqlCommand("UPDATE `tblClientsPaymentsOptions` SET `NoInvoiceClient` = 1 WHERE `cboClientID` = " & Client)
+        f.Sales.ExecuteSqlCommand("UPDATE `tblCustomGUIServices` SET `InvoiceOverride` = 1")
+        Try
+            Using frm = Shown(New CustomGUIServiceOrderForm(f.mySQLServerHost, f.mySQLUsers, f.mySQLUsersPasswords, Client), "OrderPlacement")
+                PlaceOrder(frm)
+            End Using
+        Finally
+            f.Sales.ExecuteSqlCommand("UPDATE `tblClientsPaymentsOptions` SET `NoInvoiceClient` = 0 WHERE `cboClientID` = " & Client)
+            f.Sales.ExecuteSqlCommand("UPDATE `tblCustomGUIServices` SET `InvoiceOverride` = 0")
+        End Try
+        Assert.True(CBool(LastOrder(OrdersTools.OrdersTypes.CustomGUIService)("InvoiceNeeded")))
         centre = athina.GetDataTable("SELECT * FROM `tblGPApp_CenterParams_General` WHERE `cboKodikosKentrouID` = " & Client).Rows(0)
         Assert.True(CBool(centre("customGUIEnabled")))
         Assert.Equal(YearOn, CDate(centre("customGUIEnabledUntilDT")).Date)

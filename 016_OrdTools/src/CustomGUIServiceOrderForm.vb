@@ -394,6 +394,8 @@ Public Class CustomGUIServiceOrderForm
                         CostPerYear = CDbl(OrderDS.Tables("tblCustomGUIServicesCostInfo").Rows(0)("CostPerYear"))
                         CostPerDay = CDbl(OrderDS.Tables("tblCustomGUIServicesCostInfo").Rows(0)("CostPerDay"))
                         cboCustomGUIServicesID = CInt(OrderDS.Tables("tblCustomGUIServices").Rows(0)("ID"))
+                        ' Missing values are allowed here, unlike the other columns of this row.
+                        InvoiceOverride = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblCustomGUIServices").Rows(0), "InvoiceOverride", True))
 
                         ' Minimum is set before Value so that MinDuration is accepted as a value.
                         ' MinDuration must not exceed the Maximum of 10000.
@@ -403,8 +405,6 @@ Public Class CustomGUIServiceOrderForm
                         ' When False, typed input is blocked and the duration moves only in
                         ' DurationStep steps.
                         FreeDurationSet = CBool(OrderDS.Tables("tblCustomGUIServices").Rows(0)("FreeDurationSet"))
-                        ' Missing values are allowed here, unlike the other columns of this row.
-                        InvoiceOverride = CInt(sTools.gDBTools.GetFieldValueIfNotDBNull(OrderDS.Tables("tblCustomGUIServices").Rows(0), "InvoiceOverride", True))
                     Else
                         MsgBox("Προσοχή δεν υποστηρίζονται ακόμα περισσότερα από ένα πακέτα συνδρομών για την υπηρεσία Προσαρμοσμένης Εμφάνισης.", vbCritical)
                     End If
