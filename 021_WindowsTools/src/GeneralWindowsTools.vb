@@ -93,12 +93,14 @@ Public Module GeneralWindowsTools
                 ' With no handle, a single window with an empty LocationURL is accepted. A second
                 ' such window makes the choice ambiguous, so the search ends with no match.
                 Dim blankFound As Boolean = False
+                Dim blankInstance As InternetExplorer = Nothing
                 For Each IEInstance In shellWin
                     If IEInstance.LocationURL = "" Then
                         If Not blankFound Then
                             ExplorerFound = True
                             hnd = IEInstance.HWND
                             blankFound = True
+                            blankInstance = IEInstance
                         Else
                             ExplorerFound = False
                             hnd = 0
@@ -106,6 +108,8 @@ Public Module GeneralWindowsTools
                         End If
                     End If
                 Next
+                ' The loop runs on past the blank window, so it is taken back for the name below.
+                If ExplorerFound Then IEInstance = blankInstance
             End If
 
             If ExplorerFound Then
@@ -163,6 +167,7 @@ Public Module GeneralWindowsTools
 
             If GroupToSet = "-2" Then
                 MsgBox("Current Grouping : " & ExplorerObject.GroupBy, MsgBoxStyle.Information)
+                Exit Sub
             End If
 
             ' Short aliases map, ignoring case, to shell property keys. Any other text, such as a
@@ -195,6 +200,7 @@ Public Module GeneralWindowsTools
 
             If SortToSet = "-2" Then
                 MsgBox("Current Sort : " & ExplorerObject.SortColumns, MsgBoxStyle.Information)
+                Exit Sub
             End If
 
             ' Sort strings are "prop:" followed by semicolon-terminated property keys, with a
@@ -240,10 +246,10 @@ Public Module GeneralWindowsTools
 
             ' View mode and icon size are applied independently, so one can change while the other
             ' is left alone. Values are handed over as strings through late binding.
-            If ViewModeToSet <> "-1" Then
+            If ViewModeToSet <> "-1" AndAlso ViewModeToSet <> "-2" Then
                 ExplorerObject.CurrentViewMode = ViewModeToSet
             End If
-            If IconSizeToSet <> "-1" Then
+            If IconSizeToSet <> "-1" AndAlso IconSizeToSet <> "-2" Then
                 ExplorerObject.IconSize = IconSizeToSet
             End If
 
