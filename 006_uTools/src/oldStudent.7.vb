@@ -152,10 +152,8 @@ Partial Public Class oldStudent
 
         sqlStartEndDT = Me.onDT.ConvertDateTimeToMySQL(StartEndDT)
         st = CDate("00:00:00")
-        ' For example, EstSeconds = 3725 gives "01:02:05" plus the AM designator. "hh" is a
-        ' 12-hour clock, so 0 seconds gives "12:00:00". Values of a day or more wrap, because only
-        ' the time of day is formatted.
-        sqlEstTime = st.AddSeconds(EstSeconds).ToString("hh:mm:ss tt")
+        ' For example, EstSeconds = 3725 gives "01:02:05", and a day or more "1.01:00:00".
+        sqlEstTime = TimeSpan.FromSeconds(EstSeconds).ToString()
 
         ' In strict mode the row is added to the local StudentLessonsDT before the server INSERT,
         ' whatever its result. EduObjectRestrictionsOk then sees this item as opened straight

@@ -92,11 +92,10 @@ Partial Public Class oldStudent
                                 currentSelectionSeconds = DateDiff(DateInterval.Second, _
                                                                    cei.eduObjectStartDT, _
                                                                    currentOnlineDateTime) + 1
-                                ' The elapsed seconds are added to midnight and formatted as a
-                                ' 12-hour clock. So 3725 seconds gives "01:02:05 AM" and 46800
-                                ' gives "01:00:00 PM". A day or more wraps around.
+                                ' The elapsed seconds as hours, minutes and seconds: 3725 seconds
+                                ' gives "01:02:05", and a day or more "1.01:00:00".
                                 currentSessionTimeStr = _
-                                        currentSessionTime.AddSeconds(currentSelectionSeconds).ToString("hh:mm:ss tt")
+                                        TimeSpan.FromSeconds(currentSelectionSeconds).ToString()
                                 If UpdateEduObject(cei.ID, _
                                               currentOnlineDateTime, _
                                               currentSelectionSeconds, _
