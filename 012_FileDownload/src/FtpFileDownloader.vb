@@ -1510,18 +1510,17 @@ Public Class FtpFileDownloader
                                 Dim HttpRenameSuccess As Boolean = HttpDownloadEnded
                                 Dim HttpRenameretries As Integer = 1
                                 Dim RenamingretriesMax As Integer = 3
-                                If HttpDownloadEnded Then
-                                    Do
-                                        Try
-                                            My.Computer.FileSystem.RenameFile(LocalFileNamePathTemp, localFileName)
-                                            HttpRenameSuccess = True
-                                        Catch ex As Exception
-                                            HttpRenameSuccess = False
-                                            Threading.Thread.Sleep(100)
-                                            HttpRenameretries += 1
-                                        End Try
-                                    Loop Until HttpRenameSuccess Or HttpRenameretries > RenamingretriesMax
-                                End If
+                                Do
+                                    Try
+                                        If Not HttpDownloadEnded Then Exit Do
+                                        My.Computer.FileSystem.RenameFile(LocalFileNamePathTemp, localFileName)
+                                        HttpRenameSuccess = True
+                                    Catch ex As Exception
+                                        HttpRenameSuccess = False
+                                        Threading.Thread.Sleep(100)
+                                        HttpRenameretries += 1
+                                    End Try
+                                Loop Until HttpRenameSuccess Or HttpRenameretries > RenamingretriesMax
 
                                 If HttpRenameSuccess Then
                                     Dim setcreationdate As Date = Now()
