@@ -437,14 +437,7 @@ Partial Public Class CenterControlPanelForm
     End Sub
 
     Private Sub RollbackSave(ByVal conn As MySqlConnection, ByVal trans As MySqlTransaction, ByVal newProductRows As List(Of DataRow), ByVal newSubscriptionRows As List(Of DataRow))
-        Try
-            If trans IsNot Nothing Then trans.Rollback()
-        Catch
-        End Try
-        Try
-            If conn IsNot Nothing Then conn.Close()
-        Catch
-        End Try
+        OrdTools.OrdersTools.RollbackTransaction(conn, trans)
         For Each r As DataRow In newProductRows
             r("cavprID") = DBNull.Value
         Next

@@ -656,11 +656,7 @@ Public Class CreateEditUsernameForm
                     End If
                 Else
                     ' UpdateUser may have rolled ta back already, when its write failed.
-                    Try
-                        ta.Rollback()
-                    Catch exRollback As InvalidOperationException
-                    End Try
-                    cn.Close()
+                    OrdTools.OrdersTools.RollbackTransaction(cn, ta)
                     MsgBox("Σφάλμα κατά την ενημέρωση του μαθητή. " & sm.GetErrorMessage, MsgBoxStyle.Exclamation)
                 End If
 
