@@ -118,6 +118,22 @@ Public Class FileDownloadTests
         Dim tree = NewLocalFolder(), count As Integer
         Assert.False(NewFtp("/tree").DownloadEntireFolderTree(tree, cancelled, False, False, Nothing, True, False, False, Nothing, count))
         Assert.Equal("beta", File.ReadAllText(Path.Combine(tree, "sub", "b.txt")))
+
+        ' With no progress window, a login refused as while the server restarts (530) is waited out.
+        LogInAgainAfterA530(fd)
+        Assert.True(fd.FTPDownloadFile("a.txt", "/dl", "a2.txt", local, FtpFileDownloader.DownloadMethods.ReplaceLocalFileAlways, False, cancelled, False, False), fd.ErrorMessage)
+        Assert.Equal("alpha", File.ReadAllText(Path.Combine(local, "a2.txt")))
+    End Sub
+
+    ''' <summary>The server refuses the login until the transfer has met its 530; then it takes it.</summary>
+    Private Sub LogInAgainAfterA530(fd As FtpFileDownloader)
+        fd.SetHostLoginInfo(S.FtpHost, "restarting", "x", S.HttpHost, 1253)
+        Threading.Tasks.Task.Run(Sub()
+                                     Do Until If(fd.ErrorMessage, "").Contains("530")
+                                         Threading.Thread.Sleep(100)
+                                     Loop
+                                     fd.SetHostLoginInfo(S.FtpHost, "anonymous", "", S.HttpHost, 1253)
+                                 End Sub)
     End Sub
 
     ' As AppData syncs the essentials folder: the FTP list says what to fetch, HTTP fetches it, the
@@ -182,6 +198,11 @@ Public Class FileDownloadTests
         File.WriteAllText(Path.Combine(local, "u.txt"), "changed")
         fd.FTPUploadFile("u.txt", "/up", "u.txt", local, FtpFileDownloader.UploadMethods.DoNotReplaceOnlineFileIfExists, False, cancelled, False, False, False)
         Assert.Equal("upload", File.ReadAllText(Path.Combine(S.Root, "up", "u.txt")))
+
+        ' With no progress window, a login refused as while the server restarts (530) is waited out.
+        LogInAgainAfterA530(fd)
+        Assert.True(fd.FTPUploadFile("u2.txt", "/up", "u.txt", local, FtpFileDownloader.UploadMethods.File, False, cancelled, False, False, False), fd.ErrorMessage)
+        Assert.Equal("changed", File.ReadAllText(Path.Combine(S.Root, "up", "u2.txt")))
     End Sub
 
     <Fact>

@@ -1056,7 +1056,7 @@ Public Class FtpFileDownloader
                                 If Not (webex.Message.Contains("425") Or webex.Message.Contains("530")) Then
                                     CheckoutCounter = CheckoutCounter + 1
                                 ElseIf webex.Message.Contains("530") Then
-                                    DownloadForm.TimeLeft.Text = ("Αναμονή για επανέναρξη του server ...")
+                                    If (ShowProgress) Then DownloadForm.TimeLeft.Text = ("Αναμονή για επανέναρξη του server ...")
                                     Application.DoEvents()
                                     Threading.Thread.Sleep(30000)
                                     TimeNow = Date.Now
@@ -1187,8 +1187,8 @@ Public Class FtpFileDownloader
                         If responseFTP.StatusCode = FtpStatusCode.PathnameCreated Then Success = True Else retries = retries + 1
                         responseFTP.Close()
                     Catch webex As WebException
-                        Console.WriteLine(CType(webex.Response, FtpWebResponse).StatusCode)
-                        If CType(webex.Response, FtpWebResponse).StatusCode = 550 Then  'folder already exists
+                        If webex.Response IsNot Nothing Then Console.WriteLine(CType(webex.Response, FtpWebResponse).StatusCode)
+                        If webex.Response IsNot Nothing AndAlso CType(webex.Response, FtpWebResponse).StatusCode = 550 Then  'folder already exists
                             Success = True
                             Exit Do
                         Else
@@ -1699,7 +1699,7 @@ Public Class FtpFileDownloader
                                         CheckoutCounter = CheckoutCounter + 1
                                     ElseIf webex.Message.Contains("530") Then
                                         'This is usually when the server is in the process of restarting itself
-                                        DownloadForm.TimeLeft.Text = ("Αναμονή για επανέναρξη του server ...")
+                                        If (ShowProgress) Then DownloadForm.TimeLeft.Text = ("Αναμονή για επανέναρξη του server ...")
                                         Application.DoEvents()
                                         Threading.Thread.Sleep(30000)
                                         TimeNow = Date.Now
